@@ -1,0 +1,121 @@
+''' <summary>
+''' Layers and field tests sit in fixed arrays of 2001 slots, and MakeBlock treats the first empty
+''' slot as the end of each list.
+''' </summary>
+Public Class clsBorehole
+    Public Title As String = ""
+    Public Depth As Single
+    Public GWL As Single
+    Public X, Y, Z As Single
+    Public FieldTests(2000) As clsFieldTest
+    Public Layers(2000) As clsLayers
+    Public Azimuth As Single
+    Public Plunge As Single
+    Public UserData As New Collection
+    Public Visible As Boolean = True
+
+    Public Function AddLayer(ByVal th As Single, ByVal tx As String, ByVal i_arr As Integer) As Boolean
+        'func adds a new layer to the borehole
+
+        If i_arr = 0 Then
+            'case of adding a new blank clay layer at top of array
+            For i = 1 To UBound(Layers)
+                If Layers(i) Is Nothing Then Exit For
+                Layers(i).Texture = ""
+                Layers(i).Thickness = 0
+            Next i
+        End If
+
+        ' An index outside 0 to 2000 raises inside the Try, so the call returns False instead of
+        ' throwing. Any layer already at that index is replaced.
+        Try
+            Layers(i_arr) = New clsLayers
+            With Layers(i_arr)
+                .Thickness = th
+                .Texture = tx
+            End With
+            AddLayer = True
+        Catch ex As Exception
+            AddLayer = False
+        End Try
+
+    End Function
+
+    Public Function AddFieldTest(ByVal d As Single, ByVal v As Single, ByVal i_arr As Integer) As Boolean
+
+        If i_arr = 0 Then
+            'case of adding a new blank FieldTest at top of array
+            For i = 1 To UBound(FieldTests)
+                If FieldTests(i) Is Nothing Then Exit For
+                FieldTests(i).Depth = 0
+                FieldTests(i).Value = 0
+            Next i
+        End If
+
+        Try
+            FieldTests(i_arr) = New clsFieldTest
+            With FieldTests(i_arr)
+                .Depth = d
+                .Value = v
+            End With
+            AddFieldTest = True
+        Catch ex As Exception
+            AddFieldTest = False
+        End Try
+
+    End Function
+    Private Function makeCollectionstring(ByVal c As Collection) As String
+        Dim str As String = "", o As Object
+        For Each o In c
+            str = str & vbTab & o.ToString
+        Next
+        ' Drops the leading tab, so items "a","b" give "a<tab>b". An empty collection gives "".
+        If str.Length > 1 Then str = str.Substring(1)
+        Return str
+    End Function
+    Public Function MakeBlock() As String
+        Dim strBlock As String = Nothing
+
+        Try
+            strBlock = vbTab
+
+            strBlock = strBlock & Me.Title & vbCrLf
+            strBlock = strBlock & Me.Depth & vbCrLf
+            ' GWL, test depths and layer thicknesses are divided by Previous_Vert_Scale, while
+            ' Depth and the coordinates are written as stored.
+            strBlock = strBlock & Me.GWL / Previous_Vert_Scale & vbCrLf
+            strBlock = strBlock & Me.X & vbTab & Me.Y & vbTab & Me.Z & vbTab & Me.Azimuth & vbTab & Me.Plunge & vbCrLf
+            'user data
+            strBlock = strBlock & makeCollectionstring(Me.UserData) & vbCrLf
+
+            'field tests 
+            strBlock = vbTab & strBlock & vbCrLf
+            For i = 0 To UBound(Me.FieldTests)
+                If FieldTests(i) Is Nothing Then Exit For
+                ' A test with zero depth and zero value ends the list. Hidden tests are skipped
+                ' without ending it.
+                If FieldTests(i).Depth = 0 And FieldTests(i).Value = 0 Then Exit For
+                If FieldTests(i).Visible = False Then Continue For
+                strBlock = strBlock & FieldTests(i).Depth / Previous_Vert_Scale & vbTab & FieldTests(i).Value & vbCrLf
+            Next i
+
+            'layers
+            strBlock = vbTab & strBlock & vbCrLf
+            For i = 0 To UBound(Me.Layers)
+                If Layers(i) Is Nothing Then Exit For
+                If Layers(i).Texture.Trim = "" Then Exit For
+                If Layers(i).Visible = False Then Continue For
+                strBlock = strBlock & Layers(i).Thickness / Previous_Vert_Scale & vbTab & Layers(i).Texture & vbCrLf
+            Next i
+            ' Trim strips the tabs put before each section and the trailing line breaks, so the
+            ' block starts at the title and ends with one CRLF.
+            strBlock = strBlock.Trim & vbCrLf
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "cBorehole.MakeBlock")
+        End Try
+
+        'return the block by concatination
+        Return strBlock
+    End Function
+
+End Class
