@@ -86,6 +86,9 @@ Public Class Testhole
         Catch ex As Exception
         End Try
     End Sub
+    Public Structure FieldTest
+        Public Z, TestValue As Single
+    End Structure
     Public Structure Layer
         Public Z1, Z2 As Single
         Public SoilClass As String

@@ -67,9 +67,9 @@ Public Class clsBorehole
     Private Function makeCollectionstring(ByVal c As Collection) As String
         Dim str As String = "", o As Object
         For Each o In c
-            str = str & vbTab & o.ToString
+            str = str & "|" & o.ToString
         Next
-        ' Drops the leading tab, so items "a","b" give "a<tab>b". An empty collection gives "".
+        ' Drops the leading "|", so items "a","b" give "a|b". An empty collection gives "".
         If str.Length > 1 Then str = str.Substring(1)
         Return str
     End Function
@@ -77,38 +77,37 @@ Public Class clsBorehole
         Dim strBlock As String = Nothing
 
         Try
-            strBlock = vbTab
+            strBlock = StringTable.StringTable.GetString(18166) & vbCrLf
 
             strBlock = strBlock & Me.Title & vbCrLf
             strBlock = strBlock & Me.Depth & vbCrLf
             ' GWL, test depths and layer thicknesses are divided by Previous_Vert_Scale, while
             ' Depth and the coordinates are written as stored.
             strBlock = strBlock & Me.GWL / Previous_Vert_Scale & vbCrLf
-            strBlock = strBlock & Me.X & vbTab & Me.Y & vbTab & Me.Z & vbTab & Me.Azimuth & vbTab & Me.Plunge & vbCrLf
+            strBlock = strBlock & Me.X & "|" & Me.Y & "|" & Me.Z & "|" & Me.Azimuth & "|" & Me.Plunge & vbCrLf
             'user data
-            strBlock = strBlock & makeCollectionstring(Me.UserData) & vbCrLf
+            If Me.UserData.Count > 0 Then strBlock = strBlock & makeCollectionstring(Me.UserData) & vbCrLf
 
             'field tests 
-            strBlock = vbTab & strBlock & vbCrLf
+            strBlock = strBlock & StringTable.StringTable.GetString(18190) & vbCrLf
             For i = 0 To UBound(Me.FieldTests)
                 If FieldTests(i) Is Nothing Then Exit For
                 ' A test with zero depth and zero value ends the list. Hidden tests are skipped
                 ' without ending it.
                 If FieldTests(i).Depth = 0 And FieldTests(i).Value = 0 Then Exit For
                 If FieldTests(i).Visible = False Then Continue For
-                strBlock = strBlock & FieldTests(i).Depth / Previous_Vert_Scale & vbTab & FieldTests(i).Value & vbCrLf
+                strBlock = strBlock & FieldTests(i).Depth / Previous_Vert_Scale & "|" & FieldTests(i).Value & vbCrLf
             Next i
 
             'layers
-            strBlock = vbTab & strBlock & vbCrLf
+            strBlock = strBlock & StringTable.StringTable.GetString(18258) & vbCrLf
             For i = 0 To UBound(Me.Layers)
                 If Layers(i) Is Nothing Then Exit For
                 If Layers(i).Texture.Trim = "" Then Exit For
                 If Layers(i).Visible = False Then Continue For
-                strBlock = strBlock & Layers(i).Thickness / Previous_Vert_Scale & vbTab & Layers(i).Texture & vbCrLf
+                strBlock = strBlock & Layers(i).Thickness / Previous_Vert_Scale & "|" & Layers(i).Texture & vbCrLf
             Next i
-            ' Trim strips the tabs put before each section and the trailing line breaks, so the
-            ' block starts at the title and ends with one CRLF.
+            ' Trim strips the trailing line breaks, so the block ends with one CRLF.
             strBlock = strBlock.Trim & vbCrLf
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "cBorehole.MakeBlock")

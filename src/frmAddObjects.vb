@@ -60,15 +60,15 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(lengthX, lengthY, 0))
                 .AddVertex(New VTPackage.Geometry.Vector(0, lengthY, 0))
                 If textured Then
-                    .MarkPolygon = True
+                    .MarkPolygon()
                     .Rotate = False
-                    .TextureID(mdlVisLog.myTexture(0).ID)
-                    .Texture32 = My.Forms.frmMain.getVertor2F_from3(.Vertexes, False, (0.1))
-                    .RenderTexture(VTPackage.ViewerControl.renderingMode.TEXTURED)
+                    .SetTextureID(mdlVisLog.myTexture(0).ID)
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .ShowTexture = True
                 Else
                     .Color = faceColor
                     .Filled = True
-                    .Outline.Color = Color.DarkKhaki
+                    .EdgeAttribute.Color = Color.DarkKhaki
                 End If
             End With
 
@@ -87,15 +87,15 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(lengthX, 0, lengthZ))
                 .AddVertex(New VTPackage.Geometry.Vector(0, 0, lengthZ))
                 If textured Then
-                    .MarkPolygon = True
+                    .MarkPolygon()
                     .Rotate = False
-                    .TextureID(mdlVisLog.myTexture(1).ID)
-                    .Texture32 = My.Forms.frmMain.getVertor2F_from3(.Vertexes, False, (0.1))
-                    .RenderTexture(VTPackage.ViewerControl.renderingMode.TEXTURED)
+                    .SetTextureID(mdlVisLog.myTexture(1).ID)
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .ShowTexture = True
                 Else
                     .Color = faceColor
                     .Filled = True
-                    .Outline.Color = Color.DarkKhaki
+                    .EdgeAttribute.Color = Color.DarkKhaki
                 End If
             End With
 
@@ -110,15 +110,15 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(0, lengthY, 0))
                 .AddVertex(New VTPackage.Geometry.Vector(0, 0, 0))
                 If textured Then
-                    .TextureID(mdlVisLog.myTexture(1).ID)
-                    .Texture32 = My.Forms.frmMain.getVertor2F_from3(.Vertexes, False, (0.1))
-                    .RenderTexture(VTPackage.ViewerControl.renderingMode.TEXTURED)
-                    .MarkPolygon = True
+                    .SetTextureID(mdlVisLog.myTexture(1).ID)
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .ShowTexture = True
+                    .MarkPolygon()
                     .Rotate = False
                 Else
                     .Color = faceColor
                     .Filled = True
-                    .Outline.Color = Color.DarkKhaki
+                    .EdgeAttribute.Color = Color.DarkKhaki
                 End If
             End With
 
@@ -136,8 +136,8 @@ Partial Public Class frmAddObjects
             v3.Add(w)
             v3.Add(v1)
             v3.Add(v2)
-            v3.SetRenderingMode(VTPackage.ViewerControl.renderingMode.RENDERED)
-            v3.View = VTPackage.ViewerControl.viewMode.ISOMETRIC
+            v3.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
+            v3.View = VTPackage.ViewerControl.viewMode.view3d
             v3.ZoomExtents()
 
             v3 = Nothing
@@ -579,8 +579,8 @@ Partial Public Class frmAddObjects
             ' Objects is indexed from 1. Elsewhere the list index plus 1 is used as the Objects
             ' index, which matches only while every object has a name.
             For I As Int16 = 1 To mySceneProps.Objects.Count
-                If mySceneProps.Objects(I).Name IsNot Nothing Then
-                    Me.lstObjects.Items.Add(mySceneProps.Objects(I).Name)
+                If mySceneProps.Objects(I).Title IsNot Nothing Then
+                    Me.lstObjects.Items.Add(mySceneProps.Objects(I).Title)
                 End If
             Next
             If lstObjects.Items.Count > 0 Then
@@ -598,8 +598,8 @@ Partial Public Class frmAddObjects
         Me.lblType.Text = "Type: " & mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).Type
         btnDelObject.enabled = True
         ShowAxis()
-        If Not mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).Properties Is Nothing Then
-            For Each p As VTPackage.Entities.Entity In mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).Properties
+        If Not mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject Is Nothing Then
+            For Each p As VTPackage.Entities.Entity In mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject
                 Me.sampleV.Add(p)
             Next
         End If
@@ -623,14 +623,14 @@ Partial Public Class frmAddObjects
         Dim axis As New VTPackage.Widgets.Axis
         With axis
             .ExtentRatio = New RectangleF(0, 0.75, 0.25, 0.25)
-            .Type = VTPackage.Widgets.Axis.axisType.THREE_DIMENSIONS
+            .Type = VTPackage.Widgets.Axis.axisType.NorthArrow
         End With
 
         v.Add(axis)
-        v.BackgroudMode = ViewerControl.backgroundType.SOLID
+        v.BackgroudMode = ViewerControl.backgroundType.SolidColor
         v.BackgroundSolidColor = Color.FromName(mySceneProps.BackgroundColor)
 
-        v.SetRenderingMode(VTPackage.ViewerControl.renderingMode.RENDERED)
+        v.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
 
         v = Nothing
 
@@ -703,7 +703,7 @@ Partial Public Class frmAddObjects
         Me.btnAddObject.enabled = True
     End Sub
 
-    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs)
+    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs) Handles btnAddObject.Enter
         Me.btnDelObject.enabled = True
         btnAddObject.Enabled = False
     End Sub

@@ -40,4 +40,29 @@ Partial Class frmBoreholes
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents lnkTransform As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkScale As System.Windows.Forms.LinkLabel
+    Friend WithEvents txt_Alpha As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Beta As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Gamma As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+
+    Private _components As System.ComponentModel.IContainer
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso _components IsNot Nothing Then _components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
 End Class

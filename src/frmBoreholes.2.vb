@@ -22,8 +22,8 @@ Partial Public Class frmBoreholes
         ' With no name, the layer and test labels keep their previous text.
         If bhName = "" Then Exit Sub
 
-        lblSoilLayers.Text = bhName & L(6204) '"Layers
-        lblFieldTests.Text = bhName & L(6234) '"Field Tests"
+        lblSoilLayers.Text = bhName & StringTable.StringTable.GetString(6204) '"Layers
+        lblFieldTests.Text = bhName & StringTable.StringTable.GetString(6234) '"Field Tests"
 
     End Sub
 
@@ -58,7 +58,7 @@ Partial Public Class frmBoreholes
             End With
 
         Catch ex As Exception
-            MsgBox(ex.Message, vbExclamation, L(6264)) '"Error updating borehole data"
+            MsgBox(ex.Message, vbExclamation, StringTable.StringTable.GetString(6264)) '"Error updating borehole data"
         End Try
 
     End Sub
@@ -70,7 +70,7 @@ Partial Public Class frmBoreholes
         On Error Resume Next
         ' With On Error Resume Next, a borehole with no Layers or FieldTests array does not stop
         ' the clear.
-        If MsgBox(L(6308), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove all boreholes?"
+        If MsgBox(StringTable.StringTable.GetString(6308), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove all boreholes?"
 
         Dim i As Integer
         For i = 0 To UBound(userBH)
@@ -101,8 +101,8 @@ Partial Public Class frmBoreholes
 
 #End Region
 
-    Private Sub ShowHelp(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        Extra.Show_NovoHelp(Me, L(6404)) '"nv-boreholes&soillayers&fieldtests")
+    Private Sub ShowHelp(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
+        Extra.Show_NovoHelp(Me, StringTable.StringTable.GetString(6404)) '"nv-boreholes&soillayers&fieldtests")
     End Sub
 
 #Region "Boreholes"
@@ -131,7 +131,7 @@ Partial Public Class frmBoreholes
     Private Sub dgLayers_AfterRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles dgBoreholes.AfterRowColChange
 
         If userBH Is Nothing Then Exit Sub
-        lblBH.Text = L(6414) & userBH.Length & L(6430) '"Boreholes: "" ("" total)"
+        lblBH.Text = StringTable.StringTable.GetString(6414) & userBH.Length & StringTable.StringTable.GetString(6430) '"Boreholes: "" ("" total)"
 
     End Sub
 
@@ -168,7 +168,7 @@ Partial Public Class frmBoreholes
             UpdateTotalDepth()
 
         Catch ex As Exception
-            MsgBox(ex.Message, vbExclamation, L(6454)) '"Error updating layer data"
+            MsgBox(ex.Message, vbExclamation, StringTable.StringTable.GetString(6454)) '"Error updating layer data"
         End Try
 
     End Sub
@@ -180,9 +180,9 @@ Partial Public Class frmBoreholes
         For i = 1 To dgSoilLayers.Rows.Count - 1
             ' Sums the thickness column as typed, before vertical scaling. For example, 1.5, 2 and
             ' 0.5 show "Depth: 4".
-            If dgSoilLayers.Rows(i)(L(6502)) IsNot Nothing Then dTotalDepth += Val(dgSoilLayers.Rows(i)(L(6502)))
+            If dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)) IsNot Nothing Then dTotalDepth += Val(dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)))
         Next
-        lblTotalDepth.Text = L(6510) & dTotalDepth '"Depth: "
+        lblTotalDepth.Text = StringTable.StringTable.GetString(6510) & dTotalDepth '"Depth: "
 
     End Sub
 
@@ -196,7 +196,7 @@ Partial Public Class frmBoreholes
             Dim Row As Integer = dgSPT.Row
 
             ' While the form Tag holds the "setting" text, edits are not saved to the model.
-            If Not dgBoreholes.Selection.IsValid Or Me.Tag = L(6158) Then Exit Sub '"setting"
+            If Not dgBoreholes.Selection.IsValid Or Me.Tag = StringTable.StringTable.GetString(6158) Then Exit Sub '"setting"
             If userBH(dgBoreholes.Row - 1) Is Nothing Then Exit Sub
 
             With userBH(dgBoreholes.Row - 1)
@@ -212,7 +212,7 @@ Partial Public Class frmBoreholes
             FillChartFromGrid()
 
         Catch ex As Exception
-            MsgBox(ex.Message, vbExclamation, L(6542)) '"Error updating Field Tests data"
+            MsgBox(ex.Message, vbExclamation, StringTable.StringTable.GetString(6542)) '"Error updating Field Tests data"
         End Try
 
     End Sub
@@ -241,11 +241,11 @@ Partial Public Class frmBoreholes
 
             ' The image is loaded only if its file exists under the startup folder. The colour in
             ' column 3 is set either way.
-            If System.IO.File.Exists(Application.StartupPath & "\" & CallByName(SoilTypes(LayerText), L(6104), CallType.Get).LayerImage) Then
-                dgSoilLayers.SetCellImage(Row, 2, Image.FromFile(Application.StartupPath & "\" & CallByName(SoilTypes(LayerText), L(6104), CallType.Get).LayerImage))
+            If System.IO.File.Exists(Application.StartupPath & "\" & CallByName(SoilTypes(LayerText), StringTable.StringTable.GetString(6104), CallType.Get).TextureFilePath) Then
+                dgSoilLayers.SetCellImage(Row, 2, Image.FromFile(Application.StartupPath & "\" & CallByName(SoilTypes(LayerText), StringTable.StringTable.GetString(6104), CallType.Get).TextureFilePath))
             End If
 
-            dgSoilLayers.Rows(Row)(3) = CallByName(SoilTypes(LayerText), L(6104), CallType.Get).LayerColor
+            dgSoilLayers.Rows(Row)(3) = CallByName(SoilTypes(LayerText), StringTable.StringTable.GetString(6104), CallType.Get).DominantColor
 
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical)
@@ -260,7 +260,7 @@ Partial Public Class frmBoreholes
     Private Sub dgSoilLayers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSoilLayers.KeyDown
 
         If Not (e.KeyCode = Keys.Delete And e.Shift) Then Exit Sub
-        If MsgBox(L(6576), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected layer?"
+        If MsgBox(StringTable.StringTable.GetString(6576), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected layer?"
 
         ' Shift+Delete only hides the row and flags the layer invisible, so grid row r and
         ' Layers(r - 1) stay paired; removing the row would shift every later index.
@@ -272,7 +272,7 @@ Partial Public Class frmBoreholes
     Private Sub HideFieldTest(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSPT.KeyDown
 
         If Not (e.KeyCode = Keys.Delete And e.Shift) Then Exit Sub
-        If MsgBox(L(6666), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected point?"
+        If MsgBox(StringTable.StringTable.GetString(6666), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected point?"
 
         dgSPT.Rows(dgSPT.Row).Visible = False
         ' Hidden like layers, so FieldTests(r - 1) keeps matching grid row r.
@@ -284,7 +284,7 @@ Partial Public Class frmBoreholes
 
         Try
             Dim bhName As String = CStr(dgBoreholes.GetData(dgBoreholes.Row, 0))
-            If MsgBox(L(6780) & bhName & L(6866), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected borehole ('"') ?"
+            If MsgBox(StringTable.StringTable.GetString(6780) & bhName & StringTable.StringTable.GetString(6866), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected borehole ('"') ?"
             dgBoreholes.Rows(dgBoreholes.Row).Visible = False
             userBH(dgBoreholes.Row - 1).Visible = False
         Catch ex As Exception
@@ -297,7 +297,7 @@ Partial Public Class frmBoreholes
 
         Try
             Dim bhName As String = CStr(dgBoreholes.GetData(dgBoreholes.Row, 0))
-            If MsgBox(L(6874) & bhName & L(6866), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected layer ('"') ?"
+            If MsgBox(StringTable.StringTable.GetString(6874) & bhName & StringTable.StringTable.GetString(6866), vbQuestion Or vbYesNo) = vbNo Then Exit Sub '"Are you sure you want to remove the selected layer ('"') ?"
             ' Removing the row shifts the later rows up, so the layers are rebuilt to match the
             ' new indices.
             dgSoilLayers.Rows.Remove(dgSoilLayers.Row)
@@ -324,7 +324,7 @@ Partial Public Class frmBoreholes
 
         ' Row 1 is the first layer, because row 0 is the header.
         If dgSoilLayers.Row <= 1 Then
-            MsgBox(L(6950), vbExclamation) '"Error: Cannot move selected layer up, layer is already at the top!"
+            MsgBox(StringTable.StringTable.GetString(6950), vbExclamation) '"Error: Cannot move selected layer up, layer is already at the top!"
             Exit Sub
         End If
 
@@ -337,7 +337,7 @@ Partial Public Class frmBoreholes
 
         ' Rows.Count - 1 is the last layer row.
         If dgSoilLayers.Row >= dgSoilLayers.Rows.Count - 1 Then
-            MsgBox(L(7016), vbExclamation) '"Error: Cannot move selected layer down, layer is already at the bottom!"
+            MsgBox(StringTable.StringTable.GetString(7016), vbExclamation) '"Error: Cannot move selected layer down, layer is already at the bottom!"
             Exit Sub
         End If
 

@@ -82,13 +82,13 @@ Partial Public Class frmBoreholes
                 If dgBoreholes.GetData(i, 1) Is Nothing = True Then GoTo nextone
                 _x = CSng((dgBoreholes.GetData(i, 2)).ToString)
                 _y = CSng((dgBoreholes.GetData(i, 3)).ToString)
-                getLatLong_UTM(GE_ZoneNumber, GE_ZoneLetter, _x, _y, lon, lat)
+                getLatLong_UTM(GE_ZoneNumber, GE_ZoneLetter, _x, _y, lat, lon)
 
                 Dim xmlSettings As New XmlReaderSettings()
                 ' Ignore lets a response that declares a DTD still load, where the default setting
                 ' would throw.
                 xmlSettings.DtdProcessing = DtdProcessing.Ignore
-                Using xmlReader As XmlReader = XmlReader.Create("http://ned.usgs.gov/epqs/pqs.php?x=" & lon & "&y=" & lat & "&units=meters&output=xml", xmlSettings)
+                Using xmlReader As XmlReader = XmlReader.Create(My.Settings.ElevationServiceUrl & "?x=" & lon & "&y=" & lat & "&units=meters&output=xml", xmlSettings)
                     xmlDoc.Load(xmlReader)
                 End Using
 

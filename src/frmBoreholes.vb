@@ -141,11 +141,11 @@ Partial Public Class frmBoreholes
                 .Item(0) = line.Split(Delim)(0)
                 .Item(1) = line.Split(Delim)(1)
                 'checken of bestand bestaat. Als ja, als cell zetten
-                If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Value.Image) Then
+                If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.TextureFilePath) Then
                     Me.dgSoilLayers.SetCellImage(lngIndex - 1, 2, _
-                            Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Value.Image))
+                            Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.TextureFilePath))
                 End If
-                .Item(3) = mdlVisLog.SoilTypes(line.Split(",")(1)).Value.Name
+                .Item(3) = mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.Title
             End With
         Loop
         Input.Close()
@@ -224,6 +224,86 @@ Partial Public Class frmBoreholes
 #End Region
 
 #Region "Van TKP naar boring"
+    Private Sub frmBoreholes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ConvertFromTestholesArray()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the grids from userBH: every borehole when blnBoreholes is set, and the layers and
+    ''' field tests of the active borehole. Rows typed in below the last borehole get a new entry
+    ''' in userBH first. Hidden layers and tests keep their rows hidden unless blnShowHidden is set.
+    ''' </summary>
+    Private Sub RefreshBoreholeGrids(ByVal blnShowHidden As Boolean, ByVal blnBoreholes As Boolean)
+        If userBH Is Nothing Then ReDim userBH(0)
+        If UBound(userBH) < dgBoreholes.Rows.Count - 2 Then ReDim Preserve userBH(dgBoreholes.Rows.Count - 2)
+        For i As Integer = 0 To UBound(userBH)
+            If userBH(i) Is Nothing And (i < dgBoreholes.Rows.Count - 1 Or blnBoreholes) Then userBH(i) = New clsBorehole
+        Next
+        bFormError = True
+        Me.Tag = StringTable.StringTable.GetString(6158)
+        If blnBoreholes Then
+            dgBoreholes.Rows.Count = 1
+            For i As Integer = 0 To UBound(userBH)
+                With userBH(i)
+                    If .UserData.Count + 8 > dgBoreholes.Cols.Count Then dgBoreholes.Cols.Count = .UserData.Count + 8
+                    dgBoreholes.Rows.Count += 1
+                    dgBoreholes.Rows(i + 1)(0) = .Title
+                    dgBoreholes.Rows(i + 1)(1) = .Depth
+                    dgBoreholes.Rows(i + 1)(2) = .X
+                    dgBoreholes.Rows(i + 1)(3) = .Y
+                    dgBoreholes.Rows(i + 1)(4) = .Z / Previous_Vert_Scale
+                    dgBoreholes.Rows(i + 1)(5) = IIf(.GWL = -1, "", .GWL / Previous_Vert_Scale)
+                    dgBoreholes.Rows(i + 1)(6) = .Azimuth
+                    dgBoreholes.Rows(i + 1)(7) = .Plunge
+                    For j As Integer = 1 To .UserData.Count
+                        dgBoreholes.Rows(i + 1)(7 + j) = .UserData(j)
+                    Next
+                    dgBoreholes.Rows(i + 1).Visible = .Visible
+                End With
+            Next
+            For j As Integer = 8 To dgBoreholes.Cols.Count - 1
+                If UserDataHeaders.Count > j - 8 Then dgBoreholes.Cols(j).Caption = UserDataHeaders(j - 7)
+            Next
+        End If
+        ResetGridRows()
+        If intActiveBH <= UBound(userBH) AndAlso userBH(intActiveBH) IsNot Nothing Then
+            With userBH(intActiveBH)
+                For i As Integer = 0 To UBound(.Layers)
+                    If .Layers(i) Is Nothing Then Exit For
+                    dgSoilLayers.Rows.Count += 1
+                    dgSoilLayers.Rows(i + 1)(0) = .Layers(i).Thickness / Previous_Vert_Scale
+                    dgSoilLayers.Rows(i + 1)(1) = .Layers(i).Texture
+                    dgSoilLayers.Rows(i + 1).Visible = .Layers(i).Visible Or blnShowHidden
+                    If SoilTypes.Contains(.Layers(i).Texture) Then dgSoilLayers.Rows(i + 1)(3) = SoilTypes(.Layers(i).Texture).Grouping.DominantColor
+                Next
+                For i As Integer = 0 To UBound(.FieldTests)
+                    If .FieldTests(i) Is Nothing Then Exit For
+                    dgSPT.Rows.Count += 1
+                    dgSPT.Rows(i + 1)(0) = .FieldTests(i).Depth / Previous_Vert_Scale
+                    dgSPT.Rows(i + 1)(1) = .FieldTests(i).Value
+                    dgSPT.Rows(i + 1).Visible = .FieldTests(i).Visible Or blnShowHidden
+                Next
+            End With
+        End If
+        Me.Tag = ""
+        bFormError = False
+        FillChartFromGrid()
+        UpdateTotalDepth()
+    End Sub
+
+    ''' <summary>
+    ''' Takes every borehole row into userBH and writes them to strSourceFile, which the main
+    ''' window then reimports. With no source file yet, the file is named after the job title in
+    ''' the user's application data folder.
+    ''' </summary>
+    Private Sub ExportVisLogFile()
+        RefreshBoreholeGrids(False, False)
+        For i As Integer = 0 To dgBoreholes.Rows.Count - 2
+            LoadBoreholeFromGrid(i)
+        Next
+        If strSourceFile = "" Then strSourceFile = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & myProject.JobTitle & ".vislog"
+        WriteVisLogFile(strSourceFile, myProject.JobTitle)
+    End Sub
     Public Sub ConvertFromTestholesArray()
         ' ReDim without Preserve discards every existing borehole and sizes userBH to match
         ' myTestholes.
@@ -317,7 +397,7 @@ Partial Public Class frmBoreholes
 
                 Me.dgBoreholes.Rows.Count += 1
                 For lngItem As Integer = 0 To UBound(strLine.Split(strData))
-                    Me.dgBoreholes.Rows.Item(Me.dgBoreholes.Rows.Count - 2).Item(lngItem) = strLine.Split(strData)(lngItem)
+                    Me.dgBoreholes.Rows.Item(Me.dgBoreholes.Rows.Count - 1).Item(lngItem) = strLine.Split(strData)(lngItem)
                 Next
             Else
                 TitleRow = strLine.Split(strData)

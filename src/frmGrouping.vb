@@ -3,6 +3,7 @@ Public Class frmGrouping
 #Region "Class Variables"
 
     Private strSepLit As String = ""
+    Private ProgTitle As String = SoftwareName
 
 #End Region
 
@@ -117,8 +118,8 @@ Public Class frmGrouping
                 Dim StrGr As String = CStr(Me.dgSoilTypes.Rows(i)("Group"))
                 If Not StrGr Is Nothing And Not Me.dgSoilTypes.Rows(i)("Class Title") Is Nothing Then
                     Me.dgSoilTypes.Rows(i)("ClassTitleInGroup") = ""
-                    ' ComboList.Contains is a plain substring test on the comma list, so group "1"
-                    ' counts as present when the list is "10,2". Any class whose group is missing
+                    ' ComboList.Contains is a plain substring test on the "|" list, so group "1"
+                    ' counts as present when the list is "10|2". Any class whose group is missing
                     ' or already "7" is moved to "7", marked "not in a group" and stops the save.
                     ' Rows titled "class" in any case are exempt.
                     If (Me.dgSoilTypes.Cols("Group").ComboList.Contains(StrGr) = False Or _
@@ -312,7 +313,7 @@ Public Class frmGrouping
 
     Private Sub frmGrouping_HelpButtonClicked(ByVal sender As System.Object, _
                                               ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Extra.Show_JaldetiaHelp(Me, "Grouping_Library")
+        Extra.Show_NovoHelp(Me, "Grouping_Library")
     End Sub
 
     Private Sub dgGroups_AfterEdit(ByVal sender As Object, _
@@ -321,7 +322,7 @@ Public Class frmGrouping
     End Sub
     ''' <summary>
     ''' Rebuilds the soil grid's Group dropdown from the group grid, for example groups 1, 2, 7 give
-    ''' "1,2,7". It runs after every edit, row add and soil grid move so the choices match the
+    ''' "1|2|7". It runs after every edit, row add and soil grid move so the choices match the
     ''' groups.
     ''' </summary>
     Private Sub FillTypesComboList()
@@ -331,11 +332,11 @@ Public Class frmGrouping
 
             For i As Integer = 1 To Me.dgGroups.Rows.Count - 1
                 If Not Me.dgGroups.Rows(i)("Group") Is Nothing Then
-                    strSepLit &= Me.dgGroups.Rows(i)("Group").ToString & ","
+                    strSepLit &= Me.dgGroups.Rows(i)("Group").ToString & "|"
                 End If
             Next
 
-            If strSepLit.EndsWith(",") Then strSepLit = strSepLit.Substring(0, strSepLit.Length - 1)
+            If strSepLit.EndsWith("|") Then strSepLit = strSepLit.Substring(0, strSepLit.Length - 1)
             Me.dgSoilTypes.Cols("Group").ComboList = strSepLit
 
         Catch ex As Exception

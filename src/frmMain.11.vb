@@ -8,7 +8,7 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private grp_gridlines As Collection
+    Private grp_gridlines As New Collection
 
     Private Sub SaveScreenshot()
         With GetSaveDialog()

@@ -41,8 +41,8 @@ Partial Public Class frmMain
                 If strBinName.Contains(".") Then strBinName = strBinName.Substring(0, strBinName.LastIndexOf("."))
 
                 ' The binary file goes under the user's application data folder, not beside the
-                ' model file. The model file stores only its name, on the "objects" line.
-                Dim strFilename As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & strBinName & "_data.bin"
+                ' model file. The model file stores only its name, on the VIEW line.
+                Dim strFilename As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & strBinName & "_data.bin"
 
                 If File.Exists(strFilename) Then File.Delete(strFilename)
 
@@ -57,7 +57,7 @@ Partial Public Class frmMain
                 ' Entities are written one after another with no count or separator. The reader
                 ' must read them back in this same order.
                 For Each myObject In mySceneProps.Objects
-                    For Each myEntity In myObject.Entities
+                    For Each myEntity In myObject.GeometricalObject
                         myEntity.Save(binWriter)
                     Next
                 Next
@@ -83,53 +83,53 @@ Partial Public Class frmMain
             'Perform the file output
             With streamWriter1
 
-                .WriteLine("<GenericInformation>")
-                .WriteLine("  'File Version" & Chr(9) & My.Application.Info.Version.ToString)
-                .WriteLine("</GenericInformation>")
-                ' Fields within a line are tab-separated.
-                .WriteLine("<HoleOutputScale>" & txtVerScale.Text & Chr(9) & mySceneProps.TestholeDiameter & Chr(9) & txtFieldTestsScale.Text)
+                .WriteLine("[PROJECT PROPERTIES]")
+                .WriteLine("VISLOG VERSION")
+                .WriteLine("FILE VERSION:" & My.Application.Info.Version.ToString)
+                ' Fields after the key are comma-separated.
+                .WriteLine("VERTICAL SCALE|" & txtVerScale.Text & "," & mySceneProps.TestholeDiameter & "," & txtFieldTestsScale.Text)
 
-                .WriteLine("<ProjectComments>" & JoinLines(myProject.Remarks.Split(vbCrLf)))
-                .WriteLine("<ProjectJobTitle>" & myProject.JobTitle)
-                .WriteLine("<ProjectClient>" & myProject.Client)
-                .WriteLine("<ProjectJobCode>" & myProject.JobCode)
-                .WriteLine("<ProjectAddress>" & myProject.Address)
+                .WriteLine("REMARKS|" & JoinLines(myProject.Remarks.Replace(vbCr, "").Split(Chr(10))))
+                .WriteLine("JOB TITLE|" & myProject.JobTitle)
+                .WriteLine("CLIENT|" & myProject.Client)
+                .WriteLine("JOB CODE|" & myProject.JobCode)
+                .WriteLine("ADDRESS|" & myProject.Address)
 
                 .WriteLine("")
 
-                .WriteLine("<Display_Settings>")
+                .WriteLine("[SCENE PROPERTIES]")
 
-                .WriteLine("    ground" & Chr(9) & mySceneProps.GroundSurface & Chr(&H9) & mySceneProps.GroundSurfaceTrans)
-                .WriteLine("    water" & Chr(9) & mySceneProps.WaterSurface & Chr(&H9) & mySceneProps.WaterSurfaceTrans)
-                .WriteLine("    bottom" & Chr(9) & mySceneProps.BottomSurface & Chr(&H9) & mySceneProps.BottomSurfaceTrans)
-                .WriteLine("    testholes" & Chr(9) & mySceneProps.Testholes & Chr(&H9) & mySceneProps.TestholesTrans)
-                .WriteLine("    tests" & Chr(9) & mySceneProps.FieldTests & Chr(&H9) & mySceneProps.FieldTestsTrans)
-                .WriteLine("    profiles" & Chr(9) & mySceneProps.Profiles & Chr(&H9) & mySceneProps.ProfilesTrans)
-                .WriteLine("    gridlines" & Chr(9) & mySceneProps.Gridlines & Chr(&H9) & mySceneProps.GridlinesTrans)
-                .WriteLine("    legend" & Chr(9) & mySceneProps.Legend & Chr(&H9) & mySceneProps.LegendTrans)
-                .WriteLine("    gi" & Chr(9) & mySceneProps.GIindex & Chr(&H9) & mySceneProps.GIindexTrans)
+                .WriteLine("GROUND SURFACE:" & mySceneProps.GroundSurface & "," & mySceneProps.GroundSurfaceTrans)
+                .WriteLine("WATER SURFACE:" & mySceneProps.WaterSurface & "," & mySceneProps.WaterSurfaceTrans)
+                .WriteLine("BOTTOM SURFACE:" & mySceneProps.BottomSurface & "," & mySceneProps.BottomSurfaceTrans)
+                .WriteLine("TESTHOLES:" & mySceneProps.Testholes & "," & mySceneProps.TestholesTrans)
+                .WriteLine("FIELD TESTS:" & mySceneProps.FieldTests & "," & mySceneProps.FieldTestsTrans)
+                .WriteLine("PROFILES:" & mySceneProps.Profiles & "," & mySceneProps.ProfilesTrans)
+                .WriteLine("GRIDLINES:" & mySceneProps.Gridlines & "," & mySceneProps.GridlinesTrans)
+                .WriteLine("LEGEND:" & mySceneProps.Legend & "," & mySceneProps.LegendTrans)
+                .WriteLine("GI INDEX:" & mySceneProps.GIindex & "," & mySceneProps.GIindexTrans)
                 ' Only the base name of the binary file is recorded here. strBinName is set only
                 ' when there are objects, which matches this condition.
-                .WriteLine("    objects" & Chr(9) & IIf(mySceneProps.Objects.Count > 0, strBinName & "_data.bin", "None"))
-                .WriteLine("    groupings_library" & Chr(9) & getPureFilename(mySceneProps.DefaultGroupingLibrary))
+                .WriteLine("VIEW:" & IIf(mySceneProps.Objects.Count > 0, "\" & strBinName & "_data.bin", "None"))
+                .WriteLine("GROUPINGLIBRARY:" & getPureFilename(mySceneProps.DefaultGroupingLibrary))
                 .WriteLine("")
 
-                .WriteLine("<Section_Settings>")
+                .WriteLine("[HOLE TABLE]")
 
                 'Save the expanded views
                 Dim counter As Integer
-                ' Writes one line per section: the parent text, a comma, then the child Tags
-                ' separated by tabs. For example, "A-A,12<TAB>15".
+                ' Writes one line per section: the parent text, a "|", then the child Tags
+                ' separated by commas. For example, "A-A|12,15".
                 For Each parentNode As TreeNode In tvSections.Nodes(0).Nodes
-                    expandedStr = parentNode.Text & "," 'Save the parent
+                    expandedStr = parentNode.Text & "|" 'Save the parent
                     For counter = 0 To parentNode.Nodes.Count - 1
-                        expandedStr &= parentNode.Nodes(counter).Tag & Chr(9)
+                        expandedStr &= parentNode.Nodes(counter).Tag & ","
                     Next counter
 
-                    If expandedStr.EndsWith(",") Then expandedStr &= Chr(&H1E) 'Check for empty section
+                    If expandedStr.EndsWith("|") Then expandedStr &= Chr(&H1E) 'Check for empty section
 
-                    ' Removes the tab after the last child tag.
-                    If expandedStr.EndsWith(Chr(9)) Then expandedStr = expandedStr.Remove(expandedStr.Length - 1, 1)
+                    ' Removes the comma after the last child tag.
+                    If expandedStr.EndsWith(",") Then expandedStr = expandedStr.Remove(expandedStr.Length - 1, 1)
 
                     'Make sure we actually selected some sections first
                     If parentNode.Nodes.Count > 0 Then .WriteLine(expandedStr)
@@ -137,17 +137,17 @@ Partial Public Class frmMain
 
                 .WriteLine("")
 
-                .WriteLine("<Resource_Settings>")
-                .WriteLine("    fill" & Chr(9) & mySceneProps.ActiveTextures.Fill)
-                .WriteLine("    clay" & Chr(9) & mySceneProps.ActiveTextures.Clay)
-                .WriteLine("    silt" & Chr(9) & mySceneProps.ActiveTextures.Silt)
-                .WriteLine("    sand" & Chr(9) & mySceneProps.ActiveTextures.Sand)
-                .WriteLine("    gravel" & Chr(9) & mySceneProps.ActiveTextures.Gravel)
-                .WriteLine("    rock" & Chr(9) & mySceneProps.ActiveTextures.Rock)
-                .WriteLine("    concrete" & Chr(9) & mySceneProps.ActiveTextures.Concrete)
-                .WriteLine("    ground" & Chr(9) & mySceneProps.ActiveTextures.Terrain)
-                .WriteLine("    water" & Chr(9) & mySceneProps.ActiveTextures.Water)
-                .WriteLine("    bottom" & Chr(9) & mySceneProps.ActiveTextures.Rock)
+                .WriteLine("[MATERIAL LIBRARY]")
+                .WriteLine("FILL:" & mySceneProps.ActiveTextures.Fill)
+                .WriteLine("CLAY:" & mySceneProps.ActiveTextures.Clay)
+                .WriteLine("SILT:" & mySceneProps.ActiveTextures.Silt)
+                .WriteLine("SAND:" & mySceneProps.ActiveTextures.Sand)
+                .WriteLine("GRAVEL:" & mySceneProps.ActiveTextures.Gravel)
+                .WriteLine("ROCK:" & mySceneProps.ActiveTextures.Rock)
+                .WriteLine("CONCRETE:" & mySceneProps.ActiveTextures.Concrete)
+                .WriteLine("GROUND SURFACE:" & mySceneProps.ActiveTextures.Terrain)
+                .WriteLine("WATER SURFACE:" & mySceneProps.ActiveTextures.Water)
+                .WriteLine("BOTTOM SURFACE:" & mySceneProps.ActiveTextures.Rock)
 
 
                 ' The contents of strSourceFile are copied verbatim after a blank line.
@@ -179,15 +179,15 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Appends "&lt;BR&gt;" after each element except the last, which is dropped. For example,
-    ''' {"a","b",""} gives "a&lt;BR&gt;b&lt;BR&gt;". A single-element array gives Nothing.
+    ''' Appends "&lt;VbNewLine&gt;" after each element except the last, which is dropped. For example,
+    ''' {"a","b",""} gives "a&lt;VbNewLine&gt;b&lt;VbNewLine&gt;". A single-element array gives Nothing.
     ''' </summary>
     Private Function JoinLines(ByVal lines() As String) As String
 
         Dim index As Integer
 
         For index = 0 To UBound(lines) - 1
-            JoinLines = JoinLines & lines(index) & "<BR>"
+            JoinLines = JoinLines & lines(index) & "<VbNewLine>"
         Next
 
 

@@ -19,7 +19,7 @@ Partial Public Class frmMain
         Dim TxtFile As System.IO.StreamReader
         Dim TempLine1 As String
         Dim TempLine2, TempLine3 As String
-        Dim SW As IO.StreamWriter
+        Dim SW As System.IO.StreamWriter
         Dim strContents As String
         Dim br As System.IO.BinaryReader
         Dim fs As System.IO.FileStream
@@ -32,7 +32,7 @@ Partial Public Class frmMain
         End If
 		
         Me.Cursor = Cursors.WaitCursor
-        TxtFile = New IO.StreamReader(lpcstrFN)
+        TxtFile = New System.IO.StreamReader(lpcstrFN)
         strSatImageFile = ""
         ' The project and scene settings are reset before parsing, so keys missing from the file
         ' keep defaults rather than values from an earlier model.
@@ -72,7 +72,7 @@ Partial Public Class frmMain
                     txtFieldTestsScale.Text = TempLine1.Split("|")(1).Split(",")(2)
                 End If
                 If TempLine1.Split("|")(0) = "REMARK" Or TempLine1.Split("|")(0) = "REMARKS" Then
-                    myProject.Remarks = TempLine1.Split("|")(1).Replace("<VbNewLine>", vbNewLine)
+                    myProject.Remarks = TempLine1.Split("|")(1).Replace("<VBNEWLINE>", vbNewLine)
                 End If
                 If TempLine1.Split("|")(0) = "JOB TITLE" Then
                     myProject.JobTitle = TempLine1.Split("|")(1)
@@ -136,7 +136,7 @@ Partial Public Class frmMain
                         ' restored only if it resolves inside that folder and exists.
                         If IsInsideFolder(sViewBase, sViewBase & sViewFileName) AndAlso File.Exists(sViewBase & sViewFileName) Then
                             fs = File.OpenRead(sViewBase & sViewFileName)
-                            br = New IO.BinaryReader(fs, System.Text.Encoding.Unicode)
+                            br = New System.IO.BinaryReader(fs, System.Text.Encoding.Unicode)
                             Viewer.RestoreAll(br)
                         End If
                 End Select
@@ -208,7 +208,7 @@ Partial Public Class frmMain
             ' each load and is then imported from it.
             strSourceFile = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\Zalvafen\VisLog\1.5\sourcefile.vst"
             strContents = .ReadToEnd
-            SW = New IO.StreamWriter(strSourceFile, False)
+            SW = New System.IO.StreamWriter(strSourceFile, False)
             SW.Write(strContents)
             SW.Close()
             .Close()

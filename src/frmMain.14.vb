@@ -169,11 +169,11 @@ Partial Public Class frmMain
                 .Add("Density")
                 .Add("Pore Pressure (kPa)")
 
-                If Not (myTestholes.Item(0) Is Nothing) Then
+                If Not (myTestholes(0) Is Nothing) Then
 
                     Dim obj As Object
                     Dim bytCount As Byte
-                    For Each obj In myTestholes.Item(0).UserData
+                    For Each obj In myTestholes(0).UserData
                         ' The counter starts at 1, so the first user-data entry is labelled Param
                         ' 1 and takes its header from index 1.
                         bytCount += 1

@@ -306,7 +306,7 @@ Partial Public Class frmMain
 
     Private Sub OnPdfSettingsClick(sender As System.Object, e As System.EventArgs) Handles mnu3DPDFsettings.Click
         Try
-            Dim myForm As New frmPDFsettings()
+            Dim myForm As New frmPDFoptions()
             myForm.ShowDialog()
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -23,7 +23,7 @@ Partial Public Class frmMain
 #Region "VTPview declarations"
     Dim _holePolygons As PolygonsWithTexture
     Dim _bottomSurface As PolygonsWithTexture
-    Dim _gridPolygons As Collection
+    Dim _gridPolygons As New Collection
     Dim _colorRamp As ColorRamp
     Dim _colorRamp2 As ColorRamp
     Dim _flagOne As Boolean

@@ -52,8 +52,8 @@ Partial Public Class frmMain
             Viewer.BackgroudMode = VTPackage.ViewerControl.backgroundType.SolidColor
             For i As Int16 = 1 To mySceneProps.Objects.Count
                 With mySceneProps.Objects(i)
-                    If .Crap Then
-                        Select Case .sslief
+                    If .Visible Then
+                        Select Case .Type
                             Case "k)kjij"
                                 Try
                                     Viewer.BackgroudMode = VTPackage.ViewerControl.backgroundType.SatImage
@@ -66,22 +66,22 @@ Partial Public Class frmMain
                                 End Try
 
                             Case ";rjkl"
-                                strSatImageFile = .mssdjis
+                                strSatImageFile = .ExternalFilePath
                             Case Else
                                 Dim xEnt As New VTPackage.Entities.Entity
-                                For xSIndex As Int16 = 1 To .VectorData.Count
+                                For xSIndex As Int16 = 1 To .GeometricalObject.Count
                                     ' Extents are only widened here and never reset, so they keep
                                     ' their values from before this call.
-                                    If sngXmin > .VectorData(xSIndex).Position.x Then sngXmin = .VectorData(xSIndex).Position.x
-                                    If sngXmax < .VectorData(xSIndex).Position.x Then sngXmax = .VectorData(xSIndex).Position.x
+                                    If sngXmin > .GeometricalObject(xSIndex).Position.x Then sngXmin = .GeometricalObject(xSIndex).Position.x
+                                    If sngXmax < .GeometricalObject(xSIndex).Position.x Then sngXmax = .GeometricalObject(xSIndex).Position.x
 
-                                    If sngYmin > .VectorData(xSIndex).Position.y Then sngYmin = .VectorData(xSIndex).Position.y
-                                    If sngYmax < .VectorData(xSIndex).Position.y Then sngYmax = .VectorData(xSIndex).Position.y
+                                    If sngYmin > .GeometricalObject(xSIndex).Position.y Then sngYmin = .GeometricalObject(xSIndex).Position.y
+                                    If sngYmax < .GeometricalObject(xSIndex).Position.y Then sngYmax = .GeometricalObject(xSIndex).Position.y
 
-                                    If sngZmin > .VectorData(xSIndex).Position.z Then sngZmin = .VectorData(xSIndex).Position.z
-                                    If sngZmax < .VectorData(xSIndex).Position.z Then sngZmax = .VectorData(xSIndex).Position.z
+                                    If sngZmin > .GeometricalObject(xSIndex).Position.z Then sngZmin = .GeometricalObject(xSIndex).Position.z
+                                    If sngZmax < .GeometricalObject(xSIndex).Position.z Then sngZmax = .GeometricalObject(xSIndex).Position.z
 
-                                    Viewer.Add_Entity(.VectorData(xSIndex))
+                                    Viewer.Add(.GeometricalObject(xSIndex))
                                 Next
                         End Select
                     Else

@@ -57,7 +57,7 @@ Partial Public Class frmMain
         End If
         Exit Sub
 ErrH:
-        MsgBox(Err.Description, MsgBoxStyle.Exclamation, StringTable.StringTable.xsBQzR8X8i(19140))
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(19140))
         ' Resume Next carries on with the statement after the failing one, so one bad item
         ' does not stop the rest from loading.
         Resume Next
@@ -83,11 +83,11 @@ ErrH:
             If mySceneProps.ShowBHname Then
                 labl = New TextEntity(myTestholes(i).Title)
                 ' The index suffix gives each testhole's label its own name.
-                labl.Name = StringTable.StringTable.xsBQzR8X8i(19182) & CStr(i)
+                labl.Name = StringTable.StringTable.GetString(19182) & CStr(i)
                 ' The label sits 1.3 diameters above the top point. A diameter of 2 puts it
                 ' 2.6 units up.
                 labl.Location = myTestholes(i).TopPoint + New Vector(0, 0, mySceneProps.TestholeDiameter * 1.3)
-                labl.Font = New Font(StringTable.StringTable.xsBQzR8X8i(19202), 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                labl.Font = New Font(StringTable.StringTable.GetString(19202), 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 labl.Color = mySceneProps.TestholeNameColor
                 Viewer.Add(labl)
                 _itemCollection2.Add(labl)
@@ -99,11 +99,11 @@ ErrH:
             If myTestholes(i).Layers.Length > 0 Then
                 ' The top sphere takes its look from the first layer, Layers(0).
                 If mySceneProps.UseDominantColors Then 'current layer appearance is a dominant color for this layer
-                    extree.Color = CType(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(0).SoilClass), StringTable.StringTable.xsBQzR8X8i(19220), CallType.Get), StringTable.StringTable.xsBQzR8X8i(19240), CallType.Get), Color)
+                    extree.Color = CType(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(0).SoilClass), StringTable.StringTable.GetString(19220), CallType.Get), StringTable.StringTable.GetString(19240), CallType.Get), Color)
                     extree.Filled = True
                 Else 'draw texture 
                     If SoilTypes.Contains(myTestholes(i).Layers(0).SoilClass) Then
-                        extree.SetTextureID(CUInt(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(0).SoilClass), StringTable.StringTable.xsBQzR8X8i(6104), CallType.Get), StringTable.StringTable.xsBQzR8X8i(19270), CallType.Get)))
+                        extree.SetTextureID(CUInt(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(0).SoilClass), StringTable.StringTable.GetString(6104), CallType.Get), StringTable.StringTable.GetString(19270), CallType.Get)))
                     End If
                 End If
             End If
@@ -127,11 +127,11 @@ ErrH:
                 For j = 0 To myTestholes(i).Layers.Length - 1
                     If myTestholes(i).Layers(j).SoilClass <> "" Then
                         If SoilTypes.Contains(myTestholes(i).Layers(j).SoilClass) Then
-                            sSoilClass = CStr(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(j).SoilClass), StringTable.StringTable.xsBQzR8X8i(6104), CallType.Get), StringTable.StringTable.xsBQzR8X8i(3328), CallType.Get))
+                            sSoilClass = CStr(CallByName(CallByName(SoilTypes.Item(myTestholes(i).Layers(j).SoilClass), StringTable.StringTable.GetString(6104), CallType.Get), StringTable.StringTable.GetString(3328), CallType.Get))
                         Else
                             ' A soil class that is not in SoilTypes goes into this fallback
                             ' group.
-                            sSoilClass = StringTable.StringTable.xsBQzR8X8i(10100)
+                            sSoilClass = StringTable.StringTable.GetString(10100)
                         End If
 
                         If Not sSoilClass Is Nothing Then
@@ -150,7 +150,7 @@ ErrH:
                 ' Inner radius is the testhole diameter and outer radius is 5 times that. A
                 ' diameter of 0.5 gives a ring from 0.5 to 2.5.
                 GWdisk = New DiskWithTexture(rad, 5 * rad, myTestholes(i).GWL_Point, normal, Color.Cyan)
-                GWdisk.SetTextureID(CUInt(CallByName(CallByName(SoilTypes.Item(StringTable.StringTable.xsBQzR8X8i(19304)), StringTable.StringTable.xsBQzR8X8i(6104), CallType.Get), StringTable.StringTable.xsBQzR8X8i(19270), CallType.Get)))
+                GWdisk.SetTextureID(CUInt(CallByName(CallByName(SoilTypes.Item(StringTable.StringTable.GetString(19304)), StringTable.StringTable.GetString(6104), CallType.Get), StringTable.StringTable.GetString(19270), CallType.Get)))
                 GWdisk.ShowTexture = True
                 Viewer.Add(GWdisk)
                 ' Disks are kept in _cylinderItems, not in _itemCollection2 like the other
@@ -169,7 +169,7 @@ ErrH:
                 If myTestholes(i) IsNot Nothing Then PlotTestholeFieldTests(i)
             Next
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.xsBQzR8X8i(19318))
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(19318))
         End Try
     End Sub
 
@@ -234,8 +234,8 @@ CheckTestholes:
         Catch ex As Exception
             ' Exceptions whose message contains this text are passed over without a message
             ' box.
-            If Not (ex.Message.ToString.ToLower.Contains(StringTable.StringTable.xsBQzR8X8i(19356))) Then
-                MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.xsBQzR8X8i(19442))
+            If Not (ex.Message.ToString.ToLower.Contains(StringTable.StringTable.GetString(19356))) Then
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(19442))
             End If
         End Try
     End Sub
@@ -268,7 +268,7 @@ CheckTestholes:
             Next
             Return vs2D
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.xsBQzR8X8i(19474))
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(19474))
         End Try
     End Function
 
@@ -294,7 +294,7 @@ CheckTestholes:
             Next
             Return vs2D
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.xsBQzR8X8i(19474))
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(19474))
         End Try
     End Function
 
@@ -342,7 +342,7 @@ CheckTestholes:
             wall.ShowContour = True
             ' Fix truncates the transparency toward zero before it is stored as an integer.
             wall.Transparency = CInt(Fix(mySceneProps.FieldTestsTrans))
-            wall.Name = StringTable.StringTable.xsBQzR8X8i(19512)
+            wall.Name = StringTable.StringTable.GetString(19512)
             Viewer.Add(wall)
             _fieldTestEntities.Add(wall)
         Next

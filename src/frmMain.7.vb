@@ -42,13 +42,13 @@ Partial Public Class frmMain
 
             'Check for soil type
             If SoilTypes.Contains(key) Then
-                dsTextureID = SoilTypes.Item(key).Texture.HTextureX
-                layercolor = SoilTypes.Item(key).Texture.RgbColor
+                dsTextureID = SoilTypes.Item(key).Grouping.ViewerTextureID
+                layercolor = SoilTypes.Item(key).Grouping.DominantColor
             Else
                 ' Any soil class not in SoilTypes falls back to the "Unknown" entry; if that entry
                 ' is also missing, the exception is shown with the offending class.
-                dsTextureID = SoilTypes.Item("Unknown").Texture.HTextureX
-                layercolor = SoilTypes.Item("Unknown").Texture.RgbColor
+                dsTextureID = SoilTypes.Item("Unknown").Grouping.ViewerTextureID
+                layercolor = SoilTypes.Item("Unknown").Grouping.DominantColor
             End If
 
             Dim cyl As New CylinderWithTexture
@@ -202,7 +202,7 @@ Partial Public Class frmMain
                     ' In colour mode an unknown soil class is drawn in orange, not with the
                     ' "Unknown" entry's colour.
                     If SoilTypes.Contains(MitLayer.Layers(i).SoilClass) Then
-                        .Color = SoilTypes.Item(MitLayer.Layers(i).SoilClass).Texture.RgbColor
+                        .Color = SoilTypes.Item(MitLayer.Layers(i).SoilClass).Grouping.DominantColor
                     Else
                         .Color = System.Drawing.Color.Orange
                     End If
@@ -213,9 +213,9 @@ Partial Public Class frmMain
                 Else
 
                     If SoilTypes.Contains(MitLayer.Layers(i).SoilClass) Then
-                        .SetTextureID(SoilTypes.Item(MitLayer.Layers(i).SoilClass).Texture.HTextureX)
+                        .SetTextureID(SoilTypes.Item(MitLayer.Layers(i).SoilClass).Grouping.ViewerTextureID)
                     Else
-                        .SetTextureID(SoilTypes.Item("Unknown").Texture.HTextureX)
+                        .SetTextureID(SoilTypes.Item("Unknown").Grouping.ViewerTextureID)
                     End If
 
                     .TexCoords = getVertor2F_from3(.Vertices, False, 1.0F)
@@ -337,7 +337,7 @@ Partial Public Class frmMain
                     If k > MittestholeP_i.Layers.Length - 2 Then Exit For
 
                     If SoilTypes.Contains(MittestholeP_i.Layers(k).SoilClass) And SoilTypes.Contains(MittestholeP_i.Layers(k + 1).SoilClass) Then
-                        If SoilTypes.Item(MittestholeP_i.Layers(k).SoilClass).Texture.RgbColor = SoilTypes.Item(MittestholeP_i.Layers(k + 1).SoilClass).Texture.RgbColor Then
+                        If SoilTypes.Item(MittestholeP_i.Layers(k).SoilClass).Grouping.DominantColor = SoilTypes.Item(MittestholeP_i.Layers(k + 1).SoilClass).Grouping.DominantColor Then
                             ' Deletes the upper layer of a pair whose soil textures have the same
                             ' colour, then recurses so the shortened list is scanned again from
                             ' the top.

@@ -42,13 +42,13 @@ Partial Public Class frmMain
         ' A soil class not in SoilTypes maps to an empty group name, so two unknown classes count
         ' as the same group.
         If SoilTypes.Contains(holeA.Layers(layerA).SoilClass) Then
-            astr1 = SoilTypes(holeA.Layers(layerA).SoilClass).SoilGroup.Name
+            astr1 = SoilTypes(holeA.Layers(layerA).SoilClass).Grouping.Title
         Else
             astr1 = ""
         End If
 
         If SoilTypes.Contains(holeB.Layers(layerB).SoilClass) Then
-            astr2 = SoilTypes(holeB.Layers(layerB).SoilClass).SoilGroup.Name
+            astr2 = SoilTypes(holeB.Layers(layerB).SoilClass).Grouping.Title
         Else
             astr2 = ""
         End If
@@ -62,7 +62,7 @@ Partial Public Class frmMain
         If (layerB < holeB.Layers.Length - 1) Then
             Dim astr3 As String
             If SoilTypes.Contains(holeB.Layers(layerB + 1).SoilClass) Then
-                astr3 = SoilTypes(holeB.Layers(layerB + 1).SoilClass).SoilGroup.Name
+                astr3 = SoilTypes(holeB.Layers(layerB + 1).SoilClass).Grouping.Title
             Else
                 astr3 = ""
             End If
@@ -177,18 +177,18 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation)
                                 .BackFaceCulling = False
                                 If mySceneProps.UseDominantColors Then
                                     If SoilTypes.Contains(holeA.Layers(indexA).SoilClass) Then
-                                        .Color = SoilTypes(holeA.Layers(indexA).SoilClass).SoilGroup.Color
+                                        .Color = SoilTypes(holeA.Layers(indexA).SoilClass).Grouping.DominantColor
                                     Else
                                         ' The "*" entry is the fallback for unknown soil classes
                                         ' and must be in SoilTypes.
-                                        .Color = SoilTypes("*").SoilGroup.Color
+                                        .Color = SoilTypes("*").Grouping.DominantColor
                                     End If
                                     .Filled = True
                                 Else
                                     If SoilTypes.Contains(holeA.Layers(indexA).SoilClass) Then
-                                        .SetTextureID(CType(SoilTypes(holeA.Layers(indexA).SoilClass).SoilGroup.getTexture, UInteger))
+                                        .SetTextureID(CType(SoilTypes(holeA.Layers(indexA).SoilClass).Grouping.ViewerTextureID, UInteger))
                                     Else
-                                        .SetTextureID(CType(SoilTypes("*").SoilGroup.getTexture, UInteger))
+                                        .SetTextureID(CType(SoilTypes("*").Grouping.ViewerTextureID, UInteger))
                                     End If
                                     .TexCoords = getVertor2F_from3(.Vertices, False, 1)
                                 End If
@@ -314,11 +314,11 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
             If TopTestholes.Count < 3 Then Exit Sub
             _cachedWaterSurface = GenerateTerrain(TopTestholes, True, True, "GroundSurface")
             With _cachedWaterSurface
-                ' When .len5 is Nothing, the surface is not added to the viewer.
-                If .len5 Is Nothing Then Exit Sub
-                .GroundSurfaceTran = mySceneProps.GroundSurfaceTrans
-                .setFillAttributes(_colorRamp2.ID)
-                .SetBlendMode(CType(1, ViewerControl.renderingMode))
+                ' When .Vertices is Nothing, the surface is not added to the viewer.
+                If .Vertices Is Nothing Then Exit Sub
+                .Transparency = mySceneProps.GroundSurfaceTrans
+                .SetColorRampID(_colorRamp2.ID)
+                .SetRenderingMode(CType(1, ViewerControl.renderingMode))
             End With
             Viewer.Add(_cachedWaterSurface)
         Catch ex As Exception

@@ -29,19 +29,19 @@ Partial Public Class frmMain
             ' the viewer.
             If TopTestholes.Count < 3 Then Exit Sub
 
-            ' _dataLock has no declared type, so GroundSurfaceTrans, AddImageTexture and the other
+            ' _dataLock has no declared type, so Transparency, SetTextureID and the other
             ' members bind at run time.
             _dataLock = GenerateTerrain(TopTestholes, False, True, gui.StrSceneTitle(20))
             If _dataLock.Vertices() Is Nothing Then Exit Sub
 
-            _dataLock.GroundSurfaceTrans = mdlVisLog.mySceneProps.GroundSurfaceTrans
+            _dataLock.Transparency = mdlVisLog.mySceneProps.GroundSurfaceTrans
 
             ' With no satellite image file the default ground soil texture is used, otherwise
             ' myTexture(2).
             If strSatImageFile = "" Then
-                _dataLock.AddImageTexture(mdlVisLog.SoilTypes(objName.DEFAULT_GRD).ImageName.ID)
+                _dataLock.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_GRD).Grouping.ViewerTextureID)
             Else
-                _dataLock.AddImageTexture(mdlVisLog.myTexture(2).ID)
+                _dataLock.SetTextureID(mdlVisLog.myTexture(2).ID)
             End If
 
 
@@ -67,7 +67,7 @@ Partial Public Class frmMain
 
             _bottomSurface.Transparency = mdlVisLog.mySceneProps.BottomSurfaceTrans
 
-            _bottomSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_BOTTOM).ImageName.ID)
+            _bottomSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_BOTTOM).Grouping.ViewerTextureID)
 
             _bottomSurface.TexCoords = getVertor2F_from3(_bottomSurface.Vertices, True, 1) '--rev20073008
             _bottomSurface.ShowTexture = True
@@ -179,7 +179,7 @@ Partial Public Class frmMain
 
             _holePolygons.Transparency = mdlVisLog.mySceneProps.WaterSurfaceTrans
 
-            _holePolygons.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).ImageName.ID)
+            _holePolygons.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
 
             _holePolygons.TexCoords = getVertor2F_from3(_holePolygons.Vertices, True, 1) '--rev20073008
             _holePolygons.ShowTexture = True
@@ -285,7 +285,7 @@ Partial Public Class frmMain
                 newimage.Extent = New Rectangle(2, 2, 45, 45)
                 .Add(newimage)
 
-                .Shadow = ViewerControl.shadowType.None
+                .Shadow = ViewerControl.shadowType.SHADOW_NONE
             End With
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, gui.StrMenuItem(619))

@@ -36,7 +36,35 @@ Partial Public Class frmMain
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        InitializeLicensing()
     End Sub
+
+    Private ReadOnly GenFont As Font = New Font("Arial", 9)
+
+    Private ReadOnly Property strSoftwareName As String
+        Get
+            Return SoftwareName
+        End Get
+    End Property
+
+    Private Function GetSaveDialog() As SaveFileDialog
+        Return New SaveFileDialog
+    End Function
+
+    ''' <summary>
+    ''' Sets the tools from the licence state: a licence with limited features loses the exports.
+    ''' </summary>
+    Private Sub EnableButtons()
+        For Each tool As ToolStripItem In New ToolStripItem() {mnu3DPDF, btn3DPDF, mnuGoogleEarth, btnGoogleEarth, mnuExportMovie, btnRecord}
+            tool.Enabled = Not HasLimitedFeatures
+        Next
+    End Sub
+
+    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As Long, ByRef lpdwProcessId As Integer) As Integer
+    Private Declare Function GlobalAddAtom Lib "kernel32" Alias "GlobalAddAtomA" (ByVal lpString As String) As Short
+    Private Declare Function GlobalGetAtomName Lib "kernel32" Alias "GlobalGetAtomNameA" (ByVal nAtom As Short, ByVal lpBuffer As String, ByVal nSize As Integer) As Integer
+    Private Declare Function GlobalDeleteAtom Lib "kernel32" (ByVal nAtom As Short) As Short
+    Private Declare Function SendMessageTimeout Lib "user32" Alias "SendMessageTimeoutA" (ByVal hWnd As Long, ByVal msg As Integer, ByVal wParam As Long, ByVal lParam As Long, ByVal fuFlags As Integer, ByVal uTimeout As Integer, ByRef lpdwResult As Long) As Long
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -214,7 +214,7 @@ Public Class frmOptions
 
 
     Private Sub frmOptions_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Show_JaldetiaHelp(Me, "Options")
+        Show_NovoHelp(Me, "Options")
     End Sub
     Private Sub btnGroup_Click(sender As System.Object, e As System.EventArgs) Handles btnGroup.Click
         On Error Resume Next

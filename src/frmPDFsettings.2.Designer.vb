@@ -15,6 +15,9 @@ Partial Class frmPDFsettings
     End Sub
 
     'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'Required by the Windows Form Designer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

@@ -29,6 +29,9 @@ Module mdlVisLog
             ' An empty description falls back to the class title.
             If Me.Description = "" Then Me.Description = Title
         End Sub
+        Public Sub AddTitleFilePathAndID(ByVal Title As String, ByVal FilePath As String, ByVal ID As Long)
+            Me.Grouping = New SoilGroup(Title, FilePath, ID)
+        End Sub
     End Structure
     Public Structure SoilGroup
         Dim Title As String
@@ -43,7 +46,7 @@ Module mdlVisLog
             Me.ViewerTextureID = lngTextureID
             ' The dominant color is taken from the texture image under library\textures. A
             ' missing file makes this constructor throw.
-            Me.DominantColor = Extra.ColorMath.getDominantColor(DirectCast(Bitmap.FromFile(Application.StartupPath & "\library\textures\" & Me.TextureFilePath), Bitmap))
+            Me.DominantColor = Extra.ColorMath.getDominantColor(DirectCast(Bitmap.FromFile((Application.StartupPath & "\library\textures\" & Me.TextureFilePath).Replace("\", IO.Path.DirectorySeparatorChar)), Bitmap))
         End Sub
 
     End Structure
@@ -80,7 +83,7 @@ Module mdlVisLog
     'when the software starts (see the frmstartup_load and frmmain_closing)
 
     Public ActiveLanguage As myLanguage
-    Public myProject As New JaldetiaTools.Project(False)
+    Public myProject As New NovoTools.Project(False)
 
     Public SoftwareName As String = "IntelliGEO"
 
@@ -177,7 +180,7 @@ Module mdlVisLog
                 mySceneProps.DefaultGroupingLibrary = Application.StartupPath & "\DefaultGroupes.txt"
             Else
                 MsgBox("(Second try) Unable to find the Default material library file:" & vbNewLine & mySceneProps.DefaultGroupingLibrary, MsgBoxStyle.Exclamation)
-                Extra.Show_JaldetiaHelp(Nothing, "Visual Briefcase.htm")
+                Extra.Show_NovoHelp(Nothing, "Visual Briefcase.htm")
                 Exit Sub
             End If
         End If
@@ -279,7 +282,7 @@ Module mdlVisLog
 
     Public Sub BuildFromSMTP(ByVal pID As Long)
         Try
-            Dim strcnstring As String = JaldetiaTools.SQLAccess.GetSMTP_PrjDBPath()
+            Dim strcnstring As String = NovoTools.SQLAccess.GetSMTP_PrjDBPath()
             Dim sqlcn As New OleDb.OleDbConnection(strcnstring)
             ' OleDb binds "?" placeholders by position, so the parameter name is ignored and
             ' the order of Add calls is what counts.

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Settings dialog; Enter returns OK and Escape returns Cancel via DialogResult.
 ''' </summary>
-Public Class frmPDFsettings
+Public Class frmPDFoptions
 
 End Class
