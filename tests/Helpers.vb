@@ -69,3 +69,45 @@ Public Module Helpers
     End Function
 
 End Module
+
+''' <summary>
+''' The main window as the program starts it, without showing it (its Load runs the trial's
+''' dialogs): the user's soil list and the folders the program writes into are in place, the soil
+''' types and the default grouping library are loaded, and both trees have their root.
+''' </summary>
+Public Module MainWindow
+
+    Public Function NewMainWindow() As VisLog.frmMain
+        For Each d In {"Zalvafen/VisLog/1.5", "Temp", "tmp", "VisLog"}
+            Directory.CreateDirectory(Path.Combine(AppData, d))
+        Next
+        File.Copy(Path.Combine(Application.StartupPath, "SoilsList.dat"), Path.Combine(AppData, "SoilsList.dat"), True)
+        VisLog.mdlVisLog.SoilTypes.Clear()
+        VisLog.mdlVisLog.PopulateSoilTypes()
+        VisLog.mdlVisLog.mySceneProps = New VisLog.SceneProps With {.DefaultGroupingLibrary = Path.Combine(Application.StartupPath, "DefaultGroupes.txt")}
+        VisLog.mdlVisLog.Previous_Vert_Scale = 1
+        VisLog.mdlVisLog.strSourceFile = ""
+        Dim f As New VisLog.frmMain
+        f.CreateControl()
+        VisLog.mdlVisLog.SetDefaultGrouping(f.Viewer)
+        f.tvBoreholes.Nodes.Add("Boreholes")
+        f.tvSections.Nodes.Add("Sections")
+        Return f
+    End Function
+
+    ''' <summary>A model file as SaveModelFile writes it, holding three boreholes in one section.</summary>
+    Public Function WriteModel(ByVal name As String) As String
+        Dim file As String = Path.Combine(AppData, name)
+        IO.File.WriteAllText(file, String.Join(vbCrLf, {"[PROJECT PROPERTIES]", "VISLOG VERSION", "FILE VERSION:1.5.0.0",
+            "VERTICAL SCALE|1,0.5,0.2", "JOB TITLE|Test site", "", "[SCENE PROPERTIES]", "GROUND SURFACE:True,255",
+            "WATER SURFACE:True,200", "BOTTOM SURFACE:True,255", "TESTHOLES:True,255", "FIELD TESTS:True,255",
+            "PROFILES:True,255", "GRIDLINES:False,255", "LEGEND:False,255", "GI INDEX:False,255", "VIEW:None", "",
+            "[HOLE TABLE]", "S1|0,1,2", "", "[MATERIAL LIBRARY]", "FILL:", "",
+            "Header", "1.5", "Test site", "3", "",
+            "18166", "BH1", "10", "3", "100|200|50|0|0", "18190", "1|12", "3|18", "18258", "2|FILL", "3|CL", "5|SM", "",
+            "18166", "BH2", "12", "4", "130|210|51|0|0", "18190", "1|10", "4|20", "18258", "1|FILL", "4|CL", "7|SP", "",
+            "18166", "BH3", "9", "2.5", "120|240|49|0|0", "18190", "2|15", "5|22", "18258", "3|CL", "6|SM"}))
+        Return file
+    End Function
+
+End Module

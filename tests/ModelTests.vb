@@ -1,0 +1,88 @@
+Imports VisLog
+Imports VTPackage.Entities
+
+''' <summary>Opening a model, importing an interchange file, drawing the scene, saving and reopening.</summary>
+Public Class ModelTests
+
+    Private Shared Function Count(Of T)(ByVal f As frmMain) As Integer
+        Return f.Viewer.GetEntityArray().OfType(Of T).Count()
+    End Function
+
+    <Fact>
+    Public Sub OpeningAModelDrawsItsBoreholesLayersSurfacesAndProfiles()
+        Dim f = NewMainWindow()
+        Dim shown = Answering(Sub() Run(f, "LoadVislogFile", WriteModel("open.VLG")))
+        Assert.Empty(shown)
+        Assert.Equal({"BH1", "BH2", "BH3"}, mdlVisLog.myTestholes.Select(Function(t) t.Title))
+        Assert.Equal(3, f.tvBoreholes.Nodes(0).Nodes.Count)
+        Assert.Equal(3, mdlVisLog.myTestholes(0).Layers.Length)
+        Assert.Equal(50 - 2 - 3 - 5, mdlVisLog.myTestholes(0).BotPoint.Z, 3)
+        Assert.Equal(8, Count(Of CylinderWithTexture)(f))
+        Assert.True(f.Viewer.GetEntityArray().OfType(Of TextEntity).Any(Function(t) t.Text = "BH2"))
+        Assert.Equal(3, Count(Of DiskWithTexture)(f) - 8)
+        Assert.Equal(3, Count(Of PolygonsWithTexture)(f))
+        Assert.True(Count(Of PolygonWithTexture)(f) > 0)
+        Assert.Equal(200, mdlVisLog.mySceneProps.WaterSurfaceTrans)
+        Assert.Equal({"BH1", "BH2", "BH3"}, f.tvSections.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+    End Sub
+
+    <Fact>
+    Public Sub AnInterchangeFileWrittenByTheProgramImportsBackTheSameBoreholes()
+        Dim f = NewMainWindow()
+        Dim bh As New clsBorehole With {.Title = "A", .Depth = 6, .GWL = -1, .X = 1, .Y = 2, .Z = 10}
+        bh.AddLayer(2, "CL", 0) : bh.AddLayer(4, "SM", 1)
+        bh.AddFieldTest(1.5, 14, 0) : bh.AddFieldTest(3, 21, 1)
+        bh.UserData.Add("7")
+        Dim other As New clsBorehole With {.Title = "B", .Depth = 5, .GWL = 2, .X = 20, .Y = 4, .Z = 11, .Azimuth = 90, .Plunge = 30}
+        other.AddLayer(5, "SP", 0)
+        mdlVisLog.userBH = {bh, other}
+        Dim file = Path.Combine(AppData, "written.vlif")
+        mdlVisLog.WriteVisLogFile(file, "P")
+        f.ImportVislogFile(file)
+        Dim a = mdlVisLog.myTestholes(0), b = mdlVisLog.myTestholes(1)
+        Assert.Equal({"A", "B"}, mdlVisLog.myTestholes.Select(Function(t) t.Title))
+        Assert.Equal(-1, a.GWL)
+        Assert.Equal(2, b.GWL)
+        Assert.Equal({"CL", "SM"}, a.Layers.Select(Function(l) l.SoilClass))
+        Assert.Equal({2.0F, 4.0F}, a.Layers.Select(Function(l) l.Z1 - l.Z2))
+        Assert.Equal({1.5F, 3.0F}, a.FieldTests.Select(Function(t) t.Z))
+        Assert.Equal({14.0F, 21.0F}, a.FieldTests.Select(Function(t) t.TestValue))
+        Assert.Equal({"7"}, a.UserData.Cast(Of String))
+        Assert.Empty(b.UserData.Cast(Of String))
+        Assert.Equal(90, b.Azimuth)
+        Assert.Equal(30, b.Plunge)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedModelReopensWithItsSettingsSectionsAndProjectInformation()
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("tosave.VLG"))
+        f.txtVerScale.Text = "2"
+        f.lvProps.Items(1).Checked = False
+        f.tvSections.Nodes(0).Nodes(0).Nodes(2).Remove()
+        mdlVisLog.myProject.JobTitle = "Harbour" : mdlVisLog.myProject.Client = "City"
+        mdlVisLog.myProject.Remarks = "first line" & vbCrLf & "second line"
+        Dim saved = Path.Combine(AppData, "saved.VLG")
+        f.strModelFilename = saved
+        Assert.Empty(Answering(Sub() Run(f, "SaveModelFile", True)))
+        Dim g = NewMainWindow()
+        Assert.Empty(Answering(Sub() Run(g, "LoadVislogFile", saved)))
+        Assert.Equal("2", g.txtVerScale.Text)
+        Assert.False(mdlVisLog.mySceneProps.WaterSurface)
+        Assert.Equal({"BH1", "BH2"}, g.tvSections.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal("HARBOUR", mdlVisLog.myProject.JobTitle)
+        Assert.Equal("CITY", mdlVisLog.myProject.Client)
+        Assert.Equal("FIRST LINE" & vbCrLf & "SECOND LINE" & vbCrLf, mdlVisLog.myProject.Remarks)
+        Assert.Equal({"BH1", "BH2", "BH3"}, mdlVisLog.myTestholes.Select(Function(t) t.Title))
+    End Sub
+
+    <Fact>
+    Public Sub AModelOfANewerVersionIsRefused()
+        Dim f = NewMainWindow()
+        Dim file = Path.Combine(AppData, "newer.VLG")
+        IO.File.WriteAllText(file, "[PROJECT PROPERTIES]" & vbCrLf & "VISLOG VERSION" & vbCrLf & "FILE VERSION:99.9" & vbCrLf)
+        Dim shown = Answering(Sub() Assert.False(CBool(Run(f, "LoadVislogFile", file))), Reply(DialogResult.OK))
+        Assert.Contains("not supported", String.Join(";", shown))
+    End Sub
+
+End Class
