@@ -460,7 +460,7 @@ Partial Public Class frmMain
 
         If MsgBox(StringTable.StringTable.GetString(21722) & trvSel.Text & StringTable.StringTable.GetString(21740), MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
-        tvSections.Nodes.Remove(trvSel)
+        trvSel.Remove()
         DrawScene(False)
 
     End Sub

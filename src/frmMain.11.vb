@@ -186,8 +186,8 @@ Partial Public Class frmMain
     End Sub
     ''' <summary>
     ''' Booleans arrive here converted to Single, so True is -1 and False is 0. A value of zero or
-    ''' less shows or hides the layer at full value 255: -1 shows it and 0 hides it. A positive
-    ''' value shows the layer at that transparency. When d is Nothing the call returns early, so the
+    ''' less shows or hides the layer and keeps its transparency: -1 shows it and 0 hides it. A
+    ''' positive value shows the layer at that transparency. When d is Nothing the call returns early, so the
     ''' legend layout below is not refreshed either.
     ''' </summary>
     Private Sub ApplyVisibility(ByVal d As Object, ByVal e As Single)
@@ -201,7 +201,6 @@ Partial Public Class frmMain
             For Each v In CType(d, Collection)
                 If e <= 0 Then
                     v.Visible = (e <> 0)
-                    v.Transparency = 255
                 Else
                     v.Visible = True
                     v.Transparency = e

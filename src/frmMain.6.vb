@@ -196,7 +196,7 @@ CheckTestholes:
                     bTestholeOK = False
                 End If
                 If bTestholeOK = False Then         'delete th in our tv, if any
-                    tvSections.Nodes.Remove(tn.Nodes(p))
+                    tn.Nodes(p).Remove()
                     ' Removing a node changes the collection being walked, so the scan starts
                     ' again from the top.
                     GoTo CheckTestholes

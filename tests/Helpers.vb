@@ -88,12 +88,20 @@ Public Module MainWindow
         VisLog.mdlVisLog.Previous_Vert_Scale = 1
         VisLog.mdlVisLog.strSourceFile = ""
         Dim f As New VisLog.frmMain
-        f.CreateControl()
+        CreateHandles(f)
         VisLog.mdlVisLog.SetDefaultGrouping(f.Viewer)
         f.tvBoreholes.Nodes.Add("Boreholes")
         f.tvSections.Nodes.Add("Sections")
         Return f
     End Function
+
+    ''' <summary>Gives every control its window, as showing the form would.</summary>
+    Public Sub CreateHandles(ByVal c As Control)
+        Dim h As IntPtr = c.Handle
+        For Each child As Control In c.Controls
+            CreateHandles(child)
+        Next
+    End Sub
 
     ''' <summary>A model file as SaveModelFile writes it, holding three boreholes in one section.</summary>
     Public Function WriteModel(ByVal name As String) As String
