@@ -21,11 +21,11 @@ Namespace NovoTools
         Public Sub New(ByVal Flag As Boolean)
         End Sub
 
-        ' Opens the address with the system's opener; an empty address opens nothing.
+        ' Opens the address with the system's opener (xdg-open); an empty address opens nothing.
         Public Shared Sub Navigate2(ByVal Url As String)
             If String.IsNullOrEmpty(Url) Then Return
             Try
-                Process.Start(Url)
+                Process.Start(New ProcessStartInfo("xdg-open", """" & Url & """") With {.UseShellExecute = False})
             Catch ex As Exception
             End Try
         End Sub
