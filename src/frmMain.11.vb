@@ -393,8 +393,9 @@ Partial Public Class frmMain
             MsgBox(ex.Message)
         End Try
 
-        ' The cursor is reset whether or not the save failed.
+        ' The cursor and the Save button are reset whether or not the save failed.
         Cursor = Cursors.Default
+        btnSaveModel.Enabled = True
     End Sub
 
 End Class
