@@ -64,6 +64,19 @@ Public Module Helpers
         Return f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f)))
     End Function
 
+    ''' <summary>Answers a file dialog: types the file name into its name box and presses its Open or Save button.</summary>
+    Public Function ChooseFile(ByVal fileName As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim box = All(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   box.Text = fileName
+                   All(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+               End Sub
+    End Function
+
+    Private Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
     Private Function AllText(ByVal c As Control) As IEnumerable(Of String)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x.Text}.Concat(AllText(x)))
     End Function

@@ -64,9 +64,10 @@ Public Class ModelTests
         mdlVisLog.myProject.Remarks = "first line" & vbCrLf & "second line"
         Dim saved = Path.Combine(AppData, "saved.VLG")
         f.strModelFilename = saved
-        Assert.Empty(Answering(Sub() Run(f, "SaveModelFile", True)))
+        Assert.Empty(Answering(Sub() Run(f, "OnLoadModelClick", f.btnSaveModel, EventArgs.Empty)))
+        Assert.True(f.btnSaveModel.Enabled)
         Dim g = NewMainWindow()
-        Assert.Empty(Answering(Sub() Run(g, "LoadVislogFile", saved)))
+        Answering(Sub() Run(g, "OpenFileClick", g.btnLoadModel, EventArgs.Empty), ChooseFile(saved))
         Assert.Equal("2", g.txtVerScale.Text)
         Assert.False(mdlVisLog.mySceneProps.WaterSurface)
         Assert.Equal({"BH1", "BH2"}, g.tvSections.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
