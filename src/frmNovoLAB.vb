@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Public Class frmNovoLAB
 
     Public strSourceFile As String = ""
-    Dim strDBStringSMTP As String = "YOUR_CONNECTION_STRING"
+    Dim strDBStringSMTP As String = NovoTools.SQLAccess.GetSMTP_PrjDBPath()
     Private Sub optServer_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optLocal.CheckedChanged, optNet.CheckedChanged
         If optLocal.Checked = True Then
             ' Local mode fixes the server name; network mode keeps the last text.
@@ -26,6 +26,7 @@ Public Class frmNovoLAB
         "Provider=SQLOLEDB;Data Source=" & txtServer.Text & ";Initial Catalog=" & txtDBname.Text & ";Integrated Security=SSPI")
             Dim ODds As New DataSet()
             ODadp.Fill(ODds)
+            strDBStringSMTP = ODadp.SelectCommand.Connection.ConnectionString
             MsgBox("Connected.", MsgBoxStyle.Information)
             btnSMTPload.Enabled = True
             LoadSMTP()
