@@ -29,6 +29,7 @@ Partial Class frmAddObjects
         Me.Label1 = New System.Windows.Forms.Label()
         Me.grpObjects = New System.Windows.Forms.GroupBox()
         Me.btnDelObject = New System.Windows.Forms.Button()
+        Me.btnClose = New System.Windows.Forms.Button()
         Me.lstAddObject = New System.Windows.Forms.ComboBox()
         Me.sampleV = New VTPackage.ViewerControl()
         Me.lblType = New System.Windows.Forms.Label()
@@ -55,6 +56,7 @@ Partial Class frmAddObjects
         'grpObjects
         '
         Me.grpObjects.Controls.Add(Me.btnDelObject)
+        Me.grpObjects.Controls.Add(Me.btnClose)
         Me.grpObjects.Controls.Add(Me.lstAddObject)
         Me.grpObjects.Controls.Add(Me.sampleV)
         Me.grpObjects.Controls.Add(Me.lblType)
@@ -75,6 +77,12 @@ Partial Class frmAddObjects
         Me.btnDelObject.Image = Global.AssetCatalog.ImageResources.Remove
         Me.btnDelObject.Name = "btnDelObject"
         Me.btnDelObject.UseVisualStyleBackColor = True
+        '
+        'btnClose
+        '
+        resources.ApplyResources(Me.btnClose, "btnClose")
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.UseVisualStyleBackColor = True
         '
         'lstAddObject
         '
@@ -239,6 +247,7 @@ Partial Class frmAddObjects
     Friend WithEvents tmrAnim As System.Windows.Forms.Timer
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents btnDelObject As System.Windows.Forms.Button
+    Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents dlgColor As System.Windows.Forms.ColorDialog

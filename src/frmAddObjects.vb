@@ -13,10 +13,10 @@ Partial Public Class frmAddObjects
     ''' <summary>
     ''' The timer is stopped before disposal so that a tick cannot rotate a disposed viewer.
     ''' </summary>
-    Private Sub btnClose_Click(sender As Object, e As EventArgs)
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         tmrAnim.Enabled = False
-        Dispose()
         Close()
+        Dispose()
     End Sub
 
     Private Function CreateBox(ByVal lengthX As Single, ByVal lengthY As Single, ByVal lengthZ As Single, ByVal origin As Geometry.Vector, Optional textured As Boolean = True, Optional faceColor As Object = Nothing) As Collection
@@ -497,7 +497,7 @@ Partial Public Class frmAddObjects
             Dim columns() As String
             For i As Int16 = 0 To UBound(rows)
                 columns = rows(i).Split("|")
-                For j As Integer = 0 To UBound(columns)
+                For j As Integer = 0 To Math.Min(UBound(columns), .Columns.Count - 1)
                     .Rows(i).Cells(j).Value = columns(j)
                 Next
             Next
@@ -662,17 +662,18 @@ Partial Public Class frmAddObjects
                         .FilterIndex = 1
                     Else
 
-                        .Filter = "xyz Files|*.xyz'|grid files|*.grid|sr files|*.sr|dgn Files (*.dgn)|*.dgn|vtl Logos Evnolio Vision (*.vtl)|*.vtl|vtp Podium VT (*.vtp)|*.vtp|vts Catia part (*.vts)|*.vts"
+                        .Filter = "xyz Files|*.xyz|grid files|*.grid|sr files|*.sr|dgn Files (*.dgn)|*.dgn|vtl Logos Evnolio Vision (*.vtl)|*.vtl|vtp Podium VT (*.vtp)|*.vtp|vts Catia part (*.vts)|*.vts"
                     End If
                     .FileName = ""
                     ' Cancelling leaves the previous file name in the cell.
                     If .ShowDialog = DialogResult.Cancel Then Exit Sub
 
                     If .FileName <> "" Then
+                        dgProps.EndEdit()
                         dgProps.Rows(e.RowIndex).Cells(1).Value = .FileName
                     End If
                 End With
-            ElseIf e.ColumnIndex = 1 And dgProps.Rows(e.RowIndex).Cells(0).Value.ToString.ToLower = "cor" Then
+            ElseIf e.ColumnIndex = 1 And dgProps.Rows(e.RowIndex).Cells(0).Value.ToString.ToLower.StartsWith("cor") Then
                 'Select color
                 With dlgColor
                     .Color = Color.Green
@@ -703,7 +704,7 @@ Partial Public Class frmAddObjects
         Me.btnAddObject.enabled = True
     End Sub
 
-    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs) Handles btnAddObject.Enter
+    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
         Me.btnDelObject.enabled = True
         btnAddObject.Enabled = False
     End Sub
@@ -715,7 +716,7 @@ Partial Public Class frmAddObjects
     End Sub
 
     Private Sub btnDelObject_Click(sender As Object, e As EventArgs) Handles btnDelObject.Click
-        If MsgBox("Delete the selected object:  " & Me.lstObjects.SelectedValue & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        If MsgBox("Delete the selected object:  " & Me.lstObjects.SelectedItem & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         ' The list index plus 1 gives the matching index in Objects.
         mySceneProps.DeleteObject(Me.lstObjects.SelectedIndex + 1)
         Show_List_of_Objects()

@@ -35,9 +35,9 @@ Partial Public Class frmMain
             If mySceneProps.Objects.Count > 0 Then
 
                 ' Takes the base name of the model file for the binary data file. For example,
-                ' "C:\Models\site.v1.VLG" becomes "site.v1". A path with no backslash is used
+                ' "C:\Models\site.v1.VLG" becomes "site.v1". A path with no backslash or slash is used
                 ' whole.
-                strBinName = strModelFilename.Substring(strModelFilename.LastIndexOf("\") + 1)
+                strBinName = strModelFilename.Substring(strModelFilename.LastIndexOfAny("\/".ToCharArray()) + 1)
                 If strBinName.Contains(".") Then strBinName = strBinName.Substring(0, strBinName.LastIndexOf("."))
 
                 ' The binary file goes under the user's application data folder, not beside the
