@@ -83,7 +83,7 @@ Public Class frmGoogleEarth
 
    Private Sub HelpLink_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HelpLink.LinkClicked
       On Error Resume Next
-      Process.Start("http://spatialreference.org/ref/epsg/32636/")
+      Process.Start("xdg-open", "http://spatialreference.org/ref/epsg/32636/")
 
    End Sub
 End Class

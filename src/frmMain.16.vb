@@ -68,7 +68,7 @@ Partial Public Class frmMain
             Dim i As Short
             For i = 0 To myTestholes.Length - 1
                 sw.WriteLine("<Placemark><name>" & myTestholes(i).Title & "</name>")
-                sw.WriteLine(FormatCoordinates(myTestholes(i).X, myTestholes(i).Y, myTestholes(i).Z) & "</Placemark>")
+                sw.WriteLine("<Point><coordinates>" & FormatCoordinates(myTestholes(i).X, myTestholes(i).Y, myTestholes(i).Z) & "</coordinates></Point></Placemark>")
                 _BBCx += myTestholes(i).X
                 _BBCy += myTestholes(i).Y
             Next
@@ -133,7 +133,7 @@ Partial Public Class frmMain
             'Make legend
 
             System.IO.File.Copy(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\legend.png", My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & My.Application.Info.Title & "\" & "legend.png", True)
-            AssetCatalog.ImageResources.getLegend().Save(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & My.Application.Info.Title & "\legend.png")
+            AssetCatalog.ImageResources.getLegend().Save((My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & My.Application.Info.Title & "\legend.png").Replace("\"c, IO.Path.DirectorySeparatorChar))
             sw.WriteLine("</Document></kml>")
 
             sw.WriteLine("<Style id=""000000"">")
@@ -165,10 +165,11 @@ Partial Public Class frmMain
 
             sw.WriteLine("</Folder></Document></kml>")
             ' Close flushes the writer. It must come before Process.Start, so the program
-            ' registered for .kml files reads the complete file.
+            ' registered for .kml files reads the complete file. Mono does not hand a document to
+            ' the system's opener, so xdg-open is started with it.
             sw.Close()
 
-            System.Diagnostics.Process.Start(myFilename)
+            System.Diagnostics.Process.Start("xdg-open", """" & myFilename.Replace("\", "/") & """")
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -300,7 +301,7 @@ Partial Public Class frmMain
             ' bitmap while its DC is held.
             DestGraph.ReleaseHdc(DestDeviceContext)
             picLegend.Image = tmpBmp
-            tmpBmp.Save(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\legend.png")
+            tmpBmp.Save((My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\legend.png").Replace("\"c, IO.Path.DirectorySeparatorChar))
         End With
     End Sub
 

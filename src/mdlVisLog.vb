@@ -162,11 +162,11 @@ Module mdlVisLog
     Public Function getPureFilename(ByVal strPath As String) As String
         On Error Resume Next
         ' An empty path returns "" because the result ends in a backslash. A path with no
-        ' backslash is returned whole, since LastIndexOf gives -1. For example, "C:\a\b.vlg"
-        ' gives "b.vlg".
+        ' backslash or slash is returned whole, since LastIndexOfAny gives -1. For example,
+        ' "C:\a\b.vlg" gives "b.vlg".
         If strPath = "" Then strPath = Application.StartupPath & "\"
         Dim lastslash As Integer
-        lastslash = strPath.LastIndexOf("\")
+        lastslash = strPath.LastIndexOfAny("\/".ToCharArray())
         Return strPath.Substring(lastslash + 1)
     End Function
 

@@ -1,0 +1,190 @@
+Imports System.Drawing.Imaging
+Imports System.Xml.Linq
+Imports VisLog
+Imports VTPackage.Entities
+
+''' <summary>The exports (image, DXF, binary, Google Earth, 3D PDF), the geometry imports, printing and recording.</summary>
+Public Class ExportTests
+
+    Private Shared ReadOnly Repo As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", ".."))
+
+    Private Shared Function OpenModel() As frmMain
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("export.VLG"))
+        Return f
+    End Function
+
+    ''' <summary>Picks the file type in a file dialog's type box, then types the file name and saves.</summary>
+    Private Shared Function ChooseFile(ByVal fileName As String, ByVal filterIndex As Integer) As Action(Of Form)
+        Return Sub(d)
+                   Descendants(d).OfType(Of ComboBox).First(Function(c) c.Items.Cast(Of Object).Any(Function(x) x.ToString().Contains("(*."))).SelectedIndex = filterIndex - 1
+                   Helpers.ChooseFile(fileName)(d)
+               End Sub
+    End Function
+
+    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    <Fact>
+    Public Sub TheViewIsSavedAsAnImageInTheChosenFormat()
+        Dim f = OpenModel()
+        Dim file = Path.Combine(AppData, "view.png")
+        IO.File.Delete(file)
+        Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(file, 2))
+        Using saved As New Bitmap(file), screen = f.Viewer.CopyScreen()
+            Assert.Equal(ImageFormat.Png, saved.RawFormat)
+            Assert.Equal(screen.Size, saved.Size)
+            For x = 0 To saved.Width - 1 Step 7
+                For y = 0 To saved.Height - 1 Step 7
+                    Assert.Equal(screen.GetPixel(x, y), saved.GetPixel(x, y))
+                Next
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSceneExportsAsDxfWithItsLayersAndImportsBack()
+        Dim f = OpenModel()
+        Dim ents = f.Viewer.GetEntityArray().Where(Function(e) e.Visible).ToArray()
+        ents(0).Name = "" : ents(1).Name = "Geology top" : ents(2).Name = "Field tests"
+        Dim file = Path.Combine(AppData, "scene.dxf")
+        IO.File.Delete(file)
+        Dim shown = Answering(Sub() Run(f, "OnExportDxfClick", Nothing, EventArgs.Empty), Helpers.ChooseFile(file), Reply(DialogResult.OK))
+        Assert.Contains("saved successfully", String.Join(";", shown))
+        Assert.Equal("Unnamed Layer 1", ents(0).Name)
+        Assert.Equal(Color.DarkGreen, ents(1).Color)
+        f.Viewer.Clear()
+        Answering(Sub() Run(f, "ImportDXFToolStripMenuItem_Click", Nothing, EventArgs.Empty), Helpers.ChooseFile(file))
+        Dim back = f.Viewer.GetEntityArray()
+        Assert.Contains(back, Function(e) e.Name = "Unnamed_Layer_1")
+        Assert.Contains(back, Function(e) e.Name = "Geology_top")
+        Assert.DoesNotContain(back, Function(e) e.Name.StartsWith("Field"))
+        Assert.Contains(back, Function(e) TypeOf e Is TextEntity AndAlso e.Text = "BH3")
+    End Sub
+
+    <Fact>
+    Public Sub TheSceneExportsAsABinaryFileAndImportsBack()
+        Dim f = OpenModel()
+        Dim before = f.Viewer.GetEntityArray()
+        Dim file = Path.Combine(AppData, "scene.bin")
+        IO.File.Delete(file)
+        Answering(Sub() Run(f, "BinaryFormatToolStripMenuItem_Click", Nothing, EventArgs.Empty), Helpers.ChooseFile(file), Reply(DialogResult.OK))
+        f.Viewer.Clear()
+        Answering(Sub() Run(f, "mnuImportBinary_Click", Nothing, EventArgs.Empty), Helpers.ChooseFile(file))
+        Dim back = f.Viewer.GetEntityArray()
+        Assert.Equal(before.Select(Function(e) e.GetType().Name & e.Name & e.Vertices?.Length), back.Select(Function(e) e.GetType().Name & e.Name & e.Vertices?.Length))
+    End Sub
+
+    <Fact>
+    Public Sub AnObjMeshReplacesTheScene()
+        Dim f = OpenModel()
+        Dim file = Path.Combine(AppData, "box.obj")
+        IO.File.WriteAllLines(file, {"v 0 0 0", "v 10 0 0", "v 10 10 0", "v 0 10 5", "g lid", "f 1 2 3", "f 1 3 4"})
+        Answering(Sub() Run(f, "ImportOBJToolStripMenuItem_Click", Nothing, EventArgs.Empty), Helpers.ChooseFile(file))
+        Dim mesh = Assert.Single(f.Viewer.GetEntityArray())
+        Assert.Equal("lid", mesh.Name)
+        Assert.Equal(6, mesh.Vertices.Length)
+    End Sub
+
+    <Fact>
+    Public Sub GoogleEarthGetsAKmlWithABoreholePlacemarkAtEachConvertedPosition()
+        Dim f = OpenModel()
+        Dim log = Environment.GetEnvironmentVariable("VISLOG_OPENER_LOG")
+        IO.File.Delete(log)
+        Dim shown = Answering(Sub() Run(f, "OnExportGoogleEarthClick", Nothing, EventArgs.Empty),
+                              Sub(d)
+                                  Dim ge = CType(d, frmGoogleEarth)
+                                  ge.cmbZoneNumber.Text = "10" : ge.cmbZoneLetter.Text = "N"
+                                  Run(ge, "HelpLink_LinkClicked", Nothing, Nothing)
+                                  ge.btnRunGE.PerformClick()
+                              End Sub)
+        Assert.Single(shown)
+        Dim opened = ""
+        For i = 1 To 50
+            opened = If(IO.File.Exists(log), IO.File.ReadAllText(log), "")
+            If opened.Contains(".kml") AndAlso opened.Contains("spatialreference.org") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Dim kml = opened.Split({vbLf}, StringSplitOptions.None).First(Function(l) l.EndsWith(".kml")).Substring(9)
+        Assert.Equal(Path.Combine(AppData, Path.GetFileName(Path.GetDirectoryName(kml)), "export.kml"), kml)
+        Assert.True(IO.File.Exists(Path.Combine(Path.GetDirectoryName(kml), "legend.png")))
+        Dim doc As XElement
+        Using r = Xml.XmlReader.Create(kml)
+            r.MoveToContent()
+            doc = XElement.Load(r.ReadSubtree())
+        End Using
+        Dim marks = doc.Descendants().Where(Function(e) e.Name.LocalName = "Placemark").ToList()
+        Assert.Equal({"BH1", "BH2", "BH3"}, marks.Select(Function(m) m.Elements().First().Value))
+        ' Easting 100, northing 200 in zone 10N, worked out apart from the program.
+        Dim first = marks(0).Descendants().First(Function(e) e.Name.LocalName = "coordinates").Value.Split(","c)
+        Assert.Equal(-127.48785, Double.Parse(first(0), Globalization.CultureInfo.InvariantCulture), 4)
+        Assert.Equal(0.001803877, Double.Parse(first(1), Globalization.CultureInfo.InvariantCulture), 6)
+    End Sub
+
+    <Fact>
+    Public Sub The3DPdfExportHandsItsSettingsAndStateScriptToTheComposer()
+        Dim f = OpenModel()
+        Dim record = Path.Combine(Repo, "stubs", "SimLabComposer", "composer.log")
+        IO.File.Delete(record)
+        My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\SimLab Soft\SimLab Composer", "", Path.Combine(Repo, "stubs", "SimLabComposer"))
+        Try
+            mdlVisLog.SimLabComposer_Path = mdlVisLog.ReadInstallPathFromRegistry()
+        Finally
+            My.Computer.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\SimLab Soft")
+        End Try
+        ' The settings dialog and the message its Load shows may be seen in either order: Build is
+        ' pressed once the message is gone.
+        Dim answer As Action(Of Form) = Sub(d)
+                                            If TypeOf d IsNot frmPDFsettings Then d.DialogResult = DialogResult.OK : Return
+                                            Dim t As New Timer With {.Interval = 200}
+                                            AddHandler t.Tick, Sub()
+                                                                   If Application.OpenForms.Cast(Of Form).Last() IsNot d Then Return
+                                                                   t.Stop()
+                                                                   CType(d, frmPDFsettings).btnBuild.PerformClick()
+                                                               End Sub
+                                            t.Start()
+                                        End Sub
+        Dim shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty), answer, answer)
+        Assert.Contains("CadLegend.jpg", String.Join(";", shown))
+        Assert.True(IO.File.Exists(Path.Combine(AppData, "tmp.dxf")))
+        Dim text = ""
+        For i = 1 To 100
+            text = If(IO.File.Exists(record), IO.File.ReadAllText(record), "")
+            If text.Split({"== call"}, StringSplitOptions.None).Length = 3 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Contains("[-run] [" & AppData & "\Register.sre] [-actions] [" & AppData & "\Temp\SimLabStates.cs]", text)
+        Assert.Contains("<value name=""ProjectType""", text)
+        Assert.Contains("StateScript_Line14", text)
+    End Sub
+
+    <Fact>
+    Public Sub APrintedPageHoldsSixViewsTurnedBy60Degrees()
+        Dim f = OpenModel()
+        Using page As New Bitmap(850, 1100), g = Graphics.FromImage(page)
+            g.Clear(Color.White)
+            Run(f, "OnPrintPageDrawRotatedImages", Nothing, New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), Nothing))
+            Dim cells = Enumerable.Range(0, 6).Select(Function(i) String.Concat(Enumerable.Range(0, 300).Select(Function(k) page.GetPixel(If(i Mod 2 = 0, 50, 425) + (k Mod 20) * 16, 50 + (i \ 2) * 300 + (k \ 20) * 20).ToArgb()))).ToList()
+            Assert.Equal(6, cells.Distinct().Count())
+            Assert.DoesNotContain(cells, Function(c) c = String.Concat(Enumerable.Repeat(Color.White.ToArgb(), 300)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARecordingSavesFramesBesideTheChosenFile()
+        Dim f = OpenModel()
+        Dim movie = Path.Combine(AppData, "movie.avi"), frames = Path.Combine(AppData, "movie_timelapse")
+        If Directory.Exists(frames) Then Directory.Delete(frames, True)
+        Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK), Helpers.ChooseFile(movie))
+        Dim until = Now.AddMilliseconds(500)
+        While Now < until
+            Application.DoEvents()
+        End While
+        Dim shown = Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
+        Assert.Contains("completed", String.Join(";", shown))
+        Assert.True(Directory.GetFiles(frames, "*.png").Length > 1)
+        Assert.Equal("", CStr(f.btnRecord.Tag))
+    End Sub
+
+End Class
