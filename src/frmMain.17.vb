@@ -215,7 +215,7 @@ Partial Public Class frmMain
     Private Sub OpenInBrowser(ByVal sender As System.Object, ByVal e As System.EventArgs) _
      Handles AppleToolStripMenuItem.Click
         On Error Resume Next
-        Process.Start("http://www.apple.com/systemrequirements")
+        Process.Start("xdg-open", "http://www.apple.com/systemrequirements")
     End Sub
 
 
