@@ -71,7 +71,7 @@ Public Class frmGrouping
             Try
                 ' A missing or unreadable image is ignored. The file name stays in the Image
                 ' column and is written back on save.
-                Me.dgGroups.SetCellImage(i, 1, Image.FromFile(Application.StartupPath & "\images\" & strImg))
+                Me.dgGroups.SetCellImage(i, 1, Image.FromFile((Application.StartupPath & "\images\" & strImg).Replace("\", IO.Path.DirectorySeparatorChar)))
             Catch ex As Exception
 
             End Try
@@ -94,7 +94,7 @@ Public Class frmGrouping
             Me.dgGroups.Rows(i)(0) = "7"
             Me.dgGroups.Rows(i)("Image") = "G7.bmp"
             Try
-                Me.dgGroups.SetCellImage(i, 1, Image.FromFile(Application.StartupPath & "\images\G7.bmp"))
+                Me.dgGroups.SetCellImage(i, 1, Image.FromFile((Application.StartupPath & "\images\G7.bmp").Replace("\", IO.Path.DirectorySeparatorChar)))
             Catch ex As Exception
 
             End Try
@@ -147,7 +147,7 @@ Public Class frmGrouping
                         strType = Me.dgGroups.Rows(i)(0).ToString.Trim
                         strImg = Me.dgGroups.Rows(i)(2).ToString.Trim
                         For j As Integer = 1 To Me.dgSoilTypes.Rows.Count - 1
-                            If Me.dgSoilTypes.Rows(j)("Group") = strType Then
+                            If Me.dgSoilTypes.Rows(j)("Group") = strType And Not Me.dgSoilTypes.Rows(j).Item(0) Is Nothing Then
                                 strGroup &= Me.dgSoilTypes.Rows(j).Item(0).ToString.Trim & ","
                             End If
                         Next
@@ -202,7 +202,7 @@ Public Class frmGrouping
     Private Sub btnSave_Click(ByVal sender As Object, _
                               ByVal e As System.EventArgs) Handles btnSave.Click
         Me.Cursor = Cursors.WaitCursor
-        ' SoilTypes.dat is rewritten even when the library save below is refused.
+        ' SoilsList.dat is rewritten even when the library save below is refused.
         SaveSoilTypes()
         If Not SaveLibrary(Me.cmbLibraries.Text) Then
             Me.Cursor = Cursors.Default
@@ -304,7 +304,7 @@ Public Class frmGrouping
 
         Try
             ' The call waits until Notepad closes, so the reminder appears only after editing.
-            Shell("notepad.exe """ & My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilTypes.dat", AppWinStyle.NormalFocus, True)
+            Shell("notepad.exe """ & My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilsList.dat""", AppWinStyle.NormalFocus, True)
             MsgBox("Do not forget to save again this spgl file to update the grouping library with the changes.", MsgBoxStyle.Exclamation)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -350,7 +350,7 @@ Public Class frmGrouping
         Try
             With Me.dlgOpen
                 .FileName = ""
-                .InitialDirectory = Application.StartupPath & "\images\"
+                .InitialDirectory = IO.Path.Combine(Application.StartupPath, "images")
                 .Multiselect = False
                 .Title = "Select an image ..."
                 .Filter = "Image files (*.bmp;*.jpg;*.gif)|*.bmp;*.jpg;*.gif"
@@ -365,12 +365,12 @@ Public Class frmGrouping
             ' Images must come from the startup images folder, because only the name relative to
             ' it is stored and LoadLibrary reads from there. For example "...\images\sand.bmp" is
             ' stored as "sand.bmp".
-            If Not Me.dlgOpen.FileName.Contains(Application.StartupPath & "\images") Then
+            If Not Me.dlgOpen.FileName.Contains(IO.Path.Combine(Application.StartupPath, "images")) Then
                 MsgBox("You must choose an image in the images directory.", MsgBoxStyle.Exclamation)
                 Exit Sub
             Else
                 strShortPath = dlgOpen.FileName
-                strShortPath = strShortPath.Replace(Application.StartupPath & "\images\", "")
+                strShortPath = strShortPath.Replace(IO.Path.Combine(Application.StartupPath, "images") & IO.Path.DirectorySeparatorChar, "")
                 Me.dgGroups.SetCellImage(Me.dgGroups.Row, 1, Image.FromFile(dlgOpen.FileName))
                 Me.dgGroups.Rows(Me.dgGroups.Row)(2) = strShortPath
                 Me.btnOpen.Text = strShortPath
@@ -412,15 +412,15 @@ Public Class frmGrouping
 
     Private Sub SaveSoilTypes()
         Try
-            ' Overwrites the file. Each soil row is written as "title,description" after three
+            ' Overwrites the file. Each soil row is written as "title|description" after three
             ' header lines, and rows with no title are skipped.
-            Dim sw = New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilTypes.dat", False)
+            Dim sw = New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilsList.dat", False)
             sw.WriteLine("- version " & My.Application.Info.Version.ToString & " soil types for default coloring or grouping.")
             sw.WriteLine("- Do not modify this file by hand, it will be crushed by an update of VisLog.")
             sw.WriteLine("")
             For i As Integer = 1 To Me.dgSoilTypes.Rows.Count - 1
                 If Not Me.dgSoilTypes.GetData(i, 0) Is Nothing Then
-                    sw.WriteLine(Me.dgSoilTypes.GetData(i, 0) & "," & Me.dgSoilTypes.GetData(i, 1))
+                    sw.WriteLine(Me.dgSoilTypes.GetData(i, 0) & "|" & Me.dgSoilTypes.GetData(i, 1))
                 End If
             Next
             sw.Close()
@@ -431,7 +431,7 @@ Public Class frmGrouping
 
     Private Sub lnkSoilTypes_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSoilTypes.LinkClicked
         On Error Resume Next
-        Process.Start(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilTypes.dat")
+        Process.Start(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\SoilsList.dat")
     End Sub
 
     Private Sub lnkEditGroups_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkEditGroups.LinkClicked

@@ -16,7 +16,7 @@ Public Class frmOptions
         Dim nm As String
 
         'Get images in the folder
-        imgFolder = Application.StartupPath & "\images\" & Folder & "\"
+        imgFolder = (Application.StartupPath & "\images\" & Folder & "\").Replace("\", IO.Path.DirectorySeparatorChar)
         arr = System.IO.Directory.GetFiles(imgFolder, "*.*")
 
         c = New ImageList()
@@ -45,7 +45,7 @@ Public Class frmOptions
             .Items.Clear()
             For i = 0 To UBound(arr)
                 If arr(i).ToLower.EndsWith(".bmp") Then
-                    nm = arr(i).Substring(1 + arr(i).LastIndexOf("\"))
+                    nm = IO.Path.GetFileName(arr(i))
                     ' Drops the last four characters, the ".bmp" matched above: "sand01.bmp" gives
                     ' "sand01".
                     nm = nm.Substring(0, nm.Length - 4)
@@ -227,6 +227,8 @@ Public Class frmOptions
     ''' ".bmp".
     ''' </summary>
     Private Sub cmbLanguage_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstType.SelectedIndexChanged
+        ' A stored texture name with no item in the folder (none chosen yet) leaves no item selected.
+        On Error Resume Next
         Select Case lstType.SelectedIndex
             Case 0 : Load_Texture_Images("Terrain")
                 lvImages.Items(mySceneProps.ActiveTextures.Terrain).Selected = True

@@ -210,11 +210,11 @@ Module mdlVisLog
             AllGroupTextures.Add(tex)
 
             vtpViewer.AddTexture(tex)
-            For i As Integer = 0 To SoilTypes.Split(",").Length - 1
+            For Each key As String In SoilTypes.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 ' Each key must already be in SoilTypes, which PopulateSoilTypes fills, and
                 ' must match exactly, since the split does not trim spaces. A missing key
                 ' makes the Collection lookup throw, and nothing here catches it.
-                mdlVisLog.SoilTypes(SoilTypes.Split(",")(i)).AddTitleFilePathAndID(Title, Filename, tex.ID)
+                mdlVisLog.SoilTypes(key).AddTitleFilePathAndID(Title, Filename, tex.ID)
             Next
             mysr.ReadLine() 'read the empty line after each block
         Loop
