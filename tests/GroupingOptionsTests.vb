@@ -1,0 +1,122 @@
+Imports VisLog
+
+''' <summary>The soil groups manager (libraries saved, refused, loaded back, set as default, pattern
+''' images) and the Options dialog.</summary>
+Public Class GroupingOptionsTests
+
+    Private Shared ReadOnly DefaultGroups As String = Path.Combine(Application.StartupPath, "DefaultGroupes.txt")
+
+    ''' <summary>The manager as the program opens it, over the user's soil list.</summary>
+    Private Shared Function OpenManager() As frmGrouping
+        File.Copy(Path.Combine(Application.StartupPath, "SoilsList.dat"), Path.Combine(AppData, "SoilsList.dat"), True)
+        mdlVisLog.SoilTypes.Clear()
+        mdlVisLog.PopulateSoilTypes()
+        mdlVisLog.mySceneProps = New SceneProps
+        Dim f As New frmGrouping
+        f.Show()
+        Return f
+    End Function
+
+    Private Shared Function ClassRow(ByVal f As frmGrouping, ByVal title As String) As C1.Win.C1FlexGrid.Row
+        Return f.dgSoilTypes.Rows(f.dgSoilTypes.FindRow(title, 1, 0, False, True, False))
+    End Function
+
+    <Fact>
+    Public Sub ASavedLibraryLoadsBackWithItsGroupsAndImagesAndSavesAgainUnchanged()
+        Dim library = Path.Combine(AppData, "Round trip.spgl")
+        Dim f = OpenManager()
+        Run(f, "LoadLibrary", DefaultGroups)
+        ClassRow(f, "CL")("Group") = "SILT"
+        f.cmbLibraries.Text = library
+        Dim shown = Answering(Sub() f.btnSave.PerformClick(), Reply(DialogResult.OK))
+        Assert.Contains("saved succcessfully", String.Join(";", shown))
+        Assert.False(f.Visible)
+        Assert.Equal("CL|Lean clay", File.ReadAllLines(Path.Combine(AppData, "SoilsList.dat")).First(Function(l) l.StartsWith("CL|")))
+        Dim g = OpenManager()
+        g.cmbLibraries.SelectedItem = library
+        Assert.Equal("SILT", ClassRow(g, "CL")("Group"))
+        Assert.Equal("CLAY", ClassRow(g, "CH")("Group"))
+        Dim silt = g.dgGroups.FindRow("SILT", 1, 0, False, True, False)
+        Assert.NotNull(DirectCast(g.dgGroups, DataGridView).Rows(silt - 1).Cells(1).Tag)
+        Dim written = File.ReadAllText(library)
+        shown = Answering(Sub() g.btnSave.PerformClick(), Reply(DialogResult.OK))
+        Assert.Contains("saved succcessfully", String.Join(";", shown))
+        Assert.Equal(written, File.ReadAllText(library))
+    End Sub
+
+    <Fact>
+    Public Sub ASaveIsRefusedWhileAClassIsLeftWithoutAGroup()
+        Dim library = Path.Combine(AppData, "Refused.spgl")
+        File.Delete(library)
+        Dim f = OpenManager()
+        Answering(Sub() f.btnNewLibrary.PerformClick(), ChooseFile(library))
+        Assert.Equal(library, f.cmbLibraries.Text)
+        Assert.Equal("7", ClassRow(f, "SM")("Group"))
+        Run(f, "LoadLibrary", DefaultGroups)
+        ClassRow(f, "SM")("Group") = "PEAT"
+        Dim shown = Answering(Sub() f.btnSave.PerformClick(), Reply(DialogResult.OK))
+        Assert.Contains("should be assigned to group '7'", String.Join(";", shown))
+        Assert.Equal("7", ClassRow(f, "SM")("Group"))
+        Assert.Equal("not in a group", ClassRow(f, "SM")("ClassTitleInGroup"))
+        Assert.Equal("", ClassRow(f, "SP")("ClassTitleInGroup"))
+        Assert.False(File.Exists(library))
+        Assert.True(f.Visible)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheLibrarySetAsDefaultIsStoredAndReadForTheDrawing()
+        Dim library = Path.Combine(AppData, "Chosen.spgl")
+        Dim f = OpenManager()
+        Run(f, "LoadLibrary", DefaultGroups)
+        ClassRow(f, "CL")("Group") = "SILT"
+        Assert.Empty(Answering(Sub() Run(f, "SaveLibrary", library)))
+        f.cmbLibraries.Text = library
+        Answering(Sub() f.btnDefault.PerformClick(), Reply(DialogResult.Yes))
+        Assert.Equal(library, GetSetting(mdlVisLog.SoftwareName, "DefaultLibraries", "Grouping"))
+        Assert.Equal(library, mdlVisLog.mySceneProps.DefaultGroupingLibrary)
+        Assert.Empty(Answering(Sub() mdlVisLog.SetDefaultGrouping(New VTPackage.ViewerControl)))
+        Assert.Equal("SILT", CType(mdlVisLog.SoilTypes("CL"), mdlVisLog.SoilType).Grouping.Title)
+        Assert.Equal(9, mdlVisLog.AllGroupTextures.Count)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PatternImagesAreTakenFromTheImagesFolderOnly()
+        Dim f = OpenManager()
+        Run(f, "LoadLibrary", DefaultGroups)
+        f.dgGroups.Row = f.dgGroups.FindRow("SAND", 1, 0, False, True, False)
+        Dim outside = Path.Combine(AppData, "outside.bmp")
+        File.Copy(Path.Combine(Application.StartupPath, "images", "G7.bmp"), outside, True)
+        Dim shown = Answering(Sub() f.btnOpen.PerformClick(), ChooseFile(outside), Reply(DialogResult.OK))
+        Assert.Contains("images directory", String.Join(";", shown))
+        shown = Answering(Sub() f.btnOpen.PerformClick(), ChooseFile("G7.bmp"))
+        Assert.Equal(1, shown.Count)
+        Assert.Equal("G7.bmp", f.dgGroups.Rows(f.dgGroups.Row)(2))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavedOptionsRedrawTheSceneInTheChosenBackgroundAndKeepTheChosenTexture()
+        Dim f = NewMainWindow(), opt As frmOptions = Nothing
+        Run(f, "LoadVislogFile", WriteModel("options.VLG"))
+        Answering(Sub() f.btnOptions.PerformClick(),
+                  Sub(o)
+                      opt = DirectCast(o, frmOptions)
+                      Try
+                          opt.cmbBackground.Text = "Black"
+                          opt.TabControl1.SelectedTab = opt.TabPage1
+                          opt.lstType.SelectedIndex = 6
+                          opt.lvImages.Items("sand01").Selected = True
+                          opt.btnSave.PerformClick()
+                      Finally
+                          opt.Close()
+                      End Try
+                  End Sub)
+        Assert.Equal(Color.Black.ToArgb(), f.Viewer.BackColor.ToArgb())
+        Assert.NotNull(opt.picZoom.Image)
+        Assert.Equal("sand01", mdlVisLog.mySceneProps.ActiveTextures.Sand)
+        Assert.Equal("Black", GetSetting("Gallara", "VisLog", "BG"))
+    End Sub
+
+End Class
