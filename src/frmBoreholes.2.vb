@@ -366,10 +366,10 @@ Partial Public Class frmBoreholes
         If userBH(dgBoreholes.Row - 1) Is Nothing Then Exit Sub
 
         With userBH(dgBoreholes.Row - 1)
-            ' Clears one slot per data row, then re-adds each row with a thickness at index row -
-            ' 1, so the array follows the grid order after a move, insert or delete. Rows with no
+            ' Clears every slot, then re-adds each row with a thickness at index row - 1, so the
+            ' array follows the grid order after a move, insert, delete or clear. Rows with no
             ' thickness leave their slot Nothing.
-            Array.Clear(.Layers, 0, dgSoilLayers.Rows.Count - 1)
+            Array.Clear(.Layers, 0, .Layers.Length)
 
             For i = 1 To dgSoilLayers.Rows.Count - 1
                 If dgSoilLayers.Rows(i)(0) IsNot Nothing Then

@@ -15,8 +15,8 @@ Partial Public Class frmBoreholes
         ' Grid row 0 is the header, so grid row n maps to userBH(n - 1).
         If Not userBH(dgBoreholes.Row - 1) Is Nothing Then
             objBH = userBH(dgBoreholes.Row - 1)
-            ' Clears one slot per data row before refilling them from the grid.
-            Array.Clear(objBH.FieldTests, 0, dgSPT.Rows.Count - 1)
+            ' Clears every slot before refilling them from the grid.
+            Array.Clear(objBH.FieldTests, 0, objBH.FieldTests.Length)
             For i = 1 To dgSPT.Rows.Count - 1
                 ' Rows with an empty first column are skipped. Slot i - 1 stays in step with grid
                 ' row i.
@@ -48,6 +48,7 @@ Partial Public Class frmBoreholes
                 Exit Sub
             End If
             dgSPT.Rows.Remove(dgSPT.Row)
+            LoadFieldTests()
         Catch ex As Exception
 
         End Try

@@ -141,11 +141,11 @@ Partial Public Class frmBoreholes
                 .Item(0) = line.Split(Delim)(0)
                 .Item(1) = line.Split(Delim)(1)
                 'checken of bestand bestaat. Als ja, als cell zetten
-                If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.TextureFilePath) Then
+                If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath) Then
                     Me.dgSoilLayers.SetCellImage(lngIndex - 1, 2, _
-                            Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.TextureFilePath))
+                            Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath))
                 End If
-                .Item(3) = mdlVisLog.SoilTypes(line.Split(",")(1)).Grouping.Title
+                .Item(3) = mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.Title
             End With
         Loop
         Input.Close()
@@ -163,9 +163,9 @@ Partial Public Class frmBoreholes
         Dim UserDataTemp As String
 
         ' Grid row 1 maps to userBH(0).
-        Id = Me.dgBoreholes.Row - 1
-        mdlVisLog.userBH(Id) = New clsBorehole
-        With mdlVisLog.userBH(Id)
+        Id = Me.dgBoreholes.Row
+        mdlVisLog.userBH(Id - 1) = New clsBorehole
+        With mdlVisLog.userBH(Id - 1)
             .Title = Me.dgBoreholes.Rows.Item(Id).Item(0)    'Titel
             .Depth = Val(Me.dgBoreholes.Rows.Item(Id).Item(1))   'Diepte
             .X = Val(Me.dgBoreholes.Rows.Item(Id).Item(2))        'X-ordinaat
@@ -173,7 +173,7 @@ Partial Public Class frmBoreholes
             .Z = Val(Me.dgBoreholes.Rows.Item(Id).Item(4))        'Z-ordinaat
 
             'Grondwaterstand inlezen
-            If Me.dgBoreholes.Rows.Item(Id).Item(5).ToString.Trim = "" Then
+            If Trim(Me.dgBoreholes.Rows.Item(Id).Item(5)) = "" Then
                 ' An empty groundwater cell is stored as -1 rather than the 0 that Val would give.
                 .GWL = -1
             Else
@@ -194,7 +194,7 @@ Partial Public Class frmBoreholes
 
             'De rij selecteren
             Me.dgBoreholes.Rows.Item(Id).Selected = True
-            intActiveBH = Id
+            intActiveBH = Id - 1
 
             ' Lets the form handle pending messages, such as repainting the new selection, before
             ' the layers are read.
@@ -292,12 +292,14 @@ Partial Public Class frmBoreholes
     End Sub
 
     ''' <summary>
-    ''' Takes every borehole row into userBH and writes them to strSourceFile, which the main
+    ''' Takes every borehole row into userBH, drops entries past the last row (left by a loaded
+    ''' boreholes file with fewer rows) and writes them to strSourceFile, which the main
     ''' window then reimports. With no source file yet, the file is named after the job title in
     ''' the user's application data folder.
     ''' </summary>
     Private Sub ExportVisLogFile()
         RefreshBoreholeGrids(False, False)
+        ReDim Preserve userBH(dgBoreholes.Rows.Count - 2)
         For i As Integer = 0 To dgBoreholes.Rows.Count - 2
             LoadBoreholeFromGrid(i)
         Next
