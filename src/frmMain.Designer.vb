@@ -181,7 +181,7 @@ Partial Class frmMain
         '
         'ExportToolStripMenuItem
         '
-        Me.ExportToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuExportGraphics, Me.mnuExportDXF, Me.BinaryFormatToolStripMenuItem, Me.mnuGoogleEarth, Me.ToolStripSeparator11, Me.mnu3DPDF, Me.mnu3DPDFsettings, Me.ToolStripSeparator14, Me.mnuExportMovie, Me.CaptureMovieToolStripMenuItem})
+        Me.ExportToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuExportGraphics, Me.mnuExportDXF, Me.BinaryFormatToolStripMenuItem, Me.mnuGoogleEarth, Me.ToolStripSeparator11, Me.mnu3DPDF, Me.mnu3DPDFsettings, Me.ToolStripSeparator14, Me.mnuExportMovie})
         Me.ExportToolStripMenuItem.Name = "ExportToolStripMenuItem"
         Me.ExportToolStripMenuItem.Text = "&Export"
         '
@@ -360,7 +360,7 @@ Partial Class frmMain
         '
         'tlbrMain
         '
-        Me.tlbrMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewModel, Me.btnLoadModel, Me.btnSaveModel, Me.ToolStripSeparator1, Me.btnEditTestholes, Me.btngINT, Me.btnGroupManager, Me.btnOptions, Me.ToolStripSeparator6, Me.btnSaveGraphic, Me.btnSaveDXF, Me.btnGoogleEarth, Me.btn3DPDF, Me.btnPrint, Me.btnRecord, Me.ToolStripMenuItem15, Me.ToolbarButton, Me.btnHelp, Me.ToolStripSeparator7, Me.lnkNewVersion})
+        Me.tlbrMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNewModel, Me.btnLoadModel, Me.btnSaveModel, Me.ToolStripSeparator1, Me.btnEditTestholes, Me.btngINT, Me.btnGroupManager, Me.btnOptions, Me.ToolStripSeparator6, Me.btnSaveGraphic, Me.btnSaveDXF, Me.btnGoogleEarth, Me.btn3DPDF, Me.btnPrint, Me.btnRecord, Me.ToolStripMenuItem15, Me.btnHelp, Me.ToolStripSeparator7, Me.lnkNewVersion})
         Me.tlbrView.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnZoomExtent, Me.btnZoomIn, Me.btnZoomOut, Me.RotateXButton, Me.RotateZButton, Me.ToolStripSeparator3, Me.btnTopDown, Me.btnBottomUp, Me.btnFrontBack, Me.btnBackFront, Me.btnLeftRight, Me.btnRightLeft, Me.ToolStripSeparator4, Me.btnLights, Me.btnTexture})
         Me.tlbrView.Name = "tlbrView"
         Me.tlbrMain.Name = "tlbrMain"
