@@ -37,7 +37,7 @@ Partial Public Class frmMain
                 ' Takes the base name of the model file for the binary data file. For example,
                 ' "C:\Models\site.v1.VLG" becomes "site.v1". A path with no backslash or slash is used
                 ' whole.
-                strBinName = strModelFilename.Substring(strModelFilename.LastIndexOfAny("\/".ToCharArray()) + 1)
+                strBinName = getPureFilename(strModelFilename)
                 If strBinName.Contains(".") Then strBinName = strBinName.Substring(0, strBinName.LastIndexOf("."))
 
                 ' The binary file goes under the user's application data folder, not beside the
