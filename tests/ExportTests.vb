@@ -100,12 +100,7 @@ Public Class ExportTests
                                   ge.btnRunGE.PerformClick()
                               End Sub)
         Assert.Single(shown)
-        Dim opened = ""
-        For i = 1 To 50
-            opened = If(IO.File.Exists(log), IO.File.ReadAllText(log), "")
-            If opened.Contains(".kml") AndAlso opened.Contains("spatialreference.org") Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Dim opened = WaitForText(log, Function(t) t.Contains(".kml") AndAlso t.Contains("spatialreference.org"))
         Dim kml = opened.Split({vbLf}, StringSplitOptions.None).First(Function(l) l.EndsWith(".kml")).Substring(9)
         Assert.Equal(Path.Combine(AppData, Path.GetFileName(Path.GetDirectoryName(kml)), "export.kml"), kml)
         Assert.True(IO.File.Exists(Path.Combine(Path.GetDirectoryName(kml), "legend.png")))
@@ -148,12 +143,7 @@ Public Class ExportTests
         Dim shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty), answer, answer)
         Assert.Contains("CadLegend.jpg", String.Join(";", shown))
         Assert.True(IO.File.Exists(Path.Combine(AppData, "tmp.dxf")))
-        Dim text = ""
-        For i = 1 To 100
-            text = If(IO.File.Exists(record), IO.File.ReadAllText(record), "")
-            If text.Split({"== call"}, StringSplitOptions.None).Length = 3 Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
+        Dim text = WaitForText(record, Function(t) t.Split({"== call"}, StringSplitOptions.None).Length = 3, 100, 200)
         Assert.Contains("[-run] [" & AppData & "\Register.sre] [-actions] [" & AppData & "\Temp\SimLabStates.cs]", text)
         Assert.Contains("<value name=""ProjectType""", text)
         Assert.Contains("StateScript_Line14", text)

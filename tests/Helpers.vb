@@ -55,6 +55,17 @@ Public Module Helpers
         Return seen
     End Function
 
+    ''' <summary>Reads a file that a program the test started writes, once its text is done (or the tries run out).</summary>
+    Public Function WaitForText(ByVal file As String, ByVal done As Func(Of String, Boolean), Optional ByVal tries As Integer = 50, Optional ByVal pause As Integer = 100) As String
+        Dim text As String = ""
+        For i As Integer = 1 To tries
+            text = If(IO.File.Exists(file), IO.File.ReadAllText(file), "")
+            If done(text) Then Exit For
+            Threading.Thread.Sleep(pause)
+        Next
+        Return text
+    End Function
+
     Public Function Reply(ByVal result As DialogResult) As Action(Of Form)
         Return Sub(f) f.DialogResult = result
     End Function

@@ -29,17 +29,8 @@ Public Class StartTests
         Assert.False(Licensing.LicenseActivation.ActivateSuccessful())
         Dim shown = Answering(Sub() Run(f, "OnCheckForUpdatesClicked", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
         Assert.Contains("expired", String.Join(";", shown))
-        Assert.Contains("prod_purchase.aspx", Recorded(OpenerLog))
+        Assert.Contains("prod_purchase.aspx", WaitForText(OpenerLog, Function(t) t <> ""))
     End Sub
-
-    ''' <summary>What the opener stand-in recorded, once the program it started has written it.</summary>
-    Public Shared Function Recorded(ByVal log As String) As String
-        For i As Integer = 1 To 50
-            If IO.File.Exists(log) Then Return IO.File.ReadAllText(log)
-            Threading.Thread.Sleep(100)
-        Next
-        Return ""
-    End Function
 
     <Fact>
     Public Sub OnlyNoKeepsTheWindowOpenAndAForcedExitAsksNothing()
