@@ -365,7 +365,7 @@ Partial Public Class frmMain
             .Items(6).Checked = True
             .Items(7).Checked = False
         End With
-        Call LoadVislogFile(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\tmp\")
+        Call LoadVislogFile(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\tmp\Empty.VLG")
         strModelFilename = ""
         lblFilePath.Text = "Unsaved project"
         Me.Text = "VisLog Digital Earth App"

@@ -32,6 +32,8 @@ Partial Public Class frmMain
 #Region "Grid Lines"
 
     Private Sub DrawGridLines(ByVal filled As Boolean)
+        ' A model with no boreholes leaves the extents at their opposite extremes: no grid.
+        If sngXmin > sngXmax Then Exit Sub
         ' A zero extent on any axis would make the loop step (max - min) / DivNum zero, and a VB
         ' For loop with Step 0 never ends. Widening the axis by 1 keeps every step positive.
         If sngXmin = sngXmax Then

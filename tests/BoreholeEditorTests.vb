@@ -97,6 +97,34 @@ Public Class BoreholeEditorTests
         Assert.Equal({11.0F, 19, 30}, bhb.FieldTests.Select(Function(t) t.TestValue))
     End Sub
 
+    ''' <summary>New, answered No: an empty project, whose editor's two boreholes are all that is drawn and saved.</summary>
+    <Fact>
+    Public Sub NewClearsTheModelAndTheEditorsBoreholesAreAllThatIsSaved()
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("before new.VLG"))
+        File.Copy(Path.Combine(Application.StartupPath, "Models", "Empty.VLG"), Path.Combine(AppData, "tmp", "Empty.VLG"), True)
+        Dim shown = Answering(Sub() Run(f, "OnResetClick", Nothing, EventArgs.Empty), Reply(DialogResult.No),
+                              Sub(d)
+                                  Dim b = CType(d, frmBoreholes)
+                                  Assert.Equal(0, f.tvBoreholes.Nodes(0).Nodes.Count + f.tvSections.Nodes(0).Nodes.Count + f.Viewer.GetEntityArray().OfType(Of VTPackage.Entities.Polygon).Count())
+                                  Assert.Equal("", mdlVisLog.myProject.JobTitle)
+                                  Run(b, "AddBorehole", Nothing, EventArgs.Empty)
+                                  TypeRow(b, b.dgBoreholes, "dgBoreholes_AfterEdit", 1, "N1", 5, 1, 1, 1)
+                                  Run(b, "AddBorehole", Nothing, EventArgs.Empty)
+                                  TypeRow(b, b.dgBoreholes, "dgBoreholes_AfterEdit", 2, "N2", 6, 9, 9, 2)
+                                  Click(b, "OnSaveAndCloseClick", Reply(DialogResult.OK))
+                              End Sub)
+        Assert.Equal(2, shown.Count)
+        Assert.Equal({"N1", "N2"}, Titles())
+        Assert.Equal({"N1", "N2"}, f.tvBoreholes.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal(2, f.Viewer.GetEntityArray().OfType(Of VTPackage.Entities.CylinderWithTexture).Count())
+        Dim saved = Path.Combine(AppData, "new.VLG")
+        f.strModelFilename = saved
+        Run(f, "SaveModelFile", True)
+        Assert.DoesNotContain("BH1", File.ReadAllText(saved))
+        Assert.Contains("JOB TITLE|" & Environment.NewLine, File.ReadAllText(saved))
+    End Sub
+
     ''' <summary>
     ''' Loading boreholes replaces all of the model's, so the save keeps no borehole past the loaded
     ''' rows; a layers file split by semicolons fills the selected borehole, which keeps its own
