@@ -191,7 +191,11 @@ Partial Public Class frmAddObjects
         Select Case lstAddObject.SelectedIndex
             Case 0, 2
                 'Texto
-                mySceneProps.AddObject(type, "", dgProps.Rows(1).Cells(1).Value, Nothing)
+                Dim txt As New VTPackage.Entities.TextEntity(dgProps.Rows(1).Cells(1).Value)
+                txt.Location = ParseVector(dgProps.Rows(0).Cells(1).Value)
+                txt.Color = IIf(dgProps.Rows(2).Cells(1).Tag = "cor", dgProps.Rows(2).Cells(1).Style.BackColor, colorTemp)
+                l.Add(txt)
+                mySceneProps.AddObject(type, "", dgProps.Rows(1).Cells(1).Value, l)
 
             Case 1
 

@@ -130,14 +130,23 @@ Partial Public Class frmMain
                             mySceneProps.DefaultGroupingLibrary = sLibraryPath
                         End If
                     Case "VIEW"
-                        Dim sViewFileName As String = TempLine1.Split(":")(1).Split(",")(0)
+                        ' The file name is taken from the file's own line, before it was upper-cased.
+                        Dim sViewFileName As String = File.ReadLines(lpcstrFN).First(Function(s) s.Trim.ToUpper = TempLine1).Trim.Split(":")(1).Split(",")(0)
                         Dim sViewBase As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
                         ' The view file name is joined to the application data folder. It is
                         ' restored only if it resolves inside that folder and exists.
                         If IsInsideFolder(sViewBase, sViewBase & sViewFileName) AndAlso File.Exists(sViewBase & sViewFileName) Then
                             fs = File.OpenRead(sViewBase & sViewFileName)
                             br = New System.IO.BinaryReader(fs, System.Text.Encoding.Unicode)
+                            Dim iKept As Integer = Viewer.GetEntityArray().Length
                             Viewer.RestoreAll(br)
+                            br.Close()
+                            ' The restored entities become one scene object, which the redraw draws.
+                            Dim cRestored As New Collection
+                            For Each ent As Entities.Entity In Viewer.GetEntityArray().Skip(iKept)
+                                cRestored.Add(ent)
+                            Next
+                            mySceneProps.AddObject("VIEW", sViewFileName, sViewFileName, cRestored)
                         End If
                 End Select
 

@@ -31,6 +31,7 @@ Public Class SceneObjectTests
         Add(d, 7, "Mesh", Points("mesh.xyz", "100 200 45", "130 200 48", "130 240 50", "100 240 46", "115 220 52", "120 210 47"))
         Dim refused = Answering(Sub() Add(d, 9, "Lines"), Reply(DialogResult.OK))
         Add(d, 9, "Lines", Points("lines.txt", "100 200 40", "130 200 40", "", "100 240 55", "130 210 55"), "2")
+        Add(d, 0, "110 210 60", "Note")
         d.Dispose()
         Assert.Contains("Arquivo não selecionado", String.Join(";", refused))
         Dim listed As New List(Of String)
@@ -39,7 +40,7 @@ Public Class SceneObjectTests
                       listed.AddRange(CType(x, frmAddObjects).lstObjects.Items.Cast(Of String))
                       CType(x, frmAddObjects).btnClose.PerformClick()
                   End Sub, Reply(DialogResult.Yes))
-        Assert.Equal({"Box1", "Ball", "Mesh", "Lines"}, listed)
+        Assert.Equal({"Box1", "Ball", "Mesh", "Lines", "TEXT"}, listed)
         Assert.True(other.Enabled)
         other.Close()
         Dim drawn = f.Viewer.GetEntityArray()
@@ -51,6 +52,9 @@ Public Class SceneObjectTests
         Next
         Dim mesh As Entity = mdlVisLog.mySceneProps.Objects(3).GeometricalObject(1)
         Assert.Equal(6, mesh.Vertices.Distinct().Count())
+        Dim note As TextEntity = mdlVisLog.mySceneProps.Objects(5).GeometricalObject(1)
+        Assert.Equal("Note", note.Text)
+        Assert.Equal(60, note.Location.Z)
     End Sub
 
     <Fact>
@@ -62,6 +66,9 @@ Public Class SceneObjectTests
         Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 4)), Reply(DialogResult.OK))
         Add(d, 4, "Ball", "0 0 0", "1")
         Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(1).GeometricalObject(1), Entity).Color.ToArgb())
+        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 2)), Reply(DialogResult.OK))
+        Add(d, 0, "0 0 0", "Hi")
+        Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(2).GeometricalObject(1), Entity).Color.ToArgb())
         d.lstAddObject.SelectedIndex = 9
         d.dgProps.CurrentCell = d.dgProps.Rows(1).Cells(1)
         d.dgProps.BeginEdit(True)
@@ -74,16 +81,17 @@ Public Class SceneObjectTests
         d.lstObjects.SelectedIndex = 0
         Dim asked = Answering(Sub() Run(d, "btnDelObject_Click", d.btnDelObject, EventArgs.Empty), Reply(DialogResult.Yes))
         Assert.Contains("Delete the selected object:  Ball?", String.Join(";", asked))
-        Assert.Equal(0, mdlVisLog.mySceneProps.Objects.Count)
+        Assert.Equal(1, mdlVisLog.mySceneProps.Objects.Count)
         d.Dispose()
     End Sub
 
     <Fact>
-    Public Sub SavingAModelWithObjectsWritesTheirEntitiesToTheObjectsFile()
+    Public Sub AModelSavedWithObjectsWritesThemToTheObjectsFileAndReopensWithThem()
         Dim f = NewMainWindow()
         Run(f, "LoadVislogFile", WriteModel("withobjects.VLG"))
         Dim d As New frmAddObjects
         Add(d, 4, "Ball", "120 220 50", "6")
+        Add(d, 0, "110 210 60", "Note")
         d.Dispose()
         f.strModelFilename = Path.Combine(AppData, "withobjects.VLG")
         Assert.Empty(Answering(Sub() Run(f, "OnLoadModelClick", f.btnSaveModel, EventArgs.Empty)))
@@ -91,6 +99,11 @@ Public Class SceneObjectTests
         Using r As New BinaryReader(IO.File.OpenRead(Path.Combine(AppData, "withobjects_data.bin")), System.Text.Encoding.Unicode)
             Assert.Equal(6, CType(Entity.Load(r), Sphere).Radius)
         End Using
+        Run(f, "LoadVislogFile", f.strModelFilename)
+        Dim restored As Collection = CType(mdlVisLog.mySceneProps.Objects(1), SceneProps.SceneObject).GeometricalObject
+        Assert.Equal(1, mdlVisLog.mySceneProps.Objects.Count)
+        Assert.Equal("Note", CType(restored(2), TextEntity).Text)
+        Assert.All(restored.Cast(Of Entity), Sub(e) Assert.Contains(e, f.Viewer.GetEntityArray()))
     End Sub
 
 End Class
