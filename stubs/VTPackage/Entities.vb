@@ -57,7 +57,7 @@ Namespace VTPackage.Entities
 
         Public Property Normal As Vector
             Get
-                Return If(Nrm IsNot Nothing OrElse V.Count < 3, Nrm, Vector.NormalOf(V))
+                Return If(Nrm, Vector.NormalOf(V))
             End Get
             Set(value As Vector)
                 Nrm = value

@@ -243,7 +243,7 @@ Namespace VTPackage
             Center = (lo + hi) / 2
             Radius = Math.Max(CSng(Math.Sqrt((hi - lo).Dot(hi - lo)) / 2), 0.001F)
             Dim ext = pts.Max(Function(p) Math.Max(Math.Abs((p - Center).Dot(Axes(0))), Math.Abs((p - Center).Dot(Axes(1)))))
-            _fit = 0.45F / Math.Max(ext, 0.001F)
+            _fit = 0.45F / Math.Max(ext, 0.001F) * CSng(Math.Tan(FieldViewAngle * Math.PI / 360) / Math.Tan(Math.PI / 12))
         End Sub
 
         Private Function Project(p As Vector, w As Integer, h As Integer, ByRef depth As Single) As PointF
