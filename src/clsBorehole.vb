@@ -81,10 +81,10 @@ Public Class clsBorehole
 
             strBlock = strBlock & Me.Title & vbCrLf
             strBlock = strBlock & Me.Depth & vbCrLf
-            ' GWL, test depths and layer thicknesses are divided by Previous_Vert_Scale, while
-            ' Depth and the coordinates are written as stored.
+            ' GWL, Z, test depths and layer thicknesses are divided by Previous_Vert_Scale, while
+            ' Depth, X and Y are written as stored.
             strBlock = strBlock & Me.GWL / Previous_Vert_Scale & vbCrLf
-            strBlock = strBlock & Me.X & "|" & Me.Y & "|" & Me.Z & "|" & Me.Azimuth & "|" & Me.Plunge & vbCrLf
+            strBlock = strBlock & Me.X & "|" & Me.Y & "|" & Me.Z / Previous_Vert_Scale & "|" & Me.Azimuth & "|" & Me.Plunge & vbCrLf
             'user data
             If Me.UserData.Count > 0 Then strBlock = strBlock & makeCollectionstring(Me.UserData) & vbCrLf
 

@@ -8,8 +8,6 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private grp_gridlines As New Collection
-
     Private Sub SaveScreenshot()
         With GetSaveDialog()
             .InitialDirectory = Application.StartupPath
@@ -172,11 +170,8 @@ Partial Public Class frmMain
                     ApplyVisibility(_entities, .Value)
                 Case 6
                     mySceneProps.GridlinesTrans = .Value
-                    ApplyVisibility(grp_gridlines, .Value)
+                    ApplyVisibility(_gridPolygons, .Value)
                 Case 7
-                    mySceneProps.LegendTrans = .Value
-                    'do nothing
-                Case 8
                     mySceneProps.GIindexTrans = .Value
                     ApplyVisibility(_cachedWaterSurface, .Value)
             End Select
@@ -271,7 +266,7 @@ Partial Public Class frmMain
                     If Me.tvSections.Nodes.Count > 0 Then Me.tvSections.Nodes(0).Checked = mySceneProps.Profiles
                 Case 6
                     mySceneProps.Gridlines = e.Item.Checked
-                    ApplyVisibility(grp_gridlines, mySceneProps.Gridlines)
+                    ApplyVisibility(_gridPolygons, mySceneProps.Gridlines)
                 Case 7
                     mySceneProps.GIindex = e.Item.Checked
                     Me._primaryLegend.Visible = e.Item.Checked
@@ -324,7 +319,7 @@ Partial Public Class frmMain
 
         ApplyVisibility(_fieldTestEntities, mySceneProps.FieldTests)
         ApplyVisibility(_entities, mySceneProps.Profiles)
-        ApplyVisibility(grp_gridlines, mySceneProps.Gridlines)
+        ApplyVisibility(_gridPolygons, mySceneProps.Gridlines)
         ApplyVisibility(_cachedWaterSurface, mySceneProps.GIindex)
     End Sub
     Private Sub OnShowViewClick(ByVal d As Object, ByVal e As System.EventArgs)

@@ -225,6 +225,10 @@ Partial Public Class frmMain
         Viewer.Camera.Magnification = 1
     End Sub
 
+    Private Sub OnViewComboChanged(sender As System.Object, e As System.EventArgs) Handles cmbView.SelectedIndexChanged
+        If cmbView.SelectedIndex = 1 Then OnPerspectiveViewClick(sender, e) Else OnIsoViewClick(sender, e)
+    End Sub
+
     Private Sub OnExportPdfClick(sender As System.Object, e As System.EventArgs) Handles mnu3DPDF.Click, btn3DPDF.Click
         Try
             ' An empty path stops here, before any folder or DXF is created.

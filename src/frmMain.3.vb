@@ -165,19 +165,8 @@ Partial Public Class frmMain
                 ' fourth and fifth fields.
                 Dim CollarX As Single = Val(Line.Split("|")(0))
                 Dim CollarY As Single = Val(Line.Split("|")(1))
-                Dim CollarZ As Single
-
-                'If the current veritcal scale is the same as the previous imported Vislog file verticalscale
-                If mdlVisLog.Previous_Vert_Scale = mySceneProps.VerticalScale Then
-                    'Elevation is the same as the text file value
-                    CollarZ = Val(Line.Split("|")(2))
-                Else
-
-                    'reset elevation to previous vislog verticalscale.  The vislog source file could be imported into VisLog using one verticalscale, then another file, then back to the first
-                    'so we have to adjust for previous verticalscales
-                    CollarZ = Val(Line.Split("|")(2)) / mdlVisLog.Previous_Vert_Scale * mySceneProps.VerticalScale
-
-                End If
+                ' The file holds Z unscaled, like the other values.
+                Dim CollarZ As Single = Val(Line.Split("|")(2)) * mySceneProps.VerticalScale
 
 
                 'if the header contains azimuth and plunge info
@@ -311,8 +300,8 @@ Partial Public Class frmMain
         'close the streamreader
         s.Close()
 
-        ' Stored so the next import can rescale file elevations. With previous scale 2, new scale
-        ' 4 and file Z 20, the collar becomes 40.
+        ' Stored so that the info grid, the borehole editor and MakeBlock divide the scaled
+        ' values by it.
         mdlVisLog.Previous_Vert_Scale = mySceneProps.VerticalScale
 
         'Check to see if we can draw boreholes in a cross section.  If borehole crosses each other then ask the user if they want to create

@@ -27,10 +27,10 @@ Partial Public Class frmMain
                     With myTestholes(k)
                         dgInfo.SetData(1, 1, .Depth)
                         ' A GWL of -1 marks a missing water table and is shown as "no data".
-                        dgInfo.SetData(2, 1, IIf(.GWL = -1, "no data", .GWL))
+                        dgInfo.SetData(2, 1, IIf(.GWL = -1, "no data", .GWL / Previous_Vert_Scale))
                         dgInfo.SetData(3, 1, .X)
                         dgInfo.SetData(4, 1, .Y)
-                        dgInfo.SetData(5, 1, .Z)
+                        dgInfo.SetData(5, 1, .Z / Previous_Vert_Scale)
                         ' A FieldTests array with one entry or fewer counts as having no lithology
                         ' data.
                         dgInfo.SetData(6, 1, IIf(.FieldTests.Length <= 1, "none", "connected"))

@@ -227,7 +227,8 @@ Partial Public Class frmMain
                 .Transparency = mySceneProps.ProfilesTrans
 
                 'create cylinderdoors
-                If DoPoly003 Then
+                ' A face left with two points (no matched layer to end it on) gets no side triangles.
+                If DoPoly003 AndAlso .Vertices.Length > 2 Then
                     Dim V1, V2 As New Vector
 
                     V1 = .GetCenter() + New Vector(.Normal.X * TestholeRadiusC, .Normal.Y * TestholeRadiusC, .Normal.Z * TestholeRadiusC)

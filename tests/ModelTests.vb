@@ -11,7 +11,10 @@ Public Class ModelTests
     <Fact>
     Public Sub OpeningAModelDrawsItsBoreholesLayersSurfacesAndProfiles()
         Dim f = NewMainWindow()
-        Dim shown = Answering(Sub() Run(f, "LoadVislogFile", WriteModel("open.VLG")))
+        Dim model = WriteModel("open.VLG")
+        ' BH3's layers match none of BH2's, so the section between them has a face on two points.
+        IO.File.WriteAllText(model, IO.File.ReadAllText(model).Replace("3|CL" & vbCrLf & "6|SM", "3|ML" & vbCrLf & "6|ROCK"))
+        Dim shown = Answering(Sub() Run(f, "LoadVislogFile", model))
         Assert.Empty(shown)
         Assert.Equal({"BH1", "BH2", "BH3"}, mdlVisLog.myTestholes.Select(Function(t) t.Title))
         Assert.Equal(3, f.tvBoreholes.Nodes(0).Nodes.Count)
@@ -58,6 +61,11 @@ Public Class ModelTests
         Dim f = NewMainWindow()
         Run(f, "LoadVislogFile", WriteModel("tosave.VLG"))
         f.txtVerScale.Text = "2"
+        Run(f, "ReimportWithDefaults") : Run(f, "ReimportWithDefaults")
+        Dim bh1 = Function() {mdlVisLog.myTestholes(0).Z, mdlVisLog.myTestholes(0).BotPoint.Z}
+        Assert.Equal({100.0F, 80}, bh1())
+        Answering(Sub() Run(f, "OpenBoreholesDialog"), Sub(d) Run(d, "OnSaveAndCloseClick", Nothing, EventArgs.Empty))
+        Assert.Equal({100.0F, 80}, bh1())
         f.lvProps.Items(1).Checked = False
         f.tvSections.Nodes(0).Nodes(0).Nodes(2).Remove()
         mdlVisLog.myProject.JobTitle = "Harbour" : mdlVisLog.myProject.Client = "City"
@@ -75,6 +83,7 @@ Public Class ModelTests
         Assert.Equal("CITY", mdlVisLog.myProject.Client)
         Assert.Equal("FIRST LINE" & vbCrLf & "SECOND LINE" & vbCrLf, mdlVisLog.myProject.Remarks)
         Assert.Equal({"BH1", "BH2", "BH3"}, mdlVisLog.myTestholes.Select(Function(t) t.Title))
+        Assert.Equal({100.0F, 80}, bh1())
     End Sub
 
     <Fact>

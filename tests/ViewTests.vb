@@ -10,6 +10,10 @@ Public Class ViewTests
         Return f
     End Function
 
+    Private Shared Function GridFaces(ByVal f As frmMain) As IEnumerable(Of Entity)
+        Return f.Viewer.GetEntityArray().Where(Function(x) If(x.Name, "").StartsWith("Grid_Poly"))
+    End Function
+
     <Fact>
     Public Sub HidingTestholesKeepsTheirNamesAndGroundSurfaceAndGIIndexExcludeEachOther()
         Dim f = OpenModel()
@@ -26,6 +30,11 @@ Public Class ViewTests
         f.lvProps.Items(0).Checked = True
         Assert.False(f.lvProps.Items(7).Checked)
         Assert.False(mdlVisLog.mySceneProps.GIindex)
+        Assert.Equal(0, GridFaces(f).Count(Function(x) x.Visible))
+        f.lvProps.Items(6).Checked = True
+        Assert.Equal(3, GridFaces(f).Count(Function(x) x.Visible))
+        f.lvProps.Items(6).Checked = False
+        Assert.Equal(0, GridFaces(f).Count(Function(x) x.Visible))
     End Sub
 
     <Fact>
@@ -42,6 +51,15 @@ Public Class ViewTests
         Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
         Assert.Equal(120, mdlVisLog.mySceneProps.TestholesTrans)
         Assert.True(f.Viewer.GetEntityArray().OfType(Of CylinderWithTexture).All(Function(c) c.Transparency = 120))
+        f.lvProps.SelectedItems.Clear()
+        f.lvProps.Items(7).Selected = True
+        f.propTrackbar.Value = 91
+        Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
+        Assert.Equal(91, mdlVisLog.mySceneProps.GIindexTrans)
+        f.lvProps.Items(6).Checked = True
+        f.propTrackbar.Value = 100
+        Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
+        Assert.Equal(3, GridFaces(f).Count(Function(x) x.Visible AndAlso x.Transparency = 100))
     End Sub
 
     <Fact>
@@ -73,14 +91,27 @@ Public Class ViewTests
     <Fact>
     Public Sub SelectingABoreholeFillsTheInfoGrid()
         Dim f = OpenModel()
-        mdlVisLog.myTestholes(1).GWL = -1
+        f.txtVerScale.Text = "2"
+        Run(f, "ReimportWithDefaults")
         f.tvBoreholes.SelectedNode = f.tvBoreholes.Nodes(0).Nodes(1)
+        Run(f, "ShowSelectedBorehole")
+        Assert.Equal({4.0F, 51}, {CSng(f.dgInfo.GetData(2, 1)), CSng(f.dgInfo.GetData(5, 1))})
+        mdlVisLog.myTestholes(1).GWL = -1
         Run(f, "ShowSelectedBorehole")
         Assert.Equal("BH2 properties", CStr(f.dgInfo.GetData(0, 1)))
         Assert.Equal(12, CSng(f.dgInfo.GetData(1, 1)))
         Assert.Equal("no data", CStr(f.dgInfo.GetData(2, 1)))
         Assert.Equal(130, CSng(f.dgInfo.GetData(3, 1)))
         Assert.Equal("connected", CStr(f.dgInfo.GetData(6, 1)))
+    End Sub
+
+    <Fact>
+    Public Sub TheViewComboSetsTheView()
+        Dim f = OpenModel()
+        f.cmbView.SelectedIndex = 0
+        Assert.Equal({"Orthogonal View", "ORTHOGONAL"}, {f.lblView.Text, f.Viewer.View.ToString()})
+        f.cmbView.SelectedIndex = 1
+        Assert.Equal({"Perspective View", "PERSPECTIVE"}, {f.lblView.Text, f.Viewer.View.ToString()})
     End Sub
 
     <Fact>
