@@ -90,9 +90,11 @@ Partial Public Class frmMain
                 If TempLine1 = "[SCENE PROPERTIES]" Then Exit Do
             Loop
 
-            ' Scene lines have the form "KEY:value,transparency".
+            ' Scene lines have the form "KEY:value,transparency". File names are taken from the
+            ' line as written (TempLine2), since file names keep their letter case.
             Do While Not .EndOfStream
-                TempLine1 = .ReadLine.Trim.ToUpper
+                TempLine2 = .ReadLine.Trim
+                TempLine1 = TempLine2.ToUpper
                 Select Case TempLine1.Split(":")(0)
                     Case "GROUND SURFACE"
                         mySceneProps.GroundSurface = TempLine1.Split(":")(1).Split(",")(0)
@@ -122,16 +124,16 @@ Partial Public Class frmMain
                         mySceneProps.GIindex = TempLine1.Split(":")(1).Split(",")(0)
                         mySceneProps.GIindexTrans = TempLine1.Split(":")(1).Split(",")(1)
                     Case "GROUPINGLIBRARY"
-                        ' The library name comes from the file and is joined to the library
-                        ' folder. It is used only if it still resolves inside that folder.
-                        Dim sLibraryFolder As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\Zalvafen\VisLog\1.5\"
-                        Dim sLibraryPath As String = sLibraryFolder & TempLine1.Split(":")(1)
-                        If IsInsideFolder(sLibraryFolder, sLibraryPath) Then
+                        ' The library name comes from the file and is joined to the folder where
+                        ' the soil groups manager keeps its libraries. It is used only if it
+                        ' resolves inside that folder and exists there.
+                        Dim sLibraryFolder As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\"
+                        Dim sLibraryPath As String = sLibraryFolder & TempLine2.Split(":")(1)
+                        If IsInsideFolder(sLibraryFolder, sLibraryPath) AndAlso File.Exists(sLibraryPath) Then
                             mySceneProps.DefaultGroupingLibrary = sLibraryPath
                         End If
                     Case "VIEW"
-                        ' The file name is taken from the file's own line, before it was upper-cased.
-                        Dim sViewFileName As String = File.ReadLines(lpcstrFN).First(Function(s) s.Trim.ToUpper = TempLine1).Trim.Split(":")(1).Split(",")(0)
+                        Dim sViewFileName As String = TempLine2.Split(":")(1).Split(",")(0)
                         Dim sViewBase As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
                         ' The view file name is joined to the application data folder. It is
                         ' restored only if it resolves inside that folder and exists.
@@ -226,9 +228,12 @@ Partial Public Class frmMain
         strModelFilename = lpcstrFN
         lblFilePath.Text = strModelFilename
 
-        ' The wait cursor is cleared before the import starts.
+        ' The wait cursor is cleared before the import starts, which draws with the model's
+        ' grouping library.
         Me.Cursor = Cursors.Default
+        _flagTwo = True
         ImportVislogFile(strSourceFile, True)
+        _flagTwo = False
 		
 	End Function
 

@@ -82,6 +82,27 @@ Public Class GroupingOptionsTests
     End Sub
 
     <Fact>
+    Public Sub ALibrarySavedInTheManagerIsDrawnAtOnceAndAModelReopensWithIt()
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("grouped.VLG"))
+        Answering(Sub() Run(f, "OpenGroupingDialog"), Sub(d)
+                                                          Dim g = CType(d, frmGrouping)
+                                                          Run(g, "LoadLibrary", DefaultGroups)
+                                                          ClassRow(g, "CL")("Group") = "SILT"
+                                                          g.cmbLibraries.Text = Path.Combine(AppData, "Site Lib.spgl")
+                                                          Answering(Sub() g.btnSave.PerformClick(), Reply(DialogResult.OK))
+                                                      End Sub)
+        Dim cl = Function() CType(mdlVisLog.SoilTypes("CL"), mdlVisLog.SoilType).Grouping.Title
+        Assert.Equal("SILT", cl())
+        f.strModelFilename = Path.Combine(AppData, "grouped saved.VLG")
+        Run(f, "SaveModelFile", True)
+        Dim reopened = NewMainWindow()
+        Assert.Equal("Clay", cl())
+        Assert.Empty(Answering(Sub() Run(reopened, "LoadVislogFile", f.strModelFilename)))
+        Assert.Equal("SILT", cl())
+    End Sub
+
+    <Fact>
     Public Sub PatternImagesAreTakenFromTheImagesFolderOnly()
         Dim f = OpenManager()
         Run(f, "LoadLibrary", DefaultGroups)
