@@ -19,13 +19,15 @@ openers() {
 }
 
 # The user's application-data folder (company, product and version of the program) and the
-# folders the program writes into, with the user's copies of the soil list and default library.
+# folders the program writes into, with the user's copies of the soil list and default library
+# and the 3D PDF dialog's starting legend picture (a blank placeholder).
 install_user_files() {
   local data=$HOME/.config/VisLog/VisLog/1.5
   mkdir -p "$data/Temp" "$data/tmp" "$data/VisLog" "$data/Zalvafen/VisLog/1.5"
   [ -f "$data/SoilsList.dat" ] || cp src/Data/SoilsList.dat "$data/SoilsList.dat"
   [ -f "$data/VisLog/Groups.xml" ] || cp src/Data/DefaultGroupes.txt "$data/VisLog/Groups.xml"
   [ -f "$data/Default.spgl" ] || cp src/Data/DefaultGroupes.txt "$data/Default.spgl"
+  [ -f "$data/CadLegend.jpg" ] || cp src/Data/CadLegend.jpg "$data/CadLegend.jpg"
 }
 
 case "${1:-}" in

@@ -9,9 +9,9 @@ Public Class frmGoogleEarth
 
 
    Private Sub frmGoogleEarth_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-      ' This runs on every close, Cancel included, so _Trans always follows the slider. Hex does
-      ' not pad: 200 gives "C8" but 15 gives "F".
-      _Trans = Hex(trTransparency.Value)
+      ' This runs on every close, Cancel included, so _Trans always follows the slider. Two hex
+      ' digits: 200 gives "C8" and 15 gives "0F".
+      _Trans = Hex(trTransparency.Value).PadLeft(2, "0"c)
 
       ' Loading reads the section from Me.Text, so these keys are only found again while the form
       ' title stays exactly this string.

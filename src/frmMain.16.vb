@@ -78,10 +78,8 @@ Partial Public Class frmMain
             _BBCx /= i
             _BBCy /= i
 
-            sw.Write("</Document></kml>")
-
             Dim GE_point As String = FormatCoordinates(_BBCx, _BBCy, 0)
-            Dim theView As String = "<LookAt><longitude>" & GE_point.Split(",")(0) & "</longitude><latitude>" & GE_point.Split(",")(1) & "</latitude><altitude>0</altitude><roll>0</roll><tilt>" & GeoAltitude & "</tilt><range>" & GE_Tilt & "</range><heading>" & GeoAltitude & "</heading></LookAt>"
+            Dim theView As String = "<LookAt><longitude>" & GE_point.Split(",")(0) & "</longitude><latitude>" & GE_point.Split(",")(1) & "</latitude><altitude>0</altitude><roll>0</roll><tilt>" & GE_Tilt & "</tilt><range>" & GeoAltitude & "</range><heading>0</heading></LookAt>"
 
             sw.WriteLine(theView.Replace("0", 0))
 
@@ -96,7 +94,6 @@ Partial Public Class frmMain
                 sw.WriteLine("<color>" & myTextureColor & "</color><fill>1</fill><outline>0</outline>")
                 sw.WriteLine("</PolyStyle></Style>")
             Next
-            sw.WriteLine("</Document></kml>")
 
             For Each ent As Entity In _entities
                 If TypeOf ent Is PolygonWithTexture Then
@@ -123,18 +120,14 @@ Partial Public Class frmMain
                 End If
             Next
 
-            sw.WriteLine("</Document></kml>")
-
             sw.WriteLine("<GroundOverlay><name>Legend</name><visibility>1</visibility><Icon><href>legend.png</href></Icon><overlayXY x=""0"" y=""1"" xunits=""fraction"" yunits=""fraction""/><screenXY x=""50"" y=""50"" xunits=""pixels"" yunits=""pixels""/><rotationXY x=""0"" y=""0"" xunits=""fraction"" yunits=""fraction""/><size x=""0"" y=""0"" xunits=""fraction"" yunits=""fraction""/></GroundOverlay>")
             For i = 0 To 360 Step 60
-                sw.WriteLine("<Folder><name>Legend #" & IIf(i = 0, 1, 4) & "</name><Placemark><styleUrl>#000000</styleUrl>" & theView.Replace("0", CInt(i)) & "</Placemark>")
+                sw.WriteLine("<Folder><name>Legend #" & IIf(i = 0, 1, 4) & "</name><Placemark><styleUrl>#000000</styleUrl>" & theView.Replace("<heading>0<", "<heading>" & i & "<") & "</Placemark></Folder>")
             Next
-            sw.WriteLine("</Folder>")
             'Make legend
 
             System.IO.File.Copy(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\legend.png", My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & My.Application.Info.Title & "\" & "legend.png", True)
             AssetCatalog.ImageResources.getLegend().Save((My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\" & My.Application.Info.Title & "\legend.png").Replace("\"c, IO.Path.DirectorySeparatorChar))
-            sw.WriteLine("</Document></kml>")
 
             sw.WriteLine("<Style id=""000000"">")
             sw.WriteLine("<IconStyle>")
@@ -143,6 +136,7 @@ Partial Public Class frmMain
             sw.WriteLine("</Icon>")
             sw.WriteLine("</IconStyle>")
             sw.WriteLine("</Style>")
+            sw.WriteLine("<ScreenOverlay>")
             sw.WriteLine("<overlayXY x=""0"" y=""1"" xunits=""fraction"" yunits=""fraction""/>")
             sw.WriteLine("<screenXY x=""50"" y=""50"" xunits=""pixels"" yunits=""pixels""/>")
             sw.WriteLine("<rotationXY x=""0"" y=""1"" xunits=""fraction"" yunits=""fraction""/>")
@@ -163,7 +157,7 @@ Partial Public Class frmMain
             sw.WriteLine("<size x=""0"" y=""0"" xunits=""fraction"" yunits=""fraction""/>")
             sw.WriteLine("</ScreenOverlay>")
 
-            sw.WriteLine("</Folder></Document></kml>")
+            sw.WriteLine("</Document></kml>")
             ' Close flushes the writer. It must come before Process.Start, so the program
             ' registered for .kml files reads the complete file. Mono does not hand a document to
             ' the system's opener, so xdg-open is started with it.
@@ -281,9 +275,9 @@ Partial Public Class frmMain
             ' groups give 25 * 4 + 5 = 105. The last box ends at 3 * 25 + 25 = 100, which leaves a
             ' 5-pixel margin.
             legendHeight = (25 * (count + 1)) + 5
-            ' Stored as "width,height" for the 3D PDF export, which reads it as LegendSize. It
+            ' Stored as "height|width" for the 3D PDF export, which reads it as LegendSize. It
             ' stays unset until DrawLegend has run.
-            picLegend.Tag = picLegend.Width & "," & legendHeight
+            picLegend.Tag = legendHeight & "|" & picLegend.Width
 
             'This is to save legend as an image
             On Error Resume Next

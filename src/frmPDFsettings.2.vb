@@ -14,7 +14,7 @@ Public Class frmPDFsettings
             ' Tag holds the legend path that WriteRegisterfile stores as ProjectLegendTitle. If
             ' this file is missing, FromFile throws and the footer keeps "not set".
             picLEGEND.Tag = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\CadLegend.jpg"
-            picLEGEND.Image = Image.FromFile(picLEGEND.Tag)
+            picLEGEND.Image = Image.FromFile(picLEGEND.Tag.Replace("\", IO.Path.DirectorySeparatorChar))
             picLEGEND.SizeMode = PictureBoxSizeMode.StretchImage
             txtFooter.Text = "Document created on " + Today.Date.ToLongDateString + "."
         Catch Ex As Exception

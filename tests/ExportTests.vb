@@ -88,7 +88,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub GoogleEarthGetsAKmlWithABoreholePlacemarkAtEachConvertedPosition()
+    Public Sub GoogleEarthGetsOneKmlDocumentWithBoreholesAtTheirConvertedPositionsSectionsAndLegendViews()
         Dim f = OpenModel()
         Dim log = Environment.GetEnvironmentVariable("VISLOG_OPENER_LOG")
         IO.File.Delete(log)
@@ -104,15 +104,13 @@ Public Class ExportTests
         Dim kml = opened.Split({vbLf}, StringSplitOptions.None).First(Function(l) l.EndsWith(".kml")).Substring(9)
         Assert.Equal(Path.Combine(AppData, Path.GetFileName(Path.GetDirectoryName(kml)), "export.kml"), kml)
         Assert.True(IO.File.Exists(Path.Combine(Path.GetDirectoryName(kml), "legend.png")))
-        Dim doc As XElement
-        Using r = Xml.XmlReader.Create(kml)
-            r.MoveToContent()
-            doc = XElement.Load(r.ReadSubtree())
-        End Using
-        Dim marks = doc.Descendants().Where(Function(e) e.Name.LocalName = "Placemark").ToList()
-        Assert.Equal({"BH1", "BH2", "BH3"}, marks.Select(Function(m) m.Elements().First().Value))
+        Dim all = XDocument.Load(kml).Descendants().ToList()
+        Dim named = Function(n As String) all.Where(Function(e) e.Name.LocalName = n)
+        Assert.Equal({"BH1", "BH2", "BH3"}, named("Point").Select(Function(p) p.Parent.Elements().First().Value))
+        Assert.Equal(CType(Field(f, "_entities"), IEnumerable).OfType(Of PolygonWithTexture).Count(), named("Polygon").Count())
+        Assert.Equal({"0", "0", "60", "120", "180", "240", "300", "360"}, named("heading").Select(Function(e) e.Value))
         ' Easting 100, northing 200 in zone 10N, worked out apart from the program.
-        Dim first = marks(0).Descendants().First(Function(e) e.Name.LocalName = "coordinates").Value.Split(","c)
+        Dim first = named("Placemark").First().Descendants().First(Function(e) e.Name.LocalName = "coordinates").Value.Split(","c)
         Assert.Equal(-127.48785, Double.Parse(first(0), Globalization.CultureInfo.InvariantCulture), 4)
         Assert.Equal(0.001803877, Double.Parse(first(1), Globalization.CultureInfo.InvariantCulture), 6)
     End Sub
@@ -128,25 +126,17 @@ Public Class ExportTests
         Finally
             My.Computer.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\SimLab Soft")
         End Try
-        ' The settings dialog and the message its Load shows may be seen in either order: Build is
-        ' pressed once the message is gone.
-        Dim answer As Action(Of Form) = Sub(d)
-                                            If TypeOf d IsNot frmPDFsettings Then d.DialogResult = DialogResult.OK : Return
-                                            Dim t As New Timer With {.Interval = 200}
-                                            AddHandler t.Tick, Sub()
-                                                                   If Application.OpenForms.Cast(Of Form).Last() IsNot d Then Return
-                                                                   t.Stop()
-                                                                   CType(d, frmPDFsettings).btnBuild.PerformClick()
-                                                               End Sub
-                                            t.Start()
-                                        End Sub
-        Dim shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty), answer, answer)
-        Assert.Contains("CadLegend.jpg", String.Join(";", shown))
+        My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\VTSimLabComposer", False)
+        Dim shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty), Sub(d) CType(d, frmPDFsettings).btnBuild.PerformClick())
+        Assert.Contains("Document created on", Assert.Single(shown))
         Assert.True(IO.File.Exists(Path.Combine(AppData, "tmp.dxf")))
         Dim text = WaitForText(record, Function(t) t.Split({"== call"}, StringSplitOptions.None).Length = 3, 100, 200)
         Assert.Contains("[-run] [" & AppData & "\Register.sre] [-actions] [" & AppData & "\Temp\SimLabStates.cs]", text)
         Assert.Contains("<value name=""ProjectType""", text)
         Assert.Contains("StateScript_Line14", text)
+        ' The legend drawn with its title alone is 30 pixels high.
+        Assert.Contains("""ProjectLegendHeight""" & vbLf & "type=""string"">30<", text)
+        Assert.Contains("""ProjectLegendWidth""" & vbLf & "type=""string"">" & f.picLegend.Width & "<", text)
     End Sub
 
     <Fact>

@@ -105,7 +105,9 @@ Public Module MainWindow
         For Each d In {"Zalvafen/VisLog/1.5", "Temp", "tmp", "VisLog"}
             Directory.CreateDirectory(Path.Combine(AppData, d))
         Next
-        File.Copy(Path.Combine(Application.StartupPath, "SoilsList.dat"), Path.Combine(AppData, "SoilsList.dat"), True)
+        For Each d In {"SoilsList.dat", "CadLegend.jpg"}
+            File.Copy(Path.Combine(Application.StartupPath, d), Path.Combine(AppData, d), True)
+        Next
         VisLog.mdlVisLog.SoilTypes.Clear()
         VisLog.mdlVisLog.PopulateSoilTypes()
         VisLog.mdlVisLog.mySceneProps = New VisLog.SceneProps With {.DefaultGroupingLibrary = Path.Combine(Application.StartupPath, "DefaultGroupes.txt")}
