@@ -51,7 +51,9 @@ Module Extra
         ' A missing help file or topic is silently ignored.
         On Error Resume Next
 
-        Help.ShowHelp(obj, Application.StartupPath & "\BurnTool_" & Help_Language & ".chm", HelpNavigator.TopicId, strID)
+        Dim helpFile As String = Application.StartupPath & "\BurnTool_" & Help_Language & ".chm"
+        ' Mono's Help.ShowHelp does nothing, so there the file and its topic go to the system's opener.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """ms-its:" & helpFile.Replace("\", "/") & "::/" & strID & """") Else Help.ShowHelp(obj, helpFile, HelpNavigator.TopicId, strID)
 
     End Sub
 

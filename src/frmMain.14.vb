@@ -30,6 +30,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnPrintPreviewClicked(sender As Object, e As EventArgs) Handles btnPrint.Click, mnuPrint.Click
+        ' Mono previews a document only once, so each preview gets a new one with the same settings.
+        Me.PrintDocument = New System.Drawing.Printing.PrintDocument With {.DefaultPageSettings = Me.PrintDocument.DefaultPageSettings}
+        AddHandler Me.PrintDocument.PrintPage, AddressOf Me.OnPrintPageDrawRotatedImages
         Dim myPage As New PageSetupDialog()
 
         myPage.AllowOrientation = False

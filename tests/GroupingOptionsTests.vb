@@ -97,6 +97,16 @@ Public Class GroupingOptionsTests
     End Sub
 
     <Fact>
+    Public Sub TheHelpButtonHandsTheHelpFileAndTheManagersTopicToTheSystemsOpener()
+        Dim log = Environment.GetEnvironmentVariable("VISLOG_OPENER_LOG")
+        File.Delete(log)
+        Dim f = OpenManager()
+        Run(f, "frmGrouping_HelpButtonClicked", f, New ComponentModel.CancelEventArgs)
+        f.Close()
+        Assert.Equal("xdg-open ms-its:" & Application.StartupPath & "/BurnTool_en.chm::/Grouping_Library", WaitForText(log, Function(t) t <> "").Trim())
+    End Sub
+
+    <Fact>
     Public Sub SavedOptionsRedrawTheSceneInTheChosenBackgroundAndKeepTheChosenTexture()
         Dim f = NewMainWindow(), opt As frmOptions = Nothing
         Run(f, "LoadVislogFile", WriteModel("options.VLG"))
