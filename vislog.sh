@@ -19,8 +19,9 @@ openers() {
 }
 
 # The user's application-data folder (company, product and version of the program) and the
-# folders the program writes into, with the user's copies of the soil list and default library
-# and the empty model that New loads.
+# folders the program writes into, with the user's copies of the soil list and default library,
+# the empty model that New loads and the 3D PDF dialog's starting legend picture (a blank
+# placeholder).
 install_user_files() {
   local data=$HOME/.config/VisLog/VisLog/1.5
   mkdir -p "$data/Temp" "$data/tmp" "$data/VisLog" "$data/Zalvafen/VisLog/1.5"
@@ -28,6 +29,7 @@ install_user_files() {
   [ -f "$data/VisLog/Groups.xml" ] || cp src/Data/DefaultGroupes.txt "$data/VisLog/Groups.xml"
   [ -f "$data/Default.spgl" ] || cp src/Data/DefaultGroupes.txt "$data/Default.spgl"
   cp src/Data/Models/Empty.VLG "$data/tmp/Empty.VLG"
+  [ -f "$data/CadLegend.jpg" ] || cp src/Data/CadLegend.jpg "$data/CadLegend.jpg"
 }
 
 case "${1:-}" in
