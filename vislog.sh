@@ -1,9 +1,10 @@
 #!/usr/bin/env bash
 # VisLog's two commands:
 #   bash vislog.sh test            builds everything and runs the tests under Xvfb
-#   bash vislog.sh start [file]    puts the user's data files in place as an installer would, then
+#   bash vislog.sh start [args]    puts the user's data files in place as an installer would, then
 #                                  starts the program under Xvfb, or on $DISPLAY when it is set
-#                                  (a .VLG model given opens at start)
+#                                  (args go to the program, which loads only those that end with a
+#                                  hidden string, so a .VLG model given does not open)
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
@@ -50,5 +51,5 @@ case "${1:-}" in
     if [ -n "${DISPLAY:-}" ]; then mono src/bin/Debug/net48/VisLog.exe "$@"
     else xvfb-run -a -s "-screen 0 1280x1024x24" mono src/bin/Debug/net48/VisLog.exe "$@"; fi
     ;;
-  *) echo "usage: bash vislog.sh test | start [model.VLG]" >&2; exit 2 ;;
+  *) echo "usage: bash vislog.sh test | start [args]" >&2; exit 2 ;;
 esac

@@ -82,8 +82,8 @@ Public Class clsBorehole
             strBlock = strBlock & Me.Title & vbCrLf
             strBlock = strBlock & Me.Depth & vbCrLf
             ' GWL, Z, test depths and layer thicknesses are divided by Previous_Vert_Scale, while
-            ' Depth, X and Y are written as stored.
-            strBlock = strBlock & Me.GWL / Previous_Vert_Scale & vbCrLf
+            ' Depth, X and Y are written as stored, and so is the -1 of a hole with no water level.
+            strBlock = strBlock & IIf(Me.GWL = -1, -1, Me.GWL / Previous_Vert_Scale) & vbCrLf
             strBlock = strBlock & Me.X & "|" & Me.Y & "|" & Me.Z / Previous_Vert_Scale & "|" & Me.Azimuth & "|" & Me.Plunge & vbCrLf
             'user data
             If Me.UserData.Count > 0 Then strBlock = strBlock & makeCollectionstring(Me.UserData) & vbCrLf

@@ -205,7 +205,7 @@ Partial Public Class frmBoreholes
                     Call .AddFieldTest(0, 0, Row - 1)
                 End If
 
-                .FieldTests(Row - 1).Depth = Val(dgSPT.Rows(Row)(0))
+                .FieldTests(Row - 1).Depth = Val(dgSPT.Rows(Row)(0)) * Previous_Vert_Scale
                 .FieldTests(Row - 1).Value = Val(dgSPT.Rows(Row)(1))
             End With
 

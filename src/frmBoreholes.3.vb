@@ -20,7 +20,7 @@ Partial Public Class frmBoreholes
             For i = 1 To dgSPT.Rows.Count - 1
                 ' Rows with an empty first column are skipped. Slot i - 1 stays in step with grid
                 ' row i.
-                If Not dgSPT.Rows(i)(0) Is Nothing Then objBH.AddFieldTest(Val(dgSPT.Rows(i)(0)), CSng(dgSPT.Rows(i)(1)), i - 1)
+                If Not dgSPT.Rows(i)(0) Is Nothing Then objBH.AddFieldTest(Val(dgSPT.Rows(i)(0)) * Previous_Vert_Scale, CSng(dgSPT.Rows(i)(1)), i - 1)
             Next i
             objBH = Nothing
         End If

@@ -33,12 +33,6 @@ Partial Public Class frmMain
 		
         Me.Cursor = Cursors.WaitCursor
         TxtFile = New System.IO.StreamReader(lpcstrFN)
-        strSatImageFile = ""
-        ' The project and scene settings are reset before parsing, so keys missing from the file
-        ' keep defaults rather than values from an earlier model.
-        Previous_Vert_Scale = 1 'Default
-        myProject = New Project(False)
-        mySceneProps.ClearObjects()
 
         With TxtFile
             Do While Not .EndOfStream
@@ -64,6 +58,13 @@ Partial Public Class frmMain
                         LoadVislogFile = False
                         Exit Function
                     End If
+                    ' Once the version is accepted, the project and scene settings are reset, so
+                    ' keys missing from the file keep defaults rather than values from an earlier
+                    ' model, while a refused file leaves the open model as it was.
+                    strSatImageFile = ""
+                    Previous_Vert_Scale = 1 'Default
+                    myProject = New Project(False)
+                    mySceneProps.ClearObjects()
                 End If
                 ' Expected form: "VERTICAL SCALE|scale,diameter,field tests scale".
                 If TempLine1.Split("|")(0) = "VERTICAL SCALE" Then
@@ -126,11 +127,14 @@ Partial Public Class frmMain
                     Case "GROUPINGLIBRARY"
                         ' The library name comes from the file and is joined to the folder where
                         ' the soil groups manager keeps its libraries. It is used only if it
-                        ' resolves inside that folder and exists there.
+                        ' resolves inside that folder and exists there; otherwise the model
+                        ' draws with the program's default library.
                         Dim sLibraryFolder As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\"
                         Dim sLibraryPath As String = sLibraryFolder & TempLine2.Split(":")(1)
                         If IsInsideFolder(sLibraryFolder, sLibraryPath) AndAlso File.Exists(sLibraryPath) Then
                             mySceneProps.DefaultGroupingLibrary = sLibraryPath
+                        Else
+                            mySceneProps.DefaultGroupingLibrary = New SceneProps().DefaultGroupingLibrary
                         End If
                     Case "VIEW"
                         Dim sViewFileName As String = TempLine2.Split(":")(1).Split(",")(0)

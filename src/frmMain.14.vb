@@ -57,6 +57,9 @@ Partial Public Class frmMain
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        ' Mono leaves the preview's hidden status window open, and the program ends only after all
+        ' forms close.
+        For Each frm In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().DeclaringType Is GetType(PrintControllerWithStatusDialog)).ToList() : frm.Close() : Next
     End Sub
 
     'print BH window

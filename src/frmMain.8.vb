@@ -316,7 +316,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
             With _cachedWaterSurface
                 ' When .Vertices is Nothing, the surface is not added to the viewer.
                 If .Vertices Is Nothing Then Exit Sub
-                .Transparency = mySceneProps.GroundSurfaceTrans
+                .Transparency = mySceneProps.GIindexTrans
                 .SetColorRampID(_colorRamp2.ID)
                 .SetRenderingMode(CType(1, ViewerControl.renderingMode))
             End With

@@ -294,6 +294,8 @@ Module mdlVisLog
             Dim dr2 As OleDb.OleDbDataReader
             Dim dr1 As OleDb.OleDbDataReader = sqlcmd.ExecuteReader
             ReDim userBH(0)
+            ' The database's values are unscaled, so MakeBlock writes them as they are.
+            Previous_Vert_Scale = 1
             Dim varcount, layercount As Integer
             ' Starting at -1 makes the first row index 0. With no rows, userBH keeps one
             ' Nothing element from the ReDim above.
@@ -473,6 +475,8 @@ Module mdlVisLog
 
 
         userBH = newBHs
+        ' The project's values are unscaled, so MakeBlock writes them as they are.
+        Previous_Vert_Scale = 1
 
         ' The log file is named after the project title in the user's application data folder,
         ' so "Site A" becomes "Site A.vislog".

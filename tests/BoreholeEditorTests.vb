@@ -155,6 +155,27 @@ Public Class BoreholeEditorTests
         Assert.Equal({"33"}, seven.UserData.Cast(Of String))
     End Sub
 
+    ''' <summary>At scale 2, tests typed and loaded in the editor and a hole left with no water level are saved as typed.</summary>
+    <Fact>
+    Public Sub FieldTestDepthsAndANoWaterLevelAreSavedAsTypedAtAnyScale()
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("scaled.VLG", "2"))
+        Dim tests = TextFile("scaled tests.txt", "2;19", "6;25")
+        Edit(f, Sub(b)
+                    b.dgBoreholes.Row = 1
+                    TypeRow(b, b.dgSPT, "SaveFieldTest", 3, 4, 15)
+                    b.dgBoreholes.Row = 2
+                    TypeRow(b, b.dgBoreholes, "dgBoreholes_AfterEdit", 2, Nothing, Nothing, Nothing, Nothing, Nothing, "")
+                    b.dgBoreholes.Row = 3
+                    Click(b, "LoadSptFile", ChooseFile(tests))
+                    Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
+                End Sub)
+        Dim saved = File.ReadAllText(mdlVisLog.strSourceFile)
+        Assert.Contains("3|18" & vbCrLf & "4|15" & vbCrLf, saved)
+        Assert.Contains("BH2" & vbCrLf & "12" & vbCrLf & "-1" & vbCrLf, saved)
+        Assert.Contains("2|19" & vbCrLf & "6|25" & vbCrLf, saved)
+    End Sub
+
     <Fact>
     Public Sub DeletedClearedAndHiddenLayersTestsAndBoreholesStayOutOfTheSavedModel()
         Dim f = NewMainWindow()

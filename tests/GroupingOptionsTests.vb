@@ -82,7 +82,7 @@ Public Class GroupingOptionsTests
     End Sub
 
     <Fact>
-    Public Sub ALibrarySavedInTheManagerIsDrawnAtOnceAndAModelReopensWithIt()
+    Public Sub ALibrarySavedInTheManagerIsDrawnAtOnceAModelReopensWithItAndOneSavedWithTheDefaultDrawsWithTheDefault()
         Dim f = NewMainWindow()
         Run(f, "LoadVislogFile", WriteModel("grouped.VLG"))
         Answering(Sub() Run(f, "OpenGroupingDialog"), Sub(d)
@@ -100,6 +100,11 @@ Public Class GroupingOptionsTests
         Assert.Equal("Clay", cl())
         Assert.Empty(Answering(Sub() Run(reopened, "LoadVislogFile", f.strModelFilename)))
         Assert.Equal("SILT", cl())
+        File.Copy(DefaultGroups, Path.Combine(AppData, "VisLog", "Groups.xml"), True)
+        Dim withDefault = WriteModel("default groups.VLG")
+        File.WriteAllText(withDefault, File.ReadAllText(withDefault).Replace("VIEW:None", "VIEW:None" & vbCrLf & "GROUPINGLIBRARY:Groups.xml"))
+        Assert.Empty(Answering(Sub() Run(reopened, "LoadVislogFile", withDefault)))
+        Assert.Equal("Clay", cl())
     End Sub
 
     <Fact>

@@ -130,10 +130,10 @@ Public Module MainWindow
     End Sub
 
     ''' <summary>A model file as SaveModelFile writes it, holding three boreholes in one section.</summary>
-    Public Function WriteModel(ByVal name As String) As String
+    Public Function WriteModel(ByVal name As String, Optional ByVal scale As String = "1") As String
         Dim file As String = Path.Combine(AppData, name)
         IO.File.WriteAllText(file, String.Join(vbCrLf, {"[PROJECT PROPERTIES]", "VISLOG VERSION", "FILE VERSION:1.5.0.0",
-            "VERTICAL SCALE|1,0.5,0.2", "JOB TITLE|Test site", "", "[SCENE PROPERTIES]", "GROUND SURFACE:True,255",
+            "VERTICAL SCALE|" & scale & ",0.5,0.2", "JOB TITLE|Test site", "", "[SCENE PROPERTIES]", "GROUND SURFACE:True,255",
             "WATER SURFACE:True,200", "BOTTOM SURFACE:True,255", "TESTHOLES:True,255", "FIELD TESTS:True,255",
             "PROFILES:True,255", "GRIDLINES:False,255", "LEGEND:False,255", "GI INDEX:False,255", "VIEW:None", "",
             "[HOLE TABLE]", "S1|0,1,2", "", "[MATERIAL LIBRARY]", "FILL:", "",

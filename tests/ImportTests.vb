@@ -6,8 +6,9 @@ Imports VisLog
 Public Class ImportTests
 
     <Fact>
-    Public Sub AGintProjectImportsAndDrawsItsBoreholes()
+    Public Sub AGintProjectImportsWithItsOwnValuesWhateverTheScaleOfTheOpenModelAndDrawsItsBoreholes()
         Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("scale two.VLG", "2"))
         Dim gpj = Path.Combine(AppData, "Site.gpj")
         File.WriteAllLines(gpj, {"PROJECT|Riverside Site", "HOLE|BH-1|8|2.5|445000|5028000|61.2", "LAYER|0|1.5|CL", "LAYER|1.5|5|SM",
             "LAYER|5|8|ROCK", "SPT|1|12", "SPT|3|25", "HOLE|BH-2|6|3.1|445030|5028020|62", "LAYER|0|6|SP", "HOLE|BH-3|5||||", "LAYER|0|5|CL"})
@@ -16,7 +17,9 @@ Public Class ImportTests
         Assert.Equal(AppData & "\Riverside Site.vislog", f.lblFilePath.Text)
         Assert.Equal({"BH-1", "BH-2", "BH-3"}, f.tvBoreholes.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
         Dim a = mdlVisLog.myTestholes(0), c = mdlVisLog.myTestholes(2)
-        Assert.Equal({2.5F, 445000.0F, 5028000.0F, 61.2F}, {a.GWL, a.X, a.Y, a.Z})
+        Assert.Contains("BH-1" & vbCrLf & "8" & vbCrLf & "2.5" & vbCrLf & "445000|5028000|61.2|0|0" & vbCrLf & "18190" & vbCrLf & "1|12", File.ReadAllText(mdlVisLog.strSourceFile))
+        Assert.Contains("1.5|CL" & vbCrLf & "3.5|SM", File.ReadAllText(mdlVisLog.strSourceFile))
+        Assert.Equal({5.0F, 445000.0F, 5028000.0F, 122.4F}, {a.GWL, a.X, a.Y, a.Z})
         Assert.Equal({"CL", "SM", "ROCK"}, a.Layers.Select(Function(l) l.SoilClass))
         Assert.Equal({12.0F, 25.0F}, a.FieldTests.Select(Function(t) t.TestValue))
         Assert.Equal({-1.0F, 0, 0, 0}, {c.GWL, c.X, c.Y, c.Z})

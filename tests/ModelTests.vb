@@ -87,12 +87,15 @@ Public Class ModelTests
     End Sub
 
     <Fact>
-    Public Sub AModelOfANewerVersionIsRefused()
+    Public Sub AModelOfANewerVersionIsRefusedAndTheOpenModelStaysAsItWas()
         Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("open before.VLG", "2"))
         Dim file = Path.Combine(AppData, "newer.VLG")
         IO.File.WriteAllText(file, "[PROJECT PROPERTIES]" & vbCrLf & "VISLOG VERSION" & vbCrLf & "FILE VERSION:99.9" & vbCrLf)
         Dim shown = Answering(Sub() Assert.False(CBool(Run(f, "LoadVislogFile", file))), Reply(DialogResult.OK))
         Assert.Contains("not supported", String.Join(";", shown))
+        Assert.Equal(2, mdlVisLog.Previous_Vert_Scale)
+        Assert.Equal("TEST SITE", mdlVisLog.myProject.JobTitle)
     End Sub
 
 End Class

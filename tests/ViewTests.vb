@@ -52,10 +52,12 @@ Public Class ViewTests
         Assert.Equal(120, mdlVisLog.mySceneProps.TestholesTrans)
         Assert.True(f.Viewer.GetEntityArray().OfType(Of CylinderWithTexture).All(Function(c) c.Transparency = 120))
         f.lvProps.SelectedItems.Clear()
+        f.lvProps.Items(7).Checked = True
         f.lvProps.Items(7).Selected = True
         f.propTrackbar.Value = 91
         Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
         Assert.Equal(91, mdlVisLog.mySceneProps.GIindexTrans)
+        Assert.Equal(91, CType(Field(f, "_cachedWaterSurface"), Entity).Transparency)
         f.lvProps.Items(6).Checked = True
         f.propTrackbar.Value = 100
         Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
