@@ -96,7 +96,7 @@ End Module
 
 ''' <summary>
 ''' The main window as the program starts it, without showing it (its Load runs the trial's
-''' dialogs): the user's soil list and the folders the program writes into are in place, the soil
+''' dialogs): the user's soil list, default library and the folders the program writes into are in place, the soil
 ''' types and the default grouping library are loaded, and both trees have their root.
 ''' </summary>
 Public Module MainWindow
@@ -108,6 +108,7 @@ Public Module MainWindow
         For Each d In {"SoilsList.dat", "CadLegend.jpg"}
             File.Copy(Path.Combine(Application.StartupPath, d), Path.Combine(AppData, d), True)
         Next
+        If Not File.Exists(Path.Combine(AppData, "VisLog", "Groups.xml")) Then File.Copy(Path.Combine(Application.StartupPath, "DefaultGroupes.txt"), Path.Combine(AppData, "VisLog", "Groups.xml"))
         VisLog.mdlVisLog.SoilTypes.Clear()
         VisLog.mdlVisLog.PopulateSoilTypes()
         VisLog.mdlVisLog.mySceneProps = New VisLog.SceneProps With {.DefaultGroupingLibrary = Path.Combine(Application.StartupPath, "DefaultGroupes.txt")}
