@@ -55,6 +55,11 @@ Partial Public Class frmBoreholes
                 End If
                 .Azimuth = Val(dgBoreholes.Rows(i + 1)(6))
                 .Plunge = Val(dgBoreholes.Rows(i + 1)(7))
+                ' The user fields are the cells from column 8 on; empty cells are left out.
+                .UserData = New Collection
+                For j As Integer = 8 To dgBoreholes.Cols.Count - 1
+                    If dgBoreholes.Rows(i + 1)(j) IsNot Nothing Then .UserData.Add(dgBoreholes.Rows(i + 1)(j))
+                Next
             End With
 
         Catch ex As Exception
@@ -154,7 +159,7 @@ Partial Public Class frmBoreholes
                 ' Row - 1.
                 If .Layers(Row - 1) Is Nothing Then
                     ' ADD NEW LAYER
-                    Call .AddLayer(dThick, sText, Row - 1)
+                    Call .AddLayer(dThick * mySceneProps.VerticalScale, sText, Row - 1)
                 Else
                     ' UPDATE LAYER
                     .Layers(Row - 1).Thickness = dThick * mySceneProps.VerticalScale
@@ -178,9 +183,9 @@ Partial Public Class frmBoreholes
         Dim dTotalDepth As Single
         Dim i As Integer
         For i = 1 To dgSoilLayers.Rows.Count - 1
-            ' Sums the thickness column as typed, before vertical scaling. For example, 1.5, 2 and
-            ' 0.5 show "Depth: 4".
-            If dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)) IsNot Nothing Then dTotalDepth += Val(dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)))
+            ' Sums the thickness column of the shown rows as typed, before vertical scaling. For
+            ' example, 1.5, 2 and 0.5 show "Depth: 4".
+            If dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)) IsNot Nothing And dgSoilLayers.Rows(i).Visible Then dTotalDepth += Val(dgSoilLayers.Rows(i)(StringTable.StringTable.GetString(6502)))
         Next
         lblTotalDepth.Text = StringTable.StringTable.GetString(6510) & dTotalDepth '"Depth: "
 
@@ -368,7 +373,7 @@ Partial Public Class frmBoreholes
         With userBH(dgBoreholes.Row - 1)
             ' Clears every slot, then re-adds each row with a thickness at index row - 1, so the
             ' array follows the grid order after a move, insert, delete or clear. Rows with no
-            ' thickness leave their slot Nothing.
+            ' thickness leave their slot Nothing, and a hidden row's layer stays hidden.
             Array.Clear(.Layers, 0, .Layers.Length)
 
             For i = 1 To dgSoilLayers.Rows.Count - 1
@@ -376,6 +381,7 @@ Partial Public Class frmBoreholes
                     ' Here the grid thickness is multiplied by VerticalScale, e.g. 2 with scale
                     ' 1.5 is stored as 3.
                     .AddLayer(Val(dgSoilLayers.Rows(i)(0)) * mySceneProps.VerticalScale, dgSoilLayers.Rows(i)(1), i - 1)
+                    .Layers(i - 1).Visible = dgSoilLayers.Rows(i).Visible
                 End If
             Next
 

@@ -19,8 +19,9 @@ Partial Public Class frmBoreholes
             Array.Clear(objBH.FieldTests, 0, objBH.FieldTests.Length)
             For i = 1 To dgSPT.Rows.Count - 1
                 ' Rows with an empty first column are skipped. Slot i - 1 stays in step with grid
-                ' row i.
+                ' row i, and a hidden row's test stays hidden.
                 If Not dgSPT.Rows(i)(0) Is Nothing Then objBH.AddFieldTest(Val(dgSPT.Rows(i)(0)) * Previous_Vert_Scale, CSng(dgSPT.Rows(i)(1)), i - 1)
+                If objBH.FieldTests(i - 1) IsNot Nothing Then objBH.FieldTests(i - 1).Visible = dgSPT.Rows(i).Visible
             Next i
             objBH = Nothing
         End If
@@ -50,7 +51,7 @@ Partial Public Class frmBoreholes
             dgSPT.Rows.Remove(dgSPT.Row)
             LoadFieldTests()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -140,12 +141,14 @@ nextone:
         Dim i As Short
 
         If MsgBox("Are you sure to transform the entire site?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
-
+        ' A blank box counts as 1, so that axis is unchanged.
+        If txt_Alpha.Text.Trim = "" Then txt_Alpha.Text = 1
+        If txt_Beta.Text.Trim = "" Then txt_Beta.Text = 1
+        If txt_Gamma.Text.Trim = "" Then txt_Gamma.Text = 1
 
         For i = 1 To dgBoreholes.Rows.Count - 1
             If dgBoreholes.GetData(i, 1) Is Nothing = True Then GoTo nextone
-            ' Scaling is about the origin. For example, x 200 with Alpha 1.5 gives 300. A blank
-            ' box gives 0.
+            ' Scaling is about the origin. For example, x 200 with Alpha 1.5 gives 300.
             dgBoreholes.SetData(i, 2, Val(dgBoreholes.GetData(i, 2)) * Val(txt_Alpha.Text))
             dgBoreholes.SetData(i, 3, Val(dgBoreholes.GetData(i, 3)) * Val(txt_Beta.Text))
             dgBoreholes.SetData(i, 4, Val(dgBoreholes.GetData(i, 4)) * Val(txt_Gamma.Text))

@@ -64,7 +64,7 @@ Partial Public Class frmBoreholes
     End Sub
 
     Private Sub LoadSptFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadTests.Click
-        Dim Input As IO.StreamReader
+        Dim Input As IO.StreamReader = Nothing
         Dim line As String = ""
         Dim Delim As String
         Dim lngIndex As Integer = 1
@@ -81,15 +81,18 @@ Partial Public Class frmBoreholes
             'Inlezen van de boorgatinformatie
             Do While Input.EndOfStream = False
                 line = Input.ReadLine.Trim()
+                If line = "" Then Continue Do
 
                 ' Each check overrides the ones before it, so a line with several separators
-                ' splits on the double quote first, then comma, space, tab and finally semicolon.
+                ' splits on comma first, then space, tab, semicolon and finally the double quote,
+                ' and quotes around values are stripped unless the line splits on them.
                 ' A line with none of them keeps the separator chosen for the previous line.
+                If line.Contains(Chr(34)) Then Delim = Chr(34)
                 If line.Contains(";") Then Delim = ";"
                 If line.Contains(ChrW(9)) Then Delim = ChrW(9)
                 If line.Contains(" ") Then Delim = " "
                 If line.Contains(",") Then Delim = ","
-                If line.Contains(Chr(34)) Then Delim = Chr(34)
+                If Delim <> Chr(34) Then line = line.Replace(Chr(34), "")
 
                 ' Row 0 is the header row, so the first line read lands in grid row 1.
                 lngIndex += 1
@@ -99,10 +102,11 @@ Partial Public Class frmBoreholes
                 Me.dgSPT.Rows(lngIndex - 1)(1) = line.Split(Delim)(1)
             Loop
             FillChartFromGrid()
-            Input.Close()
             LoadFieldTests()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If Input IsNot Nothing Then Input.Close()
         End Try
     End Sub
 
@@ -120,37 +124,45 @@ Partial Public Class frmBoreholes
         If Me.dlgOpen.FileName = "" Then Exit Sub
 
         Input = New IO.StreamReader(Me.dlgOpen.FileName)
-        line = ""
+        Try
+            line = ""
 
-        Delim = ";"
-        Me.dgSoilLayers.Rows.Count = 1
-        'Inlezen van de boorgatinformatie
-        Do While Input.EndOfStream = False
-            line = Input.ReadLine.Trim()
+            Delim = ";"
+            Me.dgSoilLayers.Rows.Count = 1
+            'Inlezen van de boorgatinformatie
+            Do While Input.EndOfStream = False
+                line = Input.ReadLine.Trim()
+                If line = "" Then Continue Do
 
-            If line.Contains(";") Then Delim = ";"
-            If line.Contains(ChrW(9)) Then Delim = ChrW(9)
-            If line.Contains(" ") Then Delim = " "
-            If line.Contains(",") Then Delim = ","
-            If line.Contains(Chr(34)) Then Delim = Chr(34)
+                ' As for field tests: quotes around values are stripped unless the line splits on them.
+                If line.Contains(Chr(34)) Then Delim = Chr(34)
+                If line.Contains(";") Then Delim = ";"
+                If line.Contains(ChrW(9)) Then Delim = ChrW(9)
+                If line.Contains(" ") Then Delim = " "
+                If line.Contains(",") Then Delim = ","
+                If Delim <> Chr(34) Then line = line.Replace(Chr(34), "")
 
-            lngIndex += 1
-            Me.dgSoilLayers.Rows.Count = lngIndex
+                lngIndex += 1
+                Me.dgSoilLayers.Rows.Count = lngIndex
 
-            With Me.dgSoilLayers.Rows(lngIndex - 1)
-                .Item(0) = line.Split(Delim)(0)
-                .Item(1) = line.Split(Delim)(1)
-                'checken of bestand bestaat. Als ja, als cell zetten
-                If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath) Then
-                    Me.dgSoilLayers.SetCellImage(lngIndex - 1, 2, _
-                            Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath))
-                End If
-                .Item(3) = mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.Title
-            End With
-        Loop
-        Input.Close()
-        ' After the layers are loaded, the selected borehole is rebuilt from all three grids.
-        Me.ReadBoreholeFromGrid()
+                With Me.dgSoilLayers.Rows(lngIndex - 1)
+                    .Item(0) = line.Split(Delim)(0)
+                    .Item(1) = line.Split(Delim)(1)
+                    'checken of bestand bestaat. Als ja, als cell zetten
+                    If System.IO.File.Exists(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath) Then
+                        Me.dgSoilLayers.SetCellImage(lngIndex - 1, 2, _
+                                Image.FromFile(Application.StartupPath & "" & mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.TextureFilePath))
+                    End If
+                    .Item(3) = mdlVisLog.SoilTypes(line.Split(Delim)(1)).Grouping.Title
+                End With
+            Loop
+            ' After the layers are loaded, the selected borehole is rebuilt from all three grids.
+            Me.ReadBoreholeFromGrid()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        Finally
+            Input.Close()
+        End Try
     End Sub
 
 #End Region
@@ -204,7 +216,9 @@ Partial Public Class frmBoreholes
                 If Not Me.dgSoilLayers.Rows.Item(intSbox).Item(0) Is Nothing And _
                     Not Me.dgSoilLayers.Rows.Item(intSbox).Item(0) Is Nothing Then
                     ' The layer index is the grid row minus the header, so row 1 becomes layer 0.
-                    .AddLayer(Me.dgSoilLayers.Rows.Item(intSbox).Item(0), _
+                    ' Thicknesses and test depths are stored at the vertical scale, as the grids
+                    ' show them divided by it.
+                    .AddLayer(Me.dgSoilLayers.Rows.Item(intSbox).Item(0) * Previous_Vert_Scale, _
                         Me.dgSoilLayers.Rows(intSbox).Item(1), intSbox - 1)
                 End If
             Next
@@ -213,8 +227,9 @@ Partial Public Class frmBoreholes
             For intLBox = 1 To Me.dgSPT.Rows.Count - 1
                 If Not Me.dgSPT.Rows.Item(intLBox).Item(0) Is Nothing And _
                        Not Me.dgSPT.Rows.Item(intLBox).Item(0) Is Nothing Then
-                    .AddFieldTest(Me.dgSPT.Rows.Item(intLBox).Item(0), _
+                    .AddFieldTest(Me.dgSPT.Rows.Item(intLBox).Item(0) * Previous_Vert_Scale, _
                             Me.dgSPT.Rows.Item(intLBox).Item(1), intLBox - 1)
+                    .FieldTests(intLBox - 1).Visible = Me.dgSPT.Rows.Item(intLBox).Visible
                 End If
             Next
 
@@ -387,11 +402,15 @@ Partial Public Class frmBoreholes
                 strData = Chr(34)
             End If
 
-            ' A numeric second field marks a data row. Any other line is treated as the title row,
-            ' and the last such line wins.
+            ' A line with fewer than two fields, such as an empty line, is skipped. A numeric second
+            ' field marks a data row. Any other line is treated as the title row, and the last such
+            ' line wins.
+            If strLine.Split(strData).Length < 2 Then Continue Do
             If IsNumeric(strLine.Split(strData)(1)) Then
                 If strLine.Split(strData).Length > Me.dgBoreholes.Cols.Count Then
-                    For i As Integer = 8 To strLine.Split(strData).Length - 1
+                    ' Adds a column for each field past the last one, named after its user field.
+                    For i As Integer = Me.dgBoreholes.Cols.Count To strLine.Split(strData).Length - 1
+                        Me.dgBoreholes.Cols.Count += 1
                         Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Name = "User_" & (i - 7)
                         Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Caption = Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Name
                     Next

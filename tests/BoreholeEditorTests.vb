@@ -60,9 +60,9 @@ Public Class BoreholeEditorTests
         Assert.Equal(source, File.ReadAllText(mdlVisLog.strSourceFile))
         Assert.Equal({"BH1", "BH2", "BH3"}, Titles())
 
-        Dim boreholes = TextFile("one.txt", "Title,Depth,X,Y,Z,GWL,Azimuth,Plunge", "BH9,8,110,220,48,2,0,0")
-        Dim layers = TextFile("layers.txt", "2,FILL", "3,CL")
-        Dim tests = TextFile("tests.txt", "1;11", "2.5;19", "4;30")
+        Dim boreholes = TextFile("one.txt", "Title,Depth,X,Y,Z,GWL,Azimuth,Plunge,Rig", "BH9,8,110,220,48,2,0,0,7", "")
+        Dim layers = TextFile("layers.txt", """2"",""FILL""", "3,CL")
+        Dim tests = TextFile("tests.txt", "1;11", """2.5"",""19""", "4;30")
         Dim shown = Edit(f, Sub(b)
                                 Click(b, "LoadBoreholesFile", ChooseFile(boreholes))
                                 b.dgBoreholes.Row = 1
@@ -89,6 +89,7 @@ Public Class BoreholeEditorTests
         Assert.Equal({"BH9", "BHA", "BHB"}, f.tvBoreholes.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
         Dim nine = mdlVisLog.myTestholes(0), a = mdlVisLog.myTestholes(1), bhb = mdlVisLog.myTestholes(2)
         Assert.Equal({"CL", "SM"}, nine.Layers.Select(Function(l) l.SoilClass))
+        Assert.Equal({"7"}, nine.UserData.Cast(Of String))
         Assert.Equal({12.0F, -1, 140, 205, 52}, {a.Depth, a.GWL, a.X, a.Y, a.Z})
         Assert.Equal({"FILL", "CL"}, a.Layers.Select(Function(l) l.SoilClass))
         Assert.Equal({52.0F, 50, 47}, {a.Layers(0).Z1, a.Layers(1).Z1, a.Layers(1).Z2})
@@ -140,11 +141,14 @@ Public Class BoreholeEditorTests
         mdlVisLog.strSourceFile = model
         mdlVisLog.myProject.JobTitle = "P"
         f.ImportVislogFile(model)
-        Dim boreholes = TextFile("two.txt", "Title;Depth;X;Y;Z;GWL;Azimuth;Plunge;SPT", "BH7;6;100;200;50;;0;0;33", "BH8;7;120;230;51;2;0;0;44")
+        Dim boreholes = TextFile("two.txt", "Title;Depth;X;Y;Z;GWL;Azimuth;Plunge;SPT", "BH7;6;100;200;50;;0;0;33", "", "BH8;7;120;230;51;2;0;0;44")
         Dim layers = TextFile("layers.txt", "1;CL", "5;SM")
+        Dim unknown = TextFile("unknown soil.txt", "1;CL", "2;XX")
         Edit(f, Sub(b)
                     Click(b, "LoadBoreholesFile", ChooseFile(boreholes))
                     b.dgBoreholes.Row = 1
+                    Click(b, "LoadSoilLayersFile", ChooseFile(unknown), Reply(DialogResult.OK))
+                    File.WriteAllText(unknown, "")
                     Click(b, "LoadSoilLayersFile", ChooseFile(layers))
                     Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
                 End Sub)
@@ -153,25 +157,36 @@ Public Class BoreholeEditorTests
         Assert.Equal({"CL", "SM"}, seven.Layers.Select(Function(l) l.SoilClass))
         Assert.Equal(-1, seven.GWL)
         Assert.Equal({"33"}, seven.UserData.Cast(Of String))
+        Assert.Equal({"44"}, mdlVisLog.myTestholes(1).UserData.Cast(Of String))
     End Sub
 
-    ''' <summary>At scale 2, tests typed and loaded in the editor and a hole left with no water level are saved as typed.</summary>
+    ''' <summary>
+    ''' At scale 2, tests and layers typed and loaded in the editor and a hole left with no water
+    ''' level are saved as typed.
+    ''' </summary>
     <Fact>
-    Public Sub FieldTestDepthsAndANoWaterLevelAreSavedAsTypedAtAnyScale()
+    Public Sub FieldTestsLayersAndANoWaterLevelAreSavedAsTypedAtAnyScale()
         Dim f = NewMainWindow()
         Run(f, "LoadVislogFile", WriteModel("scaled.VLG", "2"))
         Dim tests = TextFile("scaled tests.txt", "2;19", "6;25")
+        Dim layers = TextFile("scaled layers.txt", "4;SM")
         Edit(f, Sub(b)
                     b.dgBoreholes.Row = 1
                     TypeRow(b, b.dgSPT, "SaveFieldTest", 3, 4, 15)
+                    Click(b, "LoadSoilLayersFile", ChooseFile(layers))
                     b.dgBoreholes.Row = 2
                     TypeRow(b, b.dgBoreholes, "dgBoreholes_AfterEdit", 2, Nothing, Nothing, Nothing, Nothing, Nothing, "")
+                    TypeRow(b, b.dgSoilLayers, "SaveSoilLayer", 4, 2)
+                    b.dgBoreholes.Row = 3
+                    b.dgBoreholes.Row = 2
+                    Answering(Sub() TypeRow(b, b.dgSoilLayers, "SaveSoilLayer", 4, Nothing, "SM"))
                     b.dgBoreholes.Row = 3
                     Click(b, "LoadSptFile", ChooseFile(tests))
                     Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
                 End Sub)
         Dim saved = File.ReadAllText(mdlVisLog.strSourceFile)
-        Assert.Contains("3|18" & vbCrLf & "4|15" & vbCrLf, saved)
+        Assert.Contains("3|18" & vbCrLf & "4|15" & vbCrLf & "18258" & vbCrLf & "4|SM" & vbCrLf, saved)
+        Assert.Contains("7|SP" & vbCrLf & "2|SM" & vbCrLf, saved)
         Assert.Contains("BH2" & vbCrLf & "12" & vbCrLf & "-1" & vbCrLf, saved)
         Assert.Contains("2|19" & vbCrLf & "6|25" & vbCrLf, saved)
     End Sub
@@ -191,6 +206,8 @@ Public Class BoreholeEditorTests
                     Click(b, "ClearSptGrid")
                     b.dgSoilLayers.Row = 2
                     Answering(Sub() Run(b, "dgSoilLayers_KeyDown", b.dgSoilLayers, New KeyEventArgs(Keys.Delete Or Keys.Shift)), yes)
+                    b.dgSoilLayers.Row = 1
+                    Click(b, "MoveSoilLayerDown")
                     b.dgBoreholes.Row = 3
                     Click(b, "DeleteBorehole", yes)
                     Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
@@ -202,6 +219,20 @@ Public Class BoreholeEditorTests
         Assert.Equal({18.0F}, one.FieldTests.Select(Function(t) t.TestValue))
         Assert.Equal({"FILL", "SP"}, two.Layers.Select(Function(l) l.SoilClass))
         Assert.Equal({0.0F}, two.FieldTests.Select(Function(t) t.TestValue))
+    End Sub
+
+    ''' <summary>Scaling the site: a box left blank leaves its axis as it is.</summary>
+    <Fact>
+    Public Sub ScalingTheSiteLeavesTheAxisOfABlankBoxAsItIs()
+        Dim f = NewMainWindow()
+        Run(f, "LoadVislogFile", WriteModel("scale.VLG"))
+        Edit(f, Sub(b)
+                    b.txt_Alpha.Text = "2" : b.txt_Beta.Text = "" : b.txt_Gamma.Text = ""
+                    Answering(Sub() Run(b, "ScaleBoreholes", b.lnkScale, Nothing), Reply(DialogResult.Yes))
+                    Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
+                End Sub)
+        Dim one = mdlVisLog.myTestholes(0)
+        Assert.Equal({200.0F, 200, 50}, {one.X, one.Y, one.Z})
     End Sub
 
 End Class

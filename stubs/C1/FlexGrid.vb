@@ -234,6 +234,9 @@ Namespace C1.Win.C1FlexGrid
                 Return g.ColumnCount
             End Get
             Set(ByVal value As Integer)
+                ' Mono gives the new-row line no cell for a column added while the current cell is
+                ' on that line, so the current cell leaves it first.
+                If g.CurrentCell IsNot Nothing AndAlso g.CurrentCell.RowIndex = g.NewRowIndex Then g.CurrentCell = Nothing
                 While g.ColumnCount < value
                     g.Columns.Add("Column" & g.ColumnCount, "")
                 End While
