@@ -83,7 +83,7 @@ Public Class SceneProps
         newObj.Type = strType
         newObj.Title = IIf(strTitle = "", newObj.Type, strTitle)
         newObj.ExternalFilePath = StrFilePath
-        newObj.GeometricalObject = geoObj
+        If Not geoObj Is Nothing Then newObj.GeometricalObject = geoObj
         ' SceneObject is a structure, so the collection holds a boxed copy, and later changes to
         ' newObj do not reach Objects.
         Me.Objects.Add(newObj)

@@ -170,12 +170,16 @@ Partial Public Class frmAddObjects
         colorTemp = Nothing
 
         Dim aux As String = ""
-        ' The value cell of the grid's last row carries Tag "cor" only after a colour was
-        ' confirmed in the colour dialog. Otherwise the object gets the inverse of the scene
-        ' background colour.
-        If dgProps.Rows(dgProps.Rows.Count - 1).Cells(1).Tag = "cor" Then
+        ' The value cell of a colour row ("Cor", "Cor da face") carries Tag "cor" only after a
+        ' colour was confirmed in the colour dialog; the last such row gives the colour.
+        ' Otherwise the object gets the inverse of the scene background colour.
+        Dim cor As DataGridViewRow = dgProps.Rows(dgProps.Rows.Count - 1)
+        For Each r As DataGridViewRow In dgProps.Rows
+            If r.Cells(1).Tag = "cor" Then cor = r
+        Next
+        If cor.Cells(1).Tag = "cor" Then
             'Setar cor
-            colorTemp = dgProps.Rows(dgProps.Rows.Count - 1).Cells(1).Style.BackColor
+            colorTemp = cor.Cells(1).Style.BackColor
         Else
             'Inverter cor
             Dim c As Color = color.FromName(mySceneProps.BackgroundColor)
@@ -250,12 +254,13 @@ Partial Public Class frmAddObjects
                 p1 = ParseVector(dgProps.Rows(2).Cells(1).Value)
 
                 Dim dx, dy, dz As Single
-                ' The sizes are absolute, and p0 is kept as the origin, so the box always extends
-                ' in the positive directions from p0. Example: p0 = (5,0,0) and p1 = (2,3,1) give
-                ' sizes 3, 3, 1 and a box from x = 5 to 8.
+                ' The sizes are absolute, and the origin is the smaller of the two points'
+                ' coordinates, so the box spans the two points. Example: p0 = (5,0,0) and p1 =
+                ' (2,3,1) give sizes 3, 3, 1 and a box from x = 2 to 5.
                 dx = Math.Abs(p0.X - p1.X)
                 dy = Math.Abs(p0.Y - p1.Y)
                 dz = Math.Abs(p0.Z - p1.Z)
+                p0 = New VTPackage.Geometry.Vector(Math.Min(p0.X, p1.X), Math.Min(p0.Y, p1.Y), Math.Min(p0.Z, p1.Z))
                 mySceneProps.AddObject(type, dgProps.Rows(0).Cells(1).Value, "", Me.CreateBox(dx, dy, dz, p0, False, colorTemp))
 
             Case 6
@@ -300,6 +305,7 @@ Partial Public Class frmAddObjects
                     s = dr.ReadLine.Trim
                     If s <> "GRID ASCII" Then
                         MsgBox("File format not supported. Please select a Grid file in ASCII format.")
+                        dr.Close()
                         Exit Sub
                     End If
 
@@ -338,9 +344,10 @@ Partial Public Class frmAddObjects
                                 c(i) = x0 + i / m * (y0 - x0)
                                 zarray(i) = Val(s.Split(" ")(k))
                             Next
-                        Else
-                            ' A row's points are added only when a blank line follows it. Every
-                            ' add writes all m + 1 entries of c and zarray.
+                        End If
+                        If s = "" Or dr.EndOfStream Then
+                            ' A row's points are added when a blank line or the end of the file
+                            ' follows it. Every add writes all m + 1 entries of c and zarray.
                             j += 1
                             ' Worked example: with n = 2 and y limits 0 and 10, successive blank
                             ' lines place rows at y = 0, 5, 10.
@@ -456,7 +463,7 @@ Partial Public Class frmAddObjects
                     & "12 0 0" & "~" + "Texto exemplo" & "~" & "Vermelho|Amarelo|Azul|Verde|Preto|Branco|Laranja" & "~" & "Texto" & "~" & Application.StartupPath & "\Icons\Bookmark.ico"
 
                 Case 1
-                    defaultText = "Posicao" & "~" & "Cor" & "~" & _
+                    defaultText = "Posicao" & "~" & "Origem" & "~" & _
                     "Tamanho X" & "~Tamanho Y" & "~Tamanho Z"
 
 
@@ -642,7 +649,12 @@ Partial Public Class frmAddObjects
 
 
     Private Sub btnAddObject_Click(sender As Object, e As EventArgs) Handles btnAddObject.Click
-        AddSelectedObject()
+        Try
+            AddSelectedObject()
+        Catch ex As Exception
+            ' A value cell left empty or unreadable, such as a blank point, adds no object.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, mdlVisLog.SoftwareName)
+        End Try
         Show_List_of_Objects()
         ' Switching to a different index forces SelectedIndexChanged, which rebuilds the grid with
         ' the defaults. Assigning the current index again would not raise the event.

@@ -59,7 +59,7 @@ Public Class frmGrouping
         ' then a blank line that is skipped. SaveLibrary writes the same layout.
         Do Until sr.EndOfStream
             strType = sr.ReadLine.ToUpper
-            strGroup = sr.ReadLine
+            strGroup = sr.ReadLine & ""
             strImg = sr.ReadLine
             If strType = "7" Then
                 bHas7 = True
@@ -118,12 +118,10 @@ Public Class frmGrouping
                 Dim StrGr As String = CStr(Me.dgSoilTypes.Rows(i)("Group"))
                 If Not StrGr Is Nothing And Not Me.dgSoilTypes.Rows(i)("Class Title") Is Nothing Then
                     Me.dgSoilTypes.Rows(i)("ClassTitleInGroup") = ""
-                    ' ComboList.Contains is a plain substring test on the "|" list, so group "1"
-                    ' counts as present when the list is "10|2". Any class whose group is missing
-                    ' or already "7" is moved to "7", marked "not in a group" and stops the save.
-                    ' Rows titled "class" in any case are exempt.
-                    If (Me.dgSoilTypes.Cols("Group").ComboList.Contains(StrGr) = False Or _
-                        Me.dgSoilTypes.Rows(i)("Group") = "7") And _
+                    ' The group must be one of the "|" list's groups, so group "1" is missing when
+                    ' the list is "10|7". Any class whose group is missing is moved to "7", marked
+                    ' "not in a group" and stops the save. Rows titled "class" in any case are exempt.
+                    If Array.IndexOf(Me.dgSoilTypes.Cols("Group").ComboList.Split("|"c), StrGr) < 0 And _
                         Me.dgSoilTypes.Rows(i)("Class Title").ToString.ToLower <> "class" Then
                         Me.dgSoilTypes.Rows(i)("Group") = "7"
                         Me.dgSoilTypes.Rows(i)("ClassTitleInGroup") = "not in a group"
@@ -270,7 +268,7 @@ Public Class frmGrouping
             Exit Sub
         End If
 
-        IO.File.Delete(Me.cmbLibraries.Text)
+        If IO.File.Exists(Me.cmbLibraries.Text) Then IO.File.Delete(Me.cmbLibraries.Text)
         FillLibrariesComboList()
 
     End Sub
@@ -397,7 +395,8 @@ Public Class frmGrouping
             If MsgBox("Do you want to delete this soil class : " & CStr(Me.dgSoilTypes.GetData(Me.dgSoilTypes.Row, 0)), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
                 e.Handled = True
             Else
-                SaveSoilTypes()
+                ' Saved once the grid has removed the row.
+                Me.BeginInvoke(New MethodInvoker(AddressOf SaveSoilTypes))
             End If
         End If
     End Sub

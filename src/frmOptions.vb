@@ -101,7 +101,10 @@ Public Class frmOptions
         ' error and each failing statement is skipped, leaving myTextures unchanged.
         On Error Resume Next
         ' imgFolder is the folder loaded last, so it matches the current lstType choice.
+        Dim old As Image = picZoom.Image
         picZoom.Image = Image.FromFile(imgFolder & lvImages.SelectedItems.Item(0).Text & ".bmp")
+        ' The replaced preview is released, so its file does not stay open.
+        If Not old Is Nothing And Not old Is picZoom.Image Then old.Dispose()
 
         ' Indexes 0 to 8 follow the lstType item order. They must match the folder order in
         ' btnAddTexture_Click and in the lstType handler.
@@ -174,10 +177,14 @@ Public Class frmOptions
 
                 'rename the file if it already exist
                 If System.IO.File.Exists(Fldr & dlgOpen.SafeFileName) Then
-                    ' An existing name gets "_1" in place of a four-character extension, e.g.
-                    ' "sand.bmp" becomes "sand_1.bmp". An existing "sand_1.bmp" is overwritten by
-                    ' the copy below.
-                    Fldr = Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_1.bmp"
+                    ' An existing name gets the first free "_1", "_2", ... in place of a
+                    ' four-character extension, e.g. "sand.bmp" becomes "sand_1.bmp", or
+                    ' "sand_2.bmp" where "sand_1.bmp" exists.
+                    Dim n As Integer = 1
+                    Do While System.IO.File.Exists(Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_" & n & ".bmp")
+                        n += 1
+                    Loop
+                    Fldr = Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_" & n & ".bmp"
                 Else
                     Fldr = Fldr & dlgOpen.SafeFileName
                 End If

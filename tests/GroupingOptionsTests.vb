@@ -61,6 +61,24 @@ Public Class GroupingOptionsTests
         Assert.Equal("", ClassRow(f, "SP")("ClassTitleInGroup"))
         Assert.False(File.Exists(library))
         Assert.True(f.Visible)
+        shown = Answering(Sub() f.btnSave.PerformClick(), Reply(DialogResult.OK))
+        Assert.Contains("saved succcessfully", String.Join(";", shown))
+        Assert.Contains("SM", File.ReadAllLines(library).SkipWhile(Function(l) l <> "7").ElementAt(1).Split(","c))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheChosenLibraryAndWithNoneChosenDeletesNothing()
+        Dim library = Path.Combine(AppData, "Doomed.spgl")
+        File.Copy(DefaultGroups, library, True)
+        Dim f = OpenManager()
+        f.cmbLibraries.Text = library
+        Answering(Sub() f.btnDelete.PerformClick(), Reply(DialogResult.Yes))
+        Assert.False(File.Exists(library))
+        Assert.DoesNotContain(library, f.cmbLibraries.Items.Cast(Of String))
+        Dim count = f.cmbLibraries.Items.Count
+        f.cmbLibraries.Text = ""
+        Answering(Sub() f.btnDelete.PerformClick(), Reply(DialogResult.Yes))
+        Assert.Equal(count, f.cmbLibraries.Items.Count)
         f.Close()
     End Sub
 

@@ -32,6 +32,8 @@ Public Class SceneObjectTests
         Dim refused = Answering(Sub() Add(d, 9, "Lines"), Reply(DialogResult.OK))
         Add(d, 9, "Lines", Points("lines.txt", "100 200 40", "130 200 40", "", "100 240 55", "130 210 55"), "2")
         Add(d, 0, "110 210 60", "Note")
+        Add(d, 5, "Span", "5 0 0", "2 3 1")
+        Add(d, 7, "Grid", Points("rows.grid", "GRID ASCII", "2 2", "0 10", "0 10", "0 0", "1 2 3", "", "4 5 6", "", "7 8 9"))
         d.Dispose()
         Assert.Contains("Arquivo não selecionado", String.Join(";", refused))
         Dim listed As New List(Of String)
@@ -40,7 +42,7 @@ Public Class SceneObjectTests
                       listed.AddRange(CType(x, frmAddObjects).lstObjects.Items.Cast(Of String))
                       CType(x, frmAddObjects).btnClose.PerformClick()
                   End Sub, Reply(DialogResult.Yes))
-        Assert.Equal({"Box1", "Ball", "Mesh", "Lines", "TEXT"}, listed)
+        Assert.Equal({"Box1", "Ball", "Mesh", "Lines", "TEXT", "Span", "Grid"}, listed)
         Assert.True(other.Enabled)
         other.Close()
         Dim drawn = f.Viewer.GetEntityArray()
@@ -55,6 +57,10 @@ Public Class SceneObjectTests
         Dim note As TextEntity = mdlVisLog.mySceneProps.Objects(5).GeometricalObject(1)
         Assert.Equal("Note", note.Text)
         Assert.Equal(60, note.Location.Z)
+        Dim span = CType(mdlVisLog.mySceneProps.Objects(6), SceneProps.SceneObject).GeometricalObject.Cast(Of Entity).SelectMany(Function(e) e.Vertices)
+        Assert.Equal({2.0F, 5.0F}, {span.Min(Function(v) v.X), span.Max(Function(v) v.X)})
+        Dim grid As Entity = mdlVisLog.mySceneProps.Objects(7).GeometricalObject(1)
+        Assert.Equal(9, grid.Vertices.Distinct().Count())
     End Sub
 
     <Fact>
@@ -82,6 +88,15 @@ Public Class SceneObjectTests
         Dim asked = Answering(Sub() Run(d, "btnDelObject_Click", d.btnDelObject, EventArgs.Empty), Reply(DialogResult.Yes))
         Assert.Contains("Delete the selected object:  Ball?", String.Join(";", asked))
         Assert.Equal(1, mdlVisLog.mySceneProps.Objects.Count)
+        d.lstAddObject.SelectedIndex = 3
+        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 5)), Reply(DialogResult.OK))
+        Add(d, 3, "Pipe", "0 0 0", "0 0 5", "1", "1")
+        Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(2).GeometricalObject(1), Entity).Color.ToArgb())
+        d.lstAddObject.SelectedIndex = 1
+        Assert.Empty(Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 1))))
+        Dim blank = Answering(Sub() Add(d, 5, "Blank"), Reply(DialogResult.OK))
+        Assert.Equal(1, blank.Count)
+        Assert.Equal(2, mdlVisLog.mySceneProps.Objects.Count)
         d.Dispose()
     End Sub
 
