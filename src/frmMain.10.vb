@@ -285,8 +285,8 @@ Partial Public Class frmMain
                     trvSubNode2.Checked = True
                     _flagOne = False
                 Next
-                .ImageIndex = 1
-                .SelectedImageIndex = 1
+                trvSubNode1.ImageIndex = 1
+                trvSubNode1.SelectedImageIndex = 1
 
                 ' -- select by default only the first section
                 If NewSection Then

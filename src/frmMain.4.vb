@@ -359,8 +359,9 @@ Partial Public Class frmMain
 
         ApplyAllVisibility()
 
-        ' This runs after ApplyAllVisibility, so it is the last setting applied to _entities.
-        ApplyVisibility(_entities, mySceneProps.ProfilesTrans)
+        ' This runs after ApplyAllVisibility, so it is the last setting applied to _entities; profiles
+        ' turned off stay hidden.
+        If mySceneProps.Profiles Then ApplyVisibility(_entities, mySceneProps.ProfilesTrans)
 
     End Sub
 End Class

@@ -80,6 +80,8 @@ ErrH:
         Dim normal As Vector
         Dim rad As Single
         For i = CylIndex To myTestholes.Length - 1
+            ' Empty slots are skipped, as PlotAllFieldTests does.
+            If myTestholes(i) Is Nothing Then Continue For
             If mySceneProps.ShowBHname Then
                 labl = New TextEntity(myTestholes(i).Title)
                 ' The index suffix gives each testhole's label its own name.

@@ -271,6 +271,8 @@ Partial Public Class frmMain
                     AddTrianglePolygon(cp, Poly)
                 End If
             End With
+            Viewer.Add(Poly)
+            _entities.Add(Poly)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "CreateAreaBetweenTwoTestholes_Error")
         End Try
@@ -326,10 +328,12 @@ Partial Public Class frmMain
     Private Sub RemoveMatchingLayers(ByVal MittestholeP_i As Testhole)
         Dim ErrorCancel As Boolean
         Dim errorstringNoTexture As String
-        errorstringNoTexture = ""
 
         'Delete layers that match the layer below, or show a popup for unknown soil classes
         While True
+            ' Each pass, the rerun after the soil class dialog too, starts with no unknown classes.
+            ErrorCancel = False
+            errorstringNoTexture = ""
             Try
                 ' With fewer than two layers this loop does not run.
                 For k As Integer = 0 To MittestholeP_i.Layers.Length - 2
@@ -359,7 +363,7 @@ Partial Public Class frmMain
                 Next
 
                 ' The message only appears when at least one non-empty unknown class was found.
-                If ErrorCancel And errorstringNoTexture.Length > 2 Then
+                If ErrorCancel And errorstringNoTexture.Length > 0 Then
                     errorstringNoTexture = errorstringNoTexture.PadRight(2)
                     If MsgBox("Some soil classes does not exist in the system: " & errorstringNoTexture & "  Do you want to edit Soil Classes?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                         frmGrouping.ShowDialog()

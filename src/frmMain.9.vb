@@ -141,7 +141,7 @@ Partial Public Class frmMain
                     .Footer.Font = New Font("", 30, FontStyle.Bold, GraphicsUnit.Pixel)
                     .Footer.Text &= ""
                     .SetMaxMinValue(10, 0)
-                    Viewer.AddColorRamp(_colorRamp)
+                    Viewer.AddColorRamp(ramp)
                     .AutoUpdated = True
                 End With
 
@@ -151,11 +151,14 @@ Partial Public Class frmMain
                     values(k) = 1
                 Next
 
-                mesh.SetColorRampID(ramp.ID)
                 ramp.Update(Viewer)
                 mesh = VTPackage.Algorithm.IsoSurface.CreatefromPoints(points, values, 1)
-                mesh.Color = Color.Yellow
-                If Not mesh Is Nothing Then Viewer.Add(mesh)
+                ' The ramp and colour go on the mesh that the iso-surface returns.
+                If Not mesh Is Nothing Then
+                    mesh.SetColorRampID(ramp.ID)
+                    mesh.Color = Color.Yellow
+                    Viewer.Add(mesh)
+                End If
             Catch ex As Exception
             End Try
         End If

@@ -25,6 +25,10 @@ Public Class ModelTests
         Assert.Equal(3, Count(Of DiskWithTexture)(f) - 8)
         Assert.Equal(3, Count(Of PolygonsWithTexture)(f))
         Assert.True(Count(Of PolygonWithTexture)(f) > 0)
+        ' The face of an unmatched layer is drawn, and each surface's iso-surface keeps the ramp it adds.
+        Assert.True(f.Viewer.GetEntityArray().OfType(Of PolygonWithTexture).Any(Function(p) p.Name Is Nothing AndAlso p.Vertices.Length > 3))
+        Dim ramps = CType(Field(f.Viewer, "_ramps"), List(Of VTPackage.Utilities.ColorRamp)).Select(Function(r) r.ID)
+        Assert.Equal(3, f.Viewer.GetEntityArray().OfType(Of PolyfaceMeshWithContour).Count(Function(m) ramps.Contains(CInt(Field(m, "RampID")))))
         Assert.Equal(200, mdlVisLog.mySceneProps.WaterSurfaceTrans)
         Assert.Equal({"BH1", "BH2", "BH3"}, f.tvSections.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
     End Sub

@@ -35,6 +35,19 @@ Public Class ViewTests
         Assert.Equal(3, GridFaces(f).Count(Function(x) x.Visible))
         f.lvProps.Items(6).Checked = False
         Assert.Equal(0, GridFaces(f).Count(Function(x) x.Visible))
+        f.lvProps.Items(5).Checked = False
+        Run(f, "DrawScene", True)
+        Assert.True(CType(Field(f, "_entities"), Collection).Cast(Of Entity).All(Function(x) Not x.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownSoilClassIsListedOnceWhenThePassRunsAgainAfterTheSoilClassDialog()
+        Dim f = NewMainWindow()
+        Dim model = WriteModel("unknown.VLG")
+        IO.File.WriteAllText(model, IO.File.ReadAllText(model).Replace("6|SM", "6|ZZ"))
+        Dim shown = Answering(Sub() Run(f, "LoadVislogFile", model), Reply(DialogResult.Yes), Reply(DialogResult.Cancel), Reply(DialogResult.No))
+        Assert.Equal(3, shown.Count)
+        Assert.Contains("system: ZZ,  Do", shown(2))
     End Sub
 
     <Fact>
