@@ -31,13 +31,64 @@ Partial Public Class frmMain
                     Case 4
                         ffile.Save(.FileName, System.Drawing.Imaging.ImageFormat.Gif)
                     Case 5
-                        ffile.Save(.FileName, System.Drawing.Imaging.ImageFormat.Wmf)
+                        SaveMetafile(ffile, .FileName, False)
                     Case 6
-                        ffile.Save(.FileName, System.Drawing.Imaging.ImageFormat.Emf)
+                        SaveMetafile(ffile, .FileName, True)
                 End Select
+                ffile.Dispose()
                 Me.Cursor = Cursors.Default
             End If
         End With
+    End Sub
+
+    ''' <summary>
+    ''' GDI+ has no encoder for metafiles (asked for one, it writes a PNG), so a WMF or EMF holds the
+    ''' screenshot as one 24-bit device-independent bitmap: a placeable WMF with a StretchDIB record,
+    ''' or an EMF with a StretchDIBits record, each drawn at 96 dpi.
+    ''' </summary>
+    Private Shared Sub SaveMetafile(ByVal bmp As Bitmap, ByVal fileName As String, ByVal enhanced As Boolean)
+        Dim w As Integer = bmp.Width, h As Integer = bmp.Height, stride As Integer = (w * 3 + 3) And Not 3
+        ' The bitmap: a BITMAPINFOHEADER, then the rows from the bottom up, each padded to 4 bytes.
+        Dim dib(40 + stride * h - 1) As Byte
+        Using bw As New BinaryWriter(New MemoryStream(dib))
+            For Each v As Integer In {40, w, h, &H180001, 0, stride * h, 3780, 3780, 0, 0}
+                bw.Write(v)
+            Next
+        End Using
+        Dim data As System.Drawing.Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, w, h), System.Drawing.Imaging.ImageLockMode.ReadOnly, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+        For y As Integer = 0 To h - 1
+            System.Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, dib, 40 + (h - 1 - y) * stride, w * 3)
+        Next
+        bmp.UnlockBits(data)
+        Using bw As New BinaryWriter(File.Create(fileName))
+            If enhanced Then
+                ' EMR_HEADER (bounds in pixels, frame in 0.01 mm), EMR_STRETCHDIBITS, EMR_EOF.
+                For Each v As Integer In {1, 88, 0, 0, w - 1, h - 1, 0, 0, w * 2540 \ 96, h * 2540 \ 96, &H464D4520, &H10000, 188 + dib.Length, 3, 1, 0, 0, 0, w, h, w * 254 \ 960, h * 254 \ 960,
+                                          81, 80 + dib.Length, 0, 0, w - 1, h - 1, 0, 0, 0, 0, w, h, 80, 40, 120, dib.Length - 40, 0, &HCC0020, w, h}
+                    bw.Write(v)
+                Next
+                bw.Write(dib)
+                For Each v As Integer In {14, 20, 0, 16, 20}
+                    bw.Write(v)
+                Next
+            Else
+                ' Placeable header (key, bounding box, units an inch, checksum of its first ten
+                ' words), META_HEADER, META_STRETCHDIB, META_EOF. Sizes count 16-bit words.
+                Dim rec As Integer = (28 + dib.Length) \ 2, sum As Short = 0
+                For Each v As Short In {&HCDD7S, &H9AC6S, 0S, 0S, 0S, CShort(w), CShort(h), 96S, 0S, 0S}
+                    sum = sum Xor v
+                    bw.Write(v)
+                Next
+                bw.Write(sum)
+                bw.Write(&H90001) : bw.Write(&H300S) : bw.Write(12 + rec) : bw.Write(0S) : bw.Write(rec) : bw.Write(0S)
+                bw.Write(rec) : bw.Write(&HF43S) : bw.Write(&HCC0020) : bw.Write(0S)
+                For Each v As Short In {h, w, 0, 0, h, w, 0, 0}
+                    bw.Write(v)
+                Next
+                bw.Write(dib)
+                bw.Write(3) : bw.Write(0S)
+            End If
+        End Using
     End Sub
 
     Private Sub OnExportDxfClick(ByVal d As Object, ByVal e As System.EventArgs) Handles mnuExportDXF.Click, btnSaveDXF.Click
@@ -45,6 +96,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Overloads Sub ExportDxf(Optional ByVal IsCommandLine As Boolean = False)
+        Dim sw As TextWriter = Nothing
         Try
             With GetSaveDialog()
                 .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
@@ -64,7 +116,7 @@ Partial Public Class frmMain
                 ' This runs before writing, so the viewer stays zoomed to extents after every
                 ' export.
                 Viewer.ZoomExtents()
-                Dim sw As TextWriter = New StreamWriter(.FileName, False)
+                sw = New StreamWriter(.FileName, False)
                 DXFExporter.WriteHeader(sw)
                 Dim ents As Entity() = Viewer.GetEntityArray()
                 ' This counts only visible entities, so an unnamed layer is numbered by its place
@@ -98,6 +150,7 @@ Partial Public Class frmMain
             End With
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            If sw IsNot Nothing Then sw.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub

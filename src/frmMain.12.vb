@@ -7,7 +7,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Shows a save dialog when no model file is set yet or when DoQuestion is False, which forces
-    ''' a choice of a new file. Returns False if the user cancels the dialog.
+    ''' a choice of a new file. Returns True once the model is saved, and False if the user cancels
+    ''' the dialog or the save fails.
     ''' </summary>
     Private Function SaveModelFile(Optional ByVal DoQuestion As Boolean = True) As Boolean
 
@@ -165,6 +166,7 @@ Partial Public Class frmMain
             lblFilePath.Text = strModelFilename
 
             Me.Cursor = Cursors.Default
+            Return True
 
         Catch Except As Exception
             Me.Cursor = Cursors.Default

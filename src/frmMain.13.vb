@@ -168,8 +168,9 @@ Partial Public Class frmMain
             Do While Not .EndOfStream
                 TempLine1 = .ReadLine.Trim.ToUpper
 
-                ' A blank line ends the hole table.
+                ' A blank line or the material section's header ends the hole table.
                 If TempLine1 = "" Then Exit Do 'Exit on Whitespace
+                If TempLine1 = "[MATERIAL LIBRARY]" Then Exit Do
 
                 tvSections.Nodes(0).Nodes.Add(TempLine1.Split("|")(0))
                 tvSections.Nodes(0).Nodes(tvSections.Nodes(0).Nodes.Count - 1).Nodes.Clear()
@@ -182,8 +183,6 @@ Partial Public Class frmMain
                     tvSections.Nodes(0).Nodes(tvSections.Nodes(0).Nodes.Count - 1).Nodes(tvSections.Nodes(0).Nodes(tvSections.Nodes(0).Nodes.Count - 1).Nodes.Count - 1).Tag = TempLine2
                     tvSections.Nodes(0).Nodes(tvSections.Nodes(0).Nodes.Count - 1).Nodes(tvSections.Nodes(0).Nodes(tvSections.Nodes(0).Nodes.Count - 1).Nodes.Count - 1).ImageIndex = 0
                 Next iElement
-
-                If TempLine1 = "[MATERIAL LIBRARY]" Then Exit Do
             Loop
 
             ' Texture lines are "MATERIAL:texture" and the section ends at a blank line.

@@ -18,6 +18,7 @@ Partial Public Class frmMain
                 ' leaves the scene as it was.
                 ReimportWithDefaults()
             End If
+            frmBh.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -79,6 +80,7 @@ Partial Public Class frmMain
 
         draw_scale = e.MarginBounds.Width / bmp(0).Width
         y = e.MarginBounds.Height / bmp(0).Height
+        bmp(0).Dispose()
         '   Draw each of the 6 views
         For i = 0 To UBound(bmp)
             'change angles
@@ -102,6 +104,7 @@ Partial Public Class frmMain
                 yTop = e.MarginBounds.Top + (i \ 2) * iHeight
                 e.Graphics.DrawImage(bmp(i), X, yTop, w, iHeight)
             End If
+            bmp(i).Dispose()
         Next i
     End Sub
 

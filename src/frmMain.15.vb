@@ -238,6 +238,7 @@ ErrorHandler:
     ''' </summary>
     Private Sub ExportDAControlToolStripMenuItem_Click(Optional ByVal myEntity As Entity = Nothing)
 
+        Dim w As System.IO.BinaryWriter = Nothing
         Try
             Dim dlg As New SaveFileDialog
             dlg.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
@@ -250,7 +251,7 @@ ErrorHandler:
             Cursor = Cursors.WaitCursor
 
             Dim iFle As System.IO.FileStream = System.IO.File.Create(dlg.FileName)        ' Create the writer for data.
-            Dim w As System.IO.BinaryWriter = New System.IO.BinaryWriter(iFle)
+            w = New System.IO.BinaryWriter(iFle)
 
 
             If myEntity Is Nothing Then
@@ -265,6 +266,8 @@ ErrorHandler:
             MsgBox("Export Complete of " & dlg.FileName, MsgBoxStyle.Information)
 
         Catch ex As Exception
+            ' Closing the writer also closes the file it writes.
+            If w IsNot Nothing Then w.Close()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
 
@@ -301,6 +304,7 @@ ErrorHandler:
             Viewer.ZoomExtents()
             Viewer.Invalidate()
         Catch ex As Exception
+            Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
@@ -354,6 +358,7 @@ ErrorHandler:
 
     Private Sub mnuImportBinary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportBinary.Click
 
+        Dim r As System.IO.BinaryReader = Nothing
         Try
             Dim myfile As New OpenFileDialog
             myfile.InitialDirectory = "C:\VisLog"
@@ -364,13 +369,15 @@ ErrorHandler:
             If myfile.ShowDialog() = DialogResult.Cancel Then Exit Sub
 
             Dim iStream As System.IO.FileStream = System.IO.File.OpenRead(myfile.FileName)
-            Dim r As System.IO.BinaryReader = New System.IO.BinaryReader(iStream)
+            r = New System.IO.BinaryReader(iStream)
             Viewer.RestoreAll(r)
 
             r.Close() : iStream.Close()
             Viewer.ZoomExtents()
             Viewer.Invalidate()
         Catch ex As Exception
+            ' Closing the reader also closes the file it reads.
+            If r IsNot Nothing Then r.Close()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 

@@ -26,6 +26,7 @@ Partial Public Class frmMain
 
     'In case of GE-View, convert UTM to LongLat
     Private Sub ExportToGoogleEarth()
+        Dim sw As IO.StreamWriter = Nothing
         Try
 
             ' Set before ReimportWithDefaults runs, so the reimport sees it.
@@ -60,8 +61,8 @@ Partial Public Class frmMain
             End With
 
             ' False overwrites any earlier export with the same name.
-            Dim sw As New IO.StreamWriter(myFilename, False)
-            sw.Write((New IO.StreamReader(Application.StartupPath & "\resources\File_Start.txt")).ReadToEnd)
+            sw = New IO.StreamWriter(myFilename, False)
+            sw.Write(IO.File.ReadAllText(Application.StartupPath & "\resources\File_Start.txt"))
             sw.WriteLine()
 
             Dim _BBCx, _BBCy As Single
@@ -166,6 +167,7 @@ Partial Public Class frmMain
             System.Diagnostics.Process.Start("xdg-open", """" & myFilename.Replace("\", "/") & """")
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub

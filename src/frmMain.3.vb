@@ -172,7 +172,7 @@ Partial Public Class frmMain
                 'if the header contains azimuth and plunge info
                 If Line.Split("|").Length > 3 Then
                     myTestholes(i).Azimuth = Val(Line.Split("|")(3))
-                    myTestholes(i).Plunge = Val(Line.Split("|")(4))
+                    If Line.Split("|").Length > 4 Then myTestholes(i).Plunge = Val(Line.Split("|")(4))
                 End If
 
                 'If there is a defined GWL, then scale it by the vertical scale

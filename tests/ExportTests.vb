@@ -41,6 +41,22 @@ Public Class ExportTests
                 Next
             Next
         End Using
+        ' A metafile holds the view as a 24-bit bitmap after its records' fields, rows from the bottom up.
+        For Each kind In {(5, ImageFormat.Wmf, 68), (6, ImageFormat.Emf, 168)}
+            Dim meta = Path.ChangeExtension(file, kind.Item2.ToString())
+            IO.File.Delete(meta)
+            Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(meta, kind.Item1))
+            Using saved = Image.FromFile(meta), screen = f.Viewer.CopyScreen()
+                Assert.Equal(kind.Item2, saved.RawFormat)
+                Dim bytes = IO.File.ReadAllBytes(meta), stride = (screen.Width * 3 + 3) And Not 3
+                For x = 0 To screen.Width - 1 Step 7
+                    For y = 0 To screen.Height - 1 Step 7
+                        Dim p = kind.Item3 + 40 + (screen.Height - 1 - y) * stride + x * 3
+                        Assert.Equal(screen.GetPixel(x, y), Color.FromArgb(bytes(p + 2), bytes(p + 1), bytes(p)))
+                    Next
+                Next
+            End Using
+        Next
     End Sub
 
     <Fact>

@@ -74,6 +74,7 @@ Public Class ModelTests
         f.strModelFilename = saved
         Assert.Empty(Answering(Sub() Run(f, "OnLoadModelClick", f.btnSaveModel, EventArgs.Empty)))
         Assert.True(f.btnSaveModel.Enabled)
+        Assert.True(CBool(Run(f, "SaveModelFile", True)))
         Dim g = NewMainWindow()
         Answering(Sub() Run(g, "OpenFileClick", g.btnLoadModel, EventArgs.Empty), ChooseFile(saved))
         Assert.Equal("2", g.txtVerScale.Text)
