@@ -10,6 +10,7 @@ Module Extra
 
     Private Declare Function RegCreateKey Lib "advapi32.dll" Alias "RegCreateKeyA" (ByVal hKey As IntPtr, ByVal lpSubKey As String, ByRef phkResult As IntPtr) As Integer
     Private Declare Function RegSetValue Lib "advapi32.dll" Alias "RegSetValueA" (ByVal hKey As IntPtr, ByVal lpSubKey As String, ByVal dwType As Integer, ByVal lpData As String, ByVal cbData As Integer) As Integer
+    Private Declare Function RegCloseKey Lib "advapi32.dll" (ByVal hKey As IntPtr) As Integer
     Public Sub AssociateVisLogFiles()
         Dim lResult As Integer
         Dim hKey As IntPtr
@@ -25,18 +26,21 @@ Module Extra
             ' codes land in lResult unchecked, so only exceptions such as a missing DLL reach the
             ' Catch.
             lResult = RegSetValue(hKey, "", 1, strVal, 0)
+            lResult = RegCloseKey(hKey)
 
             ' The extension points at the ProgID written above, so both names must stay identical.
             strKey = ".UFFF"
             strVal = "VisLog.UFFF"
             lResult = RegCreateKey(New IntPtr(&H80000000), strKey, hKey)
             lResult = RegSetValue(hKey, "", 1, strVal, 0)
+            lResult = RegCloseKey(hKey)
 
             strKey = "VisLog.UFFF"
             ' Quoting %1 keeps a path with spaces as one command-line argument.
             strVal = Application.ExecutablePath() & " ""%1"""
             lResult = RegCreateKey(New IntPtr(&H80000000), strKey, hKey)
             lResult = RegSetValue(hKey, "Shell\Open\Command", 1, strVal, 260)
+            lResult = RegCloseKey(hKey)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try

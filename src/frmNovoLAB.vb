@@ -30,7 +30,6 @@ Public Class frmNovoLAB
             MsgBox("Connected.", MsgBoxStyle.Information)
             btnSMTPload.Enabled = True
             LoadSMTP()
-            btnSMTPload.Enabled = True
         Catch ex As System.Exception
             Me.Cursor = Cursors.Default
             MsgBox("Error: Cannot connect to database." & vbNewLine & ex.Message, MsgBoxStyle.Critical)
@@ -75,7 +74,7 @@ Public Class frmNovoLAB
         Try
             ' The old list is dropped first, so a failed fill leaves the box empty.
             cmbSMTP.DataSource = Nothing
-            Dim ODadp As New OleDbDataAdapter("SELECT * FROM Shape_Config ORDER BY Config", strDBStringSMTP)
+            Dim ODadp As New OleDbDataAdapter("SELECT * FROM SMTP_Config ORDER BY Config", strDBStringSMTP)
             Dim ODds As New DataSet()
             ODadp.Fill(ODds)
             cmbSMTP.DisplayMember = "Config"

@@ -51,6 +51,7 @@ Partial Class frmPDFoptions
         '
         Me.grpColorBackground.Controls.Add(Me.rbBackgColorWhite)
         Me.grpColorBackground.Controls.Add(Me.rbBackgColorBlack)
+        Me.grpColorBackground.Controls.Add(Me.rbBackgColorTrans)
         resources.ApplyResources(Me.grpColorBackground, "grpColorBackground")
         Me.grpColorBackground.Name = "grpColorBackground"
         Me.grpColorBackground.TabStop = False
@@ -72,9 +73,7 @@ Partial Class frmPDFoptions
         'rbBackgColorTrans
         '
         resources.ApplyResources(Me.rbBackgColorTrans, "rbBackgColorTrans")
-        Me.rbBackgColorTrans.Checked = True
         Me.rbBackgColorTrans.Name = "rbBackgColorTrans"
-        Me.rbBackgColorTrans.TabStop = True
         Me.rbBackgColorTrans.UseVisualStyleBackColor = True
         '
         'chkShowDetails
@@ -90,7 +89,6 @@ Partial Class frmPDFoptions
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
         Me.Controls.Add(Me.chkShowDetails)
-        Me.Controls.Add(Me.rbBackgColorTrans)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.grpColorBackground)

@@ -4,20 +4,20 @@ Imports System.IO
 Public Class frmPDFsettings
     Public cam_Point, cam_LookAt, cam_Up As New VTPackage.Geometry.Vector
     ''' <summary>
-    ''' Fields are separated by "|", and WriteRegisterfile reads fields 0 and 1 by position, so
-    ''' reordering the fields changes what goes into the registry.
+    ''' Fields are separated by "|", and WriteRegisterfile reads fields 0 and 1 by position as
+    ''' height and width, so reordering the fields changes what goes into the registry.
     ''' </summary>
-    Public LegendSize As String = "controls:height file:width controls:width file:height|400|300|400|300"
+    Public LegendSize As String = "400|300|400|300"
     Private Sub frmPDFFfomSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
-
+            txtFooter.Text = "Document created on " + Today.Date.ToLongDateString + "."
             ' Tag holds the legend path that WriteRegisterfile stores as ProjectLegendTitle. If
-            ' this file is missing, FromFile throws and the footer keeps "not set".
+            ' this file is missing, FromFile throws and Tag is cleared, as the legend's delete does.
             picLEGEND.Tag = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\CadLegend.jpg"
             picLEGEND.Image = Image.FromFile(picLEGEND.Tag.Replace("\", IO.Path.DirectorySeparatorChar))
             picLEGEND.SizeMode = PictureBoxSizeMode.StretchImage
-            txtFooter.Text = "Document created on " + Today.Date.ToLongDateString + "."
         Catch Ex As Exception
+            picLEGEND.Tag = ""
             MsgBox(Ex.Message, MsgBoxStyle.Exclamation)
             Exit Sub
         End Try
@@ -33,8 +33,8 @@ Public Class frmPDFsettings
         End Try
     End Sub
     Private Sub WriteRegisterfile()
-        ' Any failing registry write or script line is skipped and the rest still runs, so a
-        ' partial write gives no error.
+        ' Any failing registry write is skipped and the rest still runs (the legend size is unset
+        ' until the legend has been drawn); the script is written under On Error GoTo 0 below.
         On Error Resume Next
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VTSimLabComposer", "ProjectHeaderTitle", txtHeader.Text)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VTSimLabComposer", "ProjectFooterTitle", txtFooter.Text)
@@ -54,8 +54,9 @@ Public Class frmPDFsettings
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VTSimLabComposer", "WritePDFTimeOut", 60)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VTSimLabComposer", "WriteSimLabStateTimeOut", 60)
 
-        ' False overwrites an earlier script. The Temp folder must already exist, or nothing is
-        ' written.
+        ' False overwrites an earlier script. The Temp folder must already exist, or this throws to
+        ' the caller, which then starts no composer.
+        On Error GoTo 0
         Dim registerFile3 As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\Temp\SimLabStates.cs", False)
         With registerFile3
             .WriteLine("StateScript_Header1")
@@ -119,7 +120,13 @@ Public Class frmPDFsettings
         ShowMsgOnLBL("Create SimLab composer actions files", 1)
         ' The settings must be in the registry and the script file before either composer run
         ' starts.
-        WriteRegisterfile()
+        Try
+            WriteRegisterfile()
+        Catch ex As Exception
+            ShowMsgOnLBL("", 0)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End Try
         Dim action3 As String
 
         Dim project3 As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\temp\SimLabStates.spf"
@@ -133,9 +140,9 @@ Public Class frmPDFsettings
 
 
         ShowMsgOnLBL("Creation of state file of the Simlab application", 2)
-        ' Process.Start returns without waiting, so the second run and the form close follow at
-        ' once.
-        System.Diagnostics.Process.Start(SimLabComposer_Path, action3)
+        ' The second run reads the state file that the first one writes, so it waits for the first to
+        ' end; the form closes as soon as the second has started.
+        System.Diagnostics.Process.Start(SimLabComposer_Path, action3).WaitForExit()
         ShowMsgOnLBL("Creation of the PDF file", 3)
         System.Diagnostics.Process.Start(SimLabComposer_Path, action)
         ShowMsgOnLBL("", 0)
@@ -155,9 +162,11 @@ Public Class frmPDFsettings
                 If (.ShowDialog = Windows.Forms.DialogResult.Cancel) Then Exit Sub
 
                 ' The image is loaded before Tag is set, so a file that fails to load leaves the
-                ' old path in place.
+                ' old path in place; the old image is then released with its file.
+                Dim oldImage As Image = picLEGEND.Image
                 picLEGEND.Image = Image.FromFile(.FileName)
                 picLEGEND.Tag = .FileName
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End With
         Catch Ex As Exception
             MsgBox(Ex.Message, MsgBoxStyle.Exclamation)
@@ -166,6 +175,7 @@ Public Class frmPDFsettings
     End Sub
     Private Sub btnDelLegend_Click(sender As System.Object, e As System.EventArgs) Handles btnDelLegend.Click
         On Error Resume Next
+        picLEGEND.Image.Dispose()
         picLEGEND.Image = Nothing
         ' The cleared Tag is what the next WriteRegisterfile stores as ProjectLegendTitle.
         picLEGEND.Tag = ""

@@ -143,7 +143,7 @@ Module mdlVisLog
                 ' The UI culture picks resource strings and the culture sets number and date
                 ' formats, so the two can differ. For Arabic, the text is English while
                 ' numbers use ar-QA formats.
-                strUIStr = "fa-IR"
+                strUIStr = "fr-FR"
                 strCultureStr = "fr-FR"
             Case myLanguage.Arabic
                 strUIStr = "en-US"
@@ -184,7 +184,7 @@ Module mdlVisLog
                 Exit Sub
             End If
         End If
-        Dim mysr As New System.IO.StreamReader(mySceneProps.DefaultGroupingLibrary)
+        Using mysr As New System.IO.StreamReader(mySceneProps.DefaultGroupingLibrary)
 
         ' Only this list is reset. The viewer gets a new set of textures on every call.
         AllGroupTextures.Clear()
@@ -213,12 +213,13 @@ Module mdlVisLog
             For Each key As String In SoilTypes.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 ' Each key must already be in SoilTypes, which PopulateSoilTypes fills, and
                 ' must match exactly, since the split does not trim spaces. A missing key
-                ' makes the Collection lookup throw, and nothing here catches it.
+                ' makes the Collection lookup throw, and nothing here catches it; the file is
+                ' closed on the way out.
                 mdlVisLog.SoilTypes(key).AddTitleFilePathAndID(Title, Filename, tex.ID)
             Next
             mysr.ReadLine() 'read the empty line after each block
         Loop
-        mysr.Close()
+        End Using
     End Sub
 
 
@@ -283,7 +284,7 @@ Module mdlVisLog
     Public Sub BuildFromSMTP(ByVal pID As Long)
         Try
             Dim strcnstring As String = NovoTools.SQLAccess.GetSMTP_PrjDBPath()
-            Dim sqlcn As New OleDb.OleDbConnection(strcnstring)
+            Using sqlcn As New OleDb.OleDbConnection(strcnstring)
             ' OleDb binds "?" placeholders by position, so the parameter name is ignored and
             ' the order of Add calls is what counts.
             Dim sqlcmd As New OleDb.OleDbCommand("SELECT * FROM BoreHoles WHERE ProjectID=?", sqlcn)
@@ -362,6 +363,7 @@ Module mdlVisLog
             Loop
 
             dr1.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Unhandled Exception")
@@ -473,7 +475,8 @@ Module mdlVisLog
             End If
         End With
 
-
+        ' An import not confirmed keeps the boreholes and the source file as they are.
+        If Not ImportFromGINT Then Exit Function
         userBH = newBHs
         ' The project's values are unscaled, so MakeBlock writes them as they are.
         Previous_Vert_Scale = 1

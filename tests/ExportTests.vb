@@ -129,6 +129,8 @@ Public Class ExportTests
         My.Computer.Registry.CurrentUser.DeleteSubKeyTree("Software\VTSimLabComposer", False)
         Dim shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty), Sub(d) CType(d, frmPDFsettings).btnBuild.PerformClick())
         Assert.Contains("Document created on", Assert.Single(shown))
+        ' The run that writes the state file has ended before the one that reads it starts.
+        Assert.Contains("SimLabStates.spf] [-actions]", File.ReadAllText(record))
         Assert.True(IO.File.Exists(Path.Combine(AppData, "tmp.dxf")))
         Dim text = WaitForText(record, Function(t) t.Split({"== call"}, StringSplitOptions.None).Length = 3, 100, 200)
         Assert.Contains("[-run] [" & AppData & "\Register.sre] [-actions] [" & AppData & "\Temp\SimLabStates.cs]", text)
@@ -137,6 +139,31 @@ Public Class ExportTests
         ' The legend drawn with its title alone is 30 pixels high.
         Assert.Contains("""ProjectLegendHeight""" & vbLf & "type=""string"">30<", text)
         Assert.Contains("""ProjectLegendWidth""" & vbLf & "type=""string"">" & f.picLegend.Width & "<", text)
+        ' A script that can't be written is reported (the click runs after the answer has
+        ' returned, so the message it shows is answered too).
+        Dim temp = Path.Combine(AppData, "Temp")
+        Directory.Move(temp, temp & ".away")
+        Try
+            shown = Answering(Sub() Run(f, "OnExportPdfClick", Nothing, EventArgs.Empty),
+                              Sub(d) d.BeginInvoke(New MethodInvoker(Sub()
+                                                                         CType(d, frmPDFsettings).btnBuild.PerformClick()
+                                                                         d.Close()
+                                                                     End Sub)), Reply(DialogResult.OK))
+        Finally
+            Directory.Move(temp & ".away", temp)
+        End Try
+        Assert.Contains("SimLabStates.cs", shown(1))
+        ' The settings dialog offers one background colour at a time.
+        Dim choices As New List(Of String)
+        Answering(Sub() Run(f, "OnPdfSettingsClick", Nothing, EventArgs.Empty),
+                  Sub(d)
+                      Dim choice = Function() String.Join(",", Descendants(d).OfType(Of RadioButton).Where(Function(r) r.Checked).Select(Function(r) r.Name))
+                      choices.Add(choice())
+                      Descendants(d).OfType(Of RadioButton).First(Function(r) r.Name = "rbBackgColorTrans").Checked = True
+                      choices.Add(choice())
+                      d.DialogResult = DialogResult.Cancel
+                  End Sub)
+        Assert.Equal({"rbBackgColorWhite", "rbBackgColorTrans"}, choices)
     End Sub
 
     <Fact>

@@ -23,6 +23,29 @@ Public Class ImportTests
         Assert.Equal({"CL", "SM", "ROCK"}, a.Layers.Select(Function(l) l.SoilClass))
         Assert.Equal({12.0F, 25.0F}, a.FieldTests.Select(Function(t) t.TestValue))
         Assert.Equal({-1.0F, 0, 0, 0}, {c.GWL, c.X, c.Y, c.Z})
+        ' A project with no boreholes is not confirmed: the open project stays and no file is written.
+        Dim empty = Path.Combine(AppData, "Empty.gpj")
+        File.WriteAllLines(empty, {"PROJECT|Empty Site"})
+        File.Delete(Path.Combine(AppData, ".vislog"))
+        shown = Answering(Sub() Run(f, "OnOpenModelFileClicked", f.btngINT, EventArgs.Empty), ChooseFile(empty))
+        Assert.Equal(1, shown.Count)
+        Assert.Equal(AppData & "\Riverside Site.vislog", mdlVisLog.strSourceFile)
+        Assert.Equal({"BH-1", "BH-2", "BH-3"}, mdlVisLog.userBH.Select(Function(b) b.Title))
+        Assert.False(File.Exists(Path.Combine(AppData, ".vislog")))
+    End Sub
+
+    <Fact>
+    Public Sub FrenchShowsTheProgramsTextAndNumbersInFrench()
+        Dim ui = Threading.Thread.CurrentThread.CurrentUICulture, culture = Threading.Thread.CurrentThread.CurrentCulture
+        mdlVisLog.ActiveLanguage = mdlVisLog.myLanguage.French
+        Try
+            mdlVisLog.LoadLanguageUI()
+            Assert.Equal({"fr-FR", "fr-FR"}, {Threading.Thread.CurrentThread.CurrentUICulture.Name, Threading.Thread.CurrentThread.CurrentCulture.Name})
+        Finally
+            mdlVisLog.ActiveLanguage = mdlVisLog.myLanguage.English
+            Threading.Thread.CurrentThread.CurrentUICulture = ui
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
