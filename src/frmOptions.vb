@@ -181,10 +181,11 @@ Public Class frmOptions
                     ' four-character extension, e.g. "sand.bmp" becomes "sand_1.bmp", or
                     ' "sand_2.bmp" where "sand_1.bmp" exists.
                     Dim n As Integer = 1
-                    Do While System.IO.File.Exists(Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_" & n & ".bmp")
+                    Fldr = Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_"
+                    Do While System.IO.File.Exists(Fldr & n & ".bmp")
                         n += 1
                     Loop
-                    Fldr = Fldr & dlgOpen.SafeFileName.Substring(0, dlgOpen.SafeFileName.Length - 4) & "_" & n & ".bmp"
+                    Fldr = Fldr & n & ".bmp"
                 Else
                     Fldr = Fldr & dlgOpen.SafeFileName
                 End If
