@@ -213,8 +213,8 @@ Partial Public Class frmMain
 
             ' --- ColorRamp for groundlogs
 
-            DataMaxValue = Single.MaxValue
-            DataMinValue = Single.MinValue
+            DataMaxValue = Single.MinValue
+            DataMinValue = Single.MaxValue
 
             _colorRamp2 = New ColorRamp
 
@@ -225,8 +225,8 @@ Partial Public Class frmMain
                 'Find Max and Min value of parameter
                 For I = 0 To myTestholes.Length - 1
                     Dim v As Single = GetTestholeValue(I)
-                    If v < DataMaxValue Then DataMaxValue = v
-                    If v > DataMinValue Then DataMinValue = v
+                    If v > DataMaxValue Then DataMaxValue = v
+                    If v < DataMinValue Then DataMinValue = v
                 Next
 
                 ' Copies label and caption styling from the first ramp, so it must already be set
@@ -243,8 +243,8 @@ Partial Public Class frmMain
 
                 .Footer.Text = ""
 
-                ' Minimum comes first, then maximum.
-                .SetMaxMinValue(DataMinValue, DataMaxValue)
+                ' Maximum comes first, then minimum.
+                .SetMaxMinValue(DataMaxValue, DataMinValue)
 
                 .Update(Viewer)
             End With

@@ -16,7 +16,6 @@ Partial Public Class frmMain
 
 	Private Function LoadVislogFile(ByVal lpcstrFN As String) As Boolean
 		
-        Dim TxtFile As System.IO.StreamReader
         Dim TempLine1 As String
         Dim TempLine2, TempLine3 As String
         Dim SW As System.IO.StreamWriter
@@ -32,7 +31,8 @@ Partial Public Class frmMain
         End If
 		
         Me.Cursor = Cursors.WaitCursor
-        TxtFile = New System.IO.StreamReader(lpcstrFN)
+        ' End Using below closes the file, also when a line fails to parse.
+        Using TxtFile As New System.IO.StreamReader(lpcstrFN)
 
         With TxtFile
             Do While Not .EndOfStream
@@ -228,6 +228,7 @@ Partial Public Class frmMain
             .Close()
 
         End With
+        End Using
         strModelFilename = lpcstrFN
         lblFilePath.Text = strModelFilename
 

@@ -68,8 +68,9 @@ Partial Public Class frmMain
         prgBar.Visible = True
         prgBar.Value = 5
 
-        'Create a new streamreader for the VisLog file
-        Dim s As New StreamReader(strSourcePath)
+        'Create a new streamreader for the VisLog file; End Using below closes it, also when a
+        ' line fails to parse
+        Using s As New StreamReader(strSourcePath)
         'The displayobject Index
         Dim i As Int16 = -1
 
@@ -298,7 +299,7 @@ Partial Public Class frmMain
         Loop
 
         'close the streamreader
-        s.Close()
+        End Using
 
         ' Stored so that the info grid, the borehole editor and MakeBlock divide the scaled
         ' values by it.

@@ -7,7 +7,8 @@ Public Class frmOptions
 
     ''' <summary>
     ''' Fills lvImages with the .bmp files under images\Folder as 60 by 60 icons and sets imgFolder.
-    ''' Image.FromFile keeps each file open while its image exists.
+    ''' Each file's image is copied and released, and the list it replaces is disposed, so no file
+    ''' stays open.
     ''' </summary>
     Private Sub Load_Texture_Images(ByVal Folder As String)
         Dim arr() As String
@@ -30,7 +31,9 @@ Public Class frmOptions
                     ' The image key is Folder plus the index into arr, e.g. "Clay3". The item loop
                     ' below walks the same arr with the same index, so keys stay aligned even
                     ' where non-.bmp files are skipped.
-                    .Images.Add(Folder & f, Image.FromFile(arr(f)))
+                    Using img As Image = Image.FromFile(arr(f))
+                        .Images.Add(Folder & f, New Bitmap(img))
+                    End Using
                 End If
                 ' Percent of directory entries scanned, non-.bmp files included: the 3rd of 12
                 ' gives 25.
@@ -38,8 +41,10 @@ Public Class frmOptions
             Next
         End With
 
+        Dim old As ImageList = lvImages.LargeImageList
         lvImages.LargeImageList = c
         lvImages.SmallImageList = c
+        If old IsNot Nothing Then old.Dispose()
 
         With lvImages
             .Items.Clear()
