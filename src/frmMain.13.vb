@@ -53,7 +53,6 @@ Partial Public Class frmMain
                     ' 1.6 is rejected, while 1.5 or lower loads.
                     If Val(.ReadLine.Split(":")(1)) > Val(My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor) Then
                         MsgBox("The file you are trying to import is a VisLog version that is not supported by the current version.", MsgBoxStyle.Critical)
-                        TxtFile.Close()
                         Me.Cursor = Cursors.Default
                         LoadVislogFile = False
                         Exit Function
@@ -225,7 +224,6 @@ Partial Public Class frmMain
             SW = New System.IO.StreamWriter(strSourceFile, False)
             SW.Write(strContents)
             SW.Close()
-            .Close()
 
         End With
         End Using
