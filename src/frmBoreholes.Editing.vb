@@ -5,11 +5,11 @@ Partial Public Class frmBoreholes
     Inherits System.Windows.Forms.Form
 
 
-    Dim bFormError As Boolean
+    Dim bFillingGrids As Boolean
 
     Private Sub SelectBorehole(ByVal i As Integer)
 
-        If bFormError Then Exit Sub
+        If bFillingGrids Then Exit Sub
 
         intActiveBH = i
         RefreshBoreholeGrids(False, False)
@@ -143,7 +143,7 @@ Partial Public Class frmBoreholes
     Private Sub SaveSoilLayer(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles dgSoilLayers.AfterEdit
 
         Try
-            If bFormError Then Exit Sub
+            If bFillingGrids Then Exit Sub
             If userBH(dgBoreholes.Row - 1) Is Nothing Then Exit Sub
 
             Dim Row As Integer

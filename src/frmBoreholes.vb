@@ -5,7 +5,7 @@ Partial Public Class frmBoreholes
     ''' Set to True while LoadBoreholesFile reads a file. The early exit when no title row is found
     ''' leaves it True.
     ''' </summary>
-    Private blnFirstRun As Boolean
+    Private blnLoadingFile As Boolean
     Public blnIsSaved As Boolean
 
     'Een lijn trekken die de SPT waarden volgt
@@ -254,7 +254,7 @@ Partial Public Class frmBoreholes
         For i As Integer = 0 To UBound(userBH)
             If userBH(i) Is Nothing And (i < dgBoreholes.Rows.Count - 1 Or blnBoreholes) Then userBH(i) = New clsBorehole
         Next
-        bFormError = True
+        bFillingGrids = True
         Me.Tag = StringTable.StringTable.GetString(6158)
         If blnBoreholes Then
             dgBoreholes.Rows.Count = 1
@@ -301,7 +301,7 @@ Partial Public Class frmBoreholes
             End With
         End If
         Me.Tag = ""
-        bFormError = False
+        bFillingGrids = False
         FillChartFromGrid()
         UpdateTotalDepth()
     End Sub
@@ -383,7 +383,7 @@ Partial Public Class frmBoreholes
 
         Me.dgBoreholes.Rows.Count = 1
 
-        Me.blnFirstRun = True
+        Me.blnLoadingFile = True
         'Inlezen van de boorgatinformatie
         Do While Input.EndOfStream = False
             strLine = Input.ReadLine.Trim()
@@ -437,7 +437,7 @@ Partial Public Class frmBoreholes
             Exit Sub
         End If
         Input.Close()
-        Me.blnFirstRun = False
+        Me.blnLoadingFile = False
     End Sub
 #End Region
 
