@@ -133,7 +133,7 @@ Partial Public Class frmBoreholes
 
 #Region "Layers"
 
-    Private Sub dgLayers_AfterRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles dgBoreholes.AfterRowColChange
+    Private Sub dgBoreholes_AfterRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles dgBoreholes.AfterRowColChange
 
         If userBH Is Nothing Then Exit Sub
         lblBH.Text = StringTable.StringTable.GetString(6414) & userBH.Length & StringTable.StringTable.GetString(6430) '"Boreholes: "" ("" total)"
