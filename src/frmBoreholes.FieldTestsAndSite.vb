@@ -43,9 +43,9 @@ Partial Public Class frmBoreholes
     Private Sub RemoveSptRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelTest.Click
         Try
 
-            Dim sAns As String
-            sAns = CStr(dgBoreholes.GetData(dgBoreholes.Row, 0))
-            If MsgBox("Are you sure to delete the test " & sAns & "?", vb.MsgBoxStyle.Question Or vb.MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+            Dim bhName As String
+            bhName = CStr(dgBoreholes.GetData(dgBoreholes.Row, 0))
+            If MsgBox("Are you sure to delete the test " & bhName & "?", vb.MsgBoxStyle.Question Or vb.MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                 Exit Sub
             End If
             dgSPT.Rows.Remove(dgSPT.Row)
