@@ -363,7 +363,7 @@ Partial Public Class frmBoreholes
             ByVal e As System.EventArgs) Handles btnLoadBoreholes.Click
         Dim Input As IO.StreamReader
         Dim strLine As String
-        Dim intRow As Integer
+        Dim intCol As Integer
         Dim strData As Object
         Dim TitleRow() As String = Nothing
 
@@ -428,9 +428,9 @@ Partial Public Class frmBoreholes
             UserDataHeaders.Clear()
             ' Columns from 8 on are user fields. Their captions replace the previous
             ' UserDataHeaders.
-            For intRow = 8 To UBound(TitleRow)
-                Me.dgBoreholes.Cols.Item(intRow).Caption = TitleRow(intRow)
-                UserDataHeaders.Add(TitleRow(intRow))
+            For intCol = 8 To UBound(TitleRow)
+                Me.dgBoreholes.Cols.Item(intCol).Caption = TitleRow(intCol)
+                UserDataHeaders.Add(TitleRow(intCol))
             Next
         Else
             Input.Close()
