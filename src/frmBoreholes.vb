@@ -364,7 +364,7 @@ Partial Public Class frmBoreholes
         Dim Input As IO.StreamReader
         Dim strLine As String
         Dim intCol As Integer
-        Dim strData As Object
+        Dim Delim As Object
         Dim TitleRow() As String = Nothing
 
         If Me.dlgOpen.ShowDialog = DialogResult.Cancel Then Exit Sub
@@ -390,26 +390,26 @@ Partial Public Class frmBoreholes
             ' Comma wins over semicolon, and semicolon wins over space. Quotes are stripped only
             ' when one of these is found. Otherwise the line is split on the double quote itself.
             If strLine.Contains(",") Then
-                strData = ","
+                Delim = ","
                 strLine = strLine.Replace(Chr(34), "")
             ElseIf strLine.Contains(";") Then
-                strData = ";"
+                Delim = ";"
                 strLine = strLine.Replace(Chr(34), "")
             ElseIf strLine.Contains(" ") Then
-                strData = " "
+                Delim = " "
                 strLine = strLine.Replace(Chr(34), "")
             Else
-                strData = Chr(34)
+                Delim = Chr(34)
             End If
 
             ' A line with fewer than two fields, such as an empty line, is skipped. A numeric second
             ' field marks a data row. Any other line is treated as the title row, and the last such
             ' line wins.
-            If strLine.Split(strData).Length < 2 Then Continue Do
-            If IsNumeric(strLine.Split(strData)(1)) Then
-                If strLine.Split(strData).Length > Me.dgBoreholes.Cols.Count Then
+            If strLine.Split(Delim).Length < 2 Then Continue Do
+            If IsNumeric(strLine.Split(Delim)(1)) Then
+                If strLine.Split(Delim).Length > Me.dgBoreholes.Cols.Count Then
                     ' Adds a column for each field past the last one, named after its user field.
-                    For i As Integer = Me.dgBoreholes.Cols.Count To strLine.Split(strData).Length - 1
+                    For i As Integer = Me.dgBoreholes.Cols.Count To strLine.Split(Delim).Length - 1
                         Me.dgBoreholes.Cols.Count += 1
                         Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Name = "User_" & (i - 7)
                         Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Caption = Me.dgBoreholes.Cols.Item(Me.dgBoreholes.Cols.Count - 1).Name
@@ -417,11 +417,11 @@ Partial Public Class frmBoreholes
                 End If
 
                 Me.dgBoreholes.Rows.Count += 1
-                For lngItem As Integer = 0 To UBound(strLine.Split(strData))
-                    Me.dgBoreholes.Rows.Item(Me.dgBoreholes.Rows.Count - 1).Item(lngItem) = strLine.Split(strData)(lngItem)
+                For lngItem As Integer = 0 To UBound(strLine.Split(Delim))
+                    Me.dgBoreholes.Rows.Item(Me.dgBoreholes.Rows.Count - 1).Item(lngItem) = strLine.Split(Delim)(lngItem)
                 Next
             Else
-                TitleRow = strLine.Split(strData)
+                TitleRow = strLine.Split(Delim)
             End If
         Loop: If Not TitleRow Is Nothing Then
             'De mgr met eigen velden leegmaken
