@@ -170,8 +170,8 @@ Partial Public Class frmBoreholes
 #Region "De boorgatinfo wegschrijven"
     'Het geselecteerde boorgat wegschrijven
     Private Sub ReadBoreholeFromGrid()
-        Dim intNBox, intSbox As Short
-        Dim Id As Integer, intLBox As Short
+        Dim intCol, intLayerRow As Short
+        Dim Id As Integer, intTestRow As Short
         Dim UserDataTemp As String
 
         ' Grid row 1 maps to userBH(0).
@@ -195,11 +195,11 @@ Partial Public Class frmBoreholes
             .Azimuth = Val(Me.dgBoreholes.Rows.Item(Id).Item(6))   'Azimuth
             .Plunge = Val(Me.dgBoreholes.Rows.Item(Id).Item(7))   'Plunge
 
-            For intNBox = 8 To Me.dgBoreholes.Cols.Count - 1
+            For intCol = 8 To Me.dgBoreholes.Cols.Count - 1
                 ' IIf evaluates both branches. Empty cells become "" and any other cell becomes
                 ' its numeric value as text, so a non-numeric cell gives "0".
-                UserDataTemp = IIf(Me.dgBoreholes.Rows.Item(Id).Item(intNBox) Is Nothing, "", _
-                                Val(Me.dgBoreholes.Rows.Item(Id).Item(intNBox)))
+                UserDataTemp = IIf(Me.dgBoreholes.Rows.Item(Id).Item(intCol) Is Nothing, "", _
+                                Val(Me.dgBoreholes.Rows.Item(Id).Item(intCol)))
 
                 .UserData.Add(UserDataTemp)
             Next
@@ -212,24 +212,24 @@ Partial Public Class frmBoreholes
             ' the layers are read.
             System.Windows.Forms.Application.DoEvents()
             'Bodemlagen lezen
-            For intSbox = 1 To Me.dgSoilLayers.Rows.Count - 1
-                If Not Me.dgSoilLayers.Rows.Item(intSbox).Item(0) Is Nothing And _
-                    Not Me.dgSoilLayers.Rows.Item(intSbox).Item(0) Is Nothing Then
+            For intLayerRow = 1 To Me.dgSoilLayers.Rows.Count - 1
+                If Not Me.dgSoilLayers.Rows.Item(intLayerRow).Item(0) Is Nothing And _
+                    Not Me.dgSoilLayers.Rows.Item(intLayerRow).Item(0) Is Nothing Then
                     ' The layer index is the grid row minus the header, so row 1 becomes layer 0.
                     ' Thicknesses and test depths are stored at the vertical scale, as the grids
                     ' show them divided by it.
-                    .AddLayer(Me.dgSoilLayers.Rows.Item(intSbox).Item(0) * Previous_Vert_Scale, _
-                        Me.dgSoilLayers.Rows(intSbox).Item(1), intSbox - 1)
+                    .AddLayer(Me.dgSoilLayers.Rows.Item(intLayerRow).Item(0) * Previous_Vert_Scale, _
+                        Me.dgSoilLayers.Rows(intLayerRow).Item(1), intLayerRow - 1)
                 End If
             Next
 
             'De veld tests
-            For intLBox = 1 To Me.dgSPT.Rows.Count - 1
-                If Not Me.dgSPT.Rows.Item(intLBox).Item(0) Is Nothing And _
-                       Not Me.dgSPT.Rows.Item(intLBox).Item(0) Is Nothing Then
-                    .AddFieldTest(Me.dgSPT.Rows.Item(intLBox).Item(0) * Previous_Vert_Scale, _
-                            Me.dgSPT.Rows.Item(intLBox).Item(1), intLBox - 1)
-                    .FieldTests(intLBox - 1).Visible = Me.dgSPT.Rows.Item(intLBox).Visible
+            For intTestRow = 1 To Me.dgSPT.Rows.Count - 1
+                If Not Me.dgSPT.Rows.Item(intTestRow).Item(0) Is Nothing And _
+                       Not Me.dgSPT.Rows.Item(intTestRow).Item(0) Is Nothing Then
+                    .AddFieldTest(Me.dgSPT.Rows.Item(intTestRow).Item(0) * Previous_Vert_Scale, _
+                            Me.dgSPT.Rows.Item(intTestRow).Item(1), intTestRow - 1)
+                    .FieldTests(intTestRow - 1).Visible = Me.dgSPT.Rows.Item(intTestRow).Visible
                 End If
             Next
 
