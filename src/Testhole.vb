@@ -31,6 +31,7 @@ Public Class Testhole
     Public Layers(0) As Layer
     Public UserData As New Collection
     Public FieldTests(0) As FieldTest
+    Private layerCount As Integer
     ''' <summary>
     ''' Does NOT gurantee that layers are added from top to bottom
     ''' </summary>
@@ -38,11 +39,10 @@ Public Class Testhole
     ''' <param name="Z1"></param>
     ''' <param name="Z2"></param>
     ''' <remarks></remarks>
-    Private i As Integer
     Public Sub AddLayer(Soil As String, Z1 As Single, Z2 As Single)
         Try
-            i += 1
-            ReDim Preserve Layers(i - 1)
+            layerCount += 1
+            ReDim Preserve Layers(layerCount - 1)
             With Layers(UBound(Layers))
                 .Z1 = Z1
                 .Z2 = Z2
@@ -80,8 +80,7 @@ Public Class Testhole
                 Layers(0).Top = Top
             End If
             ReDim Preserve Layers(UBound(Layers) - 1)
-            ' Me.i is the layer counter; the parameter i shadows it.
-            If Me.i > 0 Then Me.i -= 1
+            If layerCount > 0 Then layerCount -= 1
 
         Catch ex As Exception
         End Try
@@ -114,12 +113,12 @@ Public Class Testhole
 
         End Try
     End Function
-    Private j As Integer
+    Private fieldTestCount As Integer
     Public Sub AddFieldTest(ByVal Z As Single, ByVal sngValue As Single)
         Try
             ' Same scheme: FieldTests(0) is the first slot filled.
-            j += 1
-            ReDim Preserve FieldTests(j - 1)
+            fieldTestCount += 1
+            ReDim Preserve FieldTests(fieldTestCount - 1)
             FieldTests(UBound(FieldTests)).Z = Z
             FieldTests(UBound(FieldTests)).TestValue = sngValue
         Catch ex As Exception
