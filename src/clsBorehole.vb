@@ -14,10 +14,10 @@ Public Class clsBorehole
     Public UserData As New Collection
     Public Visible As Boolean = True
 
-    Public Function AddLayer(ByVal th As Single, ByVal tx As String, ByVal i_arr As Integer) As Boolean
+    Public Function AddLayer(ByVal thickness As Single, ByVal texture As String, ByVal index As Integer) As Boolean
         'func adds a new layer to the borehole
 
-        If i_arr = 0 Then
+        If index = 0 Then
             'case of adding a new blank clay layer at top of array
             For i = 1 To UBound(Layers)
                 If Layers(i) Is Nothing Then Exit For
@@ -29,10 +29,10 @@ Public Class clsBorehole
         ' An index outside 0 to 2000 raises inside the Try, so the call returns False instead of
         ' throwing. Any layer already at that index is replaced.
         Try
-            Layers(i_arr) = New clsLayers
-            With Layers(i_arr)
-                .Thickness = th
-                .Texture = tx
+            Layers(index) = New clsLayers
+            With Layers(index)
+                .Thickness = thickness
+                .Texture = texture
             End With
             AddLayer = True
         Catch ex As Exception
@@ -41,9 +41,9 @@ Public Class clsBorehole
 
     End Function
 
-    Public Function AddFieldTest(ByVal d As Single, ByVal v As Single, ByVal i_arr As Integer) As Boolean
+    Public Function AddFieldTest(ByVal testDepth As Single, ByVal testValue As Single, ByVal index As Integer) As Boolean
 
-        If i_arr = 0 Then
+        If index = 0 Then
             'case of adding a new blank FieldTest at top of array
             For i = 1 To UBound(FieldTests)
                 If FieldTests(i) Is Nothing Then Exit For
@@ -53,10 +53,10 @@ Public Class clsBorehole
         End If
 
         Try
-            FieldTests(i_arr) = New clsFieldTest
-            With FieldTests(i_arr)
-                .Depth = d
-                .Value = v
+            FieldTests(index) = New clsFieldTest
+            With FieldTests(index)
+                .Depth = testDepth
+                .Value = testValue
             End With
             AddFieldTest = True
         Catch ex As Exception
