@@ -87,12 +87,12 @@ Partial Public Class frmBoreholes
                 ' splits on comma first, then space, tab, semicolon and finally the double quote,
                 ' and quotes around values are stripped unless the line splits on them.
                 ' A line with none of them keeps the separator chosen for the previous line.
-                If line.Contains(Chr(34)) Then Delim = Chr(34)
+                If line.Contains(ControlChars.Quote) Then Delim = ControlChars.Quote
                 If line.Contains(";") Then Delim = ";"
-                If line.Contains(ChrW(9)) Then Delim = ChrW(9)
+                If line.Contains(ControlChars.Tab) Then Delim = ControlChars.Tab
                 If line.Contains(" ") Then Delim = " "
                 If line.Contains(",") Then Delim = ","
-                If Delim <> Chr(34) Then line = line.Replace(Chr(34), "")
+                If Delim <> ControlChars.Quote Then line = line.Replace(ControlChars.Quote, "")
 
                 ' Row 0 is the header row, so the first line read lands in grid row 1.
                 lngIndex += 1
@@ -135,12 +135,12 @@ Partial Public Class frmBoreholes
                 If line = "" Then Continue Do
 
                 ' As for field tests: quotes around values are stripped unless the line splits on them.
-                If line.Contains(Chr(34)) Then Delim = Chr(34)
+                If line.Contains(ControlChars.Quote) Then Delim = ControlChars.Quote
                 If line.Contains(";") Then Delim = ";"
-                If line.Contains(ChrW(9)) Then Delim = ChrW(9)
+                If line.Contains(ControlChars.Tab) Then Delim = ControlChars.Tab
                 If line.Contains(" ") Then Delim = " "
                 If line.Contains(",") Then Delim = ","
-                If Delim <> Chr(34) Then line = line.Replace(Chr(34), "")
+                If Delim <> ControlChars.Quote Then line = line.Replace(ControlChars.Quote, "")
 
                 lngIndex += 1
                 Me.dgSoilLayers.Rows.Count = lngIndex
@@ -391,15 +391,15 @@ Partial Public Class frmBoreholes
             ' when one of these is found. Otherwise the line is split on the double quote itself.
             If strLine.Contains(",") Then
                 Delim = ","
-                strLine = strLine.Replace(Chr(34), "")
+                strLine = strLine.Replace(ControlChars.Quote, "")
             ElseIf strLine.Contains(";") Then
                 Delim = ";"
-                strLine = strLine.Replace(Chr(34), "")
+                strLine = strLine.Replace(ControlChars.Quote, "")
             ElseIf strLine.Contains(" ") Then
                 Delim = " "
-                strLine = strLine.Replace(Chr(34), "")
+                strLine = strLine.Replace(ControlChars.Quote, "")
             Else
-                Delim = Chr(34)
+                Delim = ControlChars.Quote
             End If
 
             ' A line with fewer than two fields, such as an empty line, is skipped. A numeric second
