@@ -325,7 +325,7 @@ Partial Public Class frmBoreholes
         ' ReDim without Preserve discards every existing borehole and sizes userBH to match
         ' myTestholes.
         ReDim userBH(UBound(myTestholes))
-        For i As Short = 0 To CShort(UBound(myTestholes))
+        For i As Short = 0 To UBound(myTestholes)
             ' Stops at the first empty slot. The slots after it stay Nothing, and
             ' RefreshBoreholeGrids is not reached.
             If myTestholes(i) Is Nothing Then Exit Sub
@@ -342,13 +342,13 @@ Partial Public Class frmBoreholes
                 .Plunge = myTestholes(i).Plunge
                 .UserData = myTestholes(i).UserData
                 'Lagen invullen
-                For j As Short = 0 To CShort(myTestholes(i).Layers.Length - 1)
+                For j As Short = 0 To myTestholes(i).Layers.Length - 1
                     ' Passes Z1 minus Z2, so Z1 = 5.0 and Z2 = 3.5 give 1.5.
                     .AddLayer(myTestholes(i).Layers(j).Z1 - myTestholes(i).Layers(j).Z2, myTestholes(i).Layers(j).SoilClass, j)
                 Next
 
                 'Veldtests
-                For k As Short = 0 To CShort(myTestholes(i).FieldTests.Length - 1)
+                For k As Short = 0 To myTestholes(i).FieldTests.Length - 1
                     .AddFieldTest(myTestholes(i).FieldTests(k).Z, myTestholes(i).FieldTests(k).TestValue, k)
                 Next
             End With
