@@ -8,7 +8,7 @@ Public Class frmPDFsettings
     ''' height and width, so reordering the fields changes what goes into the registry.
     ''' </summary>
     Public LegendSize As String = "400|300|400|300"
-    Private Sub frmPDFFfomSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPDFsettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
             txtFooter.Text = "Document created on " + Today.Date.ToLongDateString + "."
             ' Tag holds the legend path that WriteRegisterfile stores as ProjectLegendTitle. If
@@ -57,8 +57,8 @@ Public Class frmPDFsettings
         ' False overwrites an earlier script. The Temp folder must already exist, or this throws to
         ' the caller, which then starts no composer.
         On Error GoTo 0
-        Dim registerFile3 As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\Temp\SimLabStates.cs", False)
-        With registerFile3
+        Dim scriptFile As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\Temp\SimLabStates.cs", False)
+        With scriptFile
             .WriteLine("StateScript_Header1")
             .WriteLine("StateScript_Separator")
             .WriteLine("StateScript_Header2")
@@ -127,24 +127,24 @@ Public Class frmPDFsettings
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             Exit Sub
         End Try
-        Dim action3 As String
+        Dim stateRunArgs As String
 
-        Dim project3 As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\temp\SimLabStates.spf"
+        Dim statesProject As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\temp\SimLabStates.spf"
         Dim MyProjectStates As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\Register.sre"
         Dim SimLabStates As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData + "\Temp\SimLabStates.cs"
 
         ' The paths are quoted so folders with spaces pass as single arguments.
-        action3 = "-run """ + project3 + """ -actions """ + MyProjectStates + """"
+        stateRunArgs = "-run """ + statesProject + """ -actions """ + MyProjectStates + """"
 
-        Dim action As String = "-run """ + MyProjectStates + """ -actions """ + SimLabStates + """"
+        Dim pdfRunArgs As String = "-run """ + MyProjectStates + """ -actions """ + SimLabStates + """"
 
 
         ShowMsgOnLBL("Creation of state file of the Simlab application", 2)
         ' The second run reads the state file that the first one writes, so it waits for the first to
         ' end; the form closes as soon as the second has started.
-        System.Diagnostics.Process.Start(SimLabComposer_Path, action3).WaitForExit()
+        System.Diagnostics.Process.Start(SimLabComposer_Path, stateRunArgs).WaitForExit()
         ShowMsgOnLBL("Creation of the PDF file", 3)
-        System.Diagnostics.Process.Start(SimLabComposer_Path, action)
+        System.Diagnostics.Process.Start(SimLabComposer_Path, pdfRunArgs)
         ShowMsgOnLBL("", 0)
 
 
