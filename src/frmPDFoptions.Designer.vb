@@ -82,7 +82,7 @@ Partial Class frmPDFoptions
         Me.chkShowDetails.Name = "chkShowDetails"
         Me.chkShowDetails.UseVisualStyleBackColor = True
         '
-        'frmPDFsettings
+        'frmPDFoptions
         '
         Me.AcceptButton = Me.btnOK
         resources.ApplyResources(Me, "$this")
@@ -95,7 +95,7 @@ Partial Class frmPDFoptions
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmPDFsettings"
+        Me.Name = "frmPDFoptions"
         Me.ShowInTaskbar = False
         Me.grpColorBackground.ResumeLayout(False)
         Me.grpColorBackground.PerformLayout()
