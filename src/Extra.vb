@@ -90,12 +90,12 @@ Module Extra
         ' Semi-minor axis b = a(1 - f), about 6,356,752 m.
         b = a * (invFlattening - 1) / invFlattening
         ' First and second eccentricity squared.
-        eSq = semimj4Calc(a, b)
-        ePrimeSq = semimjiCalc(a, b)
+        eSq = EccentricitySquared(a, b)
+        ePrimeSq = SecondEccentricitySquared(a, b)
 
         Dim sinLat, N1, R1, tanLat, M, Factor1, Factor2, Factor3, Factor4, Y As Double
         Dim n As Double = (a - b) / (a + b)
-        ' Meridian arc series coefficients in the third flattening n, summed by M4Calc.
+        ' Meridian arc series coefficients in the third flattening n, summed by MeridianArc.
         A0 = a * (1 - n + 5 * (n * n - n * n * n) / 4 + 81 * (n * n * n * n - n * n * n * n * n) / 64)
         A2 = 3 * a * (n - n ^ 2 + 7 * (n ^ 3 - n ^ 4) / 8 + 55 * n ^ 5 / 64) / 2
         A4 = 15 * a * (n * n - n * n * n + 3 * (n * n * n * n - n * n * n * n * n) / 4) / 16
@@ -111,20 +111,20 @@ Module Extra
         Y = (northing - falseNorthing) / 0.9996
 
         'iterate the footpoint latitude
-        R1 = T1Calc(a, eSq, 0)
+        R1 = MeridionalRadius(a, eSq, 0)
         ' Starts from the equatorial meridian radius and refines exactly six times, with no
         ' convergence test.
         latrad = Y / R1
         I = 0
         Do
-            M = M4Calc(A0, A2, A4, A6, A8, latrad)
-            R1 = T1Calc(a, eSq, latrad)
+            M = MeridianArc(A0, A2, A4, A6, A8, latrad)
+            R1 = MeridionalRadius(a, eSq, latrad)
             latrad += (Y - M) / R1
             I += 1
         Loop While I <= 5
 
-        R1 = T1Calc(a, eSq, latrad)
-        N1 = M5Calc(a, eSq, latrad)
+        R1 = MeridionalRadius(a, eSq, latrad)
+        N1 = PrimeVerticalRadius(a, eSq, latrad)
         sinLat = Sin(latrad)
         cosLat = Cos(latrad)
         tanLat = sinLat / cosLat
@@ -152,31 +152,31 @@ Module Extra
     ''' <summary>
     ''' Meridional radius of curvature at the given latitude.
     ''' </summary>
-    Private Function T1Calc(ByVal a As Double, ByVal semimj As Double, ByVal twoLatRad As Double) As Double
-        Return (a * (1 - semimj) / (Math.Pow(T2Calc(semimj, twoLatRad), 3)))
+    Private Function MeridionalRadius(ByVal a As Double, ByVal eSq As Double, ByVal latrad As Double) As Double
+        Return a * (1 - eSq) / Math.Pow(SqrtOneMinusESqSinSqLat(eSq, latrad), 3)
     End Function
 
     ''' <summary>
     ''' Prime vertical radius of curvature.
     ''' </summary>
-    Private Function M5Calc(ByVal a As Double, ByVal semiMi As Double, ByVal latrad As Double) As Double
-        Return (a / Math.Sqrt(1 - semiMi * Math.Pow(Math.Sin(latrad), 2)))
+    Private Function PrimeVerticalRadius(ByVal a As Double, ByVal eSq As Double, ByVal latrad As Double) As Double
+        Return a / Math.Sqrt(1 - eSq * Math.Pow(Math.Sin(latrad), 2))
     End Function
 
-    Private Function M4Calc(ByVal semimj0 As Double, ByVal semimj2 As Double, ByVal semimj4 As Double, ByVal semimj6 As Double, ByVal semimj8 As Double, ByVal angleM As Double) As Double
-        Return (((semimj0 * angleM - semimj2 * Math.Sin(2 * angleM) + semimj4 * Math.Sin(4 * angleM) - semimj6 * Math.Sin(6 * angleM)) + semimj8 * Math.Sin(8 * angleM)))
+    Private Function MeridianArc(ByVal A0 As Double, ByVal A2 As Double, ByVal A4 As Double, ByVal A6 As Double, ByVal A8 As Double, ByVal latrad As Double) As Double
+        Return A0 * latrad - A2 * Math.Sin(2 * latrad) + A4 * Math.Sin(4 * latrad) - A6 * Math.Sin(6 * latrad) + A8 * Math.Sin(8 * latrad)
     End Function
 
-    Private Function semimj4Calc(ByVal semmIn As Double, ByVal semiMi As Double) As Double
-        Return ((1 - Math.Pow(semiMi, 2) / Math.Pow(semmIn, 2)))
+    Private Function EccentricitySquared(ByVal semiMajor As Double, ByVal semiMinor As Double) As Double
+        Return 1 - Math.Pow(semiMinor, 2) / Math.Pow(semiMajor, 2)
     End Function
 
-    Private Function semimjiCalc(ByVal semmIn As Double, ByVal semiMi As Double) As Double
-        Return (((Math.Pow(semmIn, 2)) / (Math.Pow(semiMi, 2)) - 1))
+    Private Function SecondEccentricitySquared(ByVal semiMajor As Double, ByVal semiMinor As Double) As Double
+        Return Math.Pow(semiMajor, 2) / Math.Pow(semiMinor, 2) - 1
     End Function
 
-    Private Function T2Calc(ByVal semiMi As Double, ByVal latrad As Double) As Double
-        Return (Math.Sqrt(1 - (semiMi * Math.Pow(Math.Sin(latrad), 2))))
+    Private Function SqrtOneMinusESqSinSqLat(ByVal eSq As Double, ByVal latrad As Double) As Double
+        Return Math.Sqrt(1 - eSq * Math.Pow(Math.Sin(latrad), 2))
     End Function
 
 #End Region
