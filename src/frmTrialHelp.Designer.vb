@@ -16,7 +16,7 @@ Partial Class frmTrialHelp
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents GuideLink As System.Windows.Forms.LinkLabel
     Friend WithEvents ManualLink As System.Windows.Forms.LinkLabel
-    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents HelpLink As System.Windows.Forms.LinkLabel
     Friend WithEvents DoNotShowAgain As System.Windows.Forms.CheckBox
     Friend WithEvents btnClose As System.Windows.Forms.Button
 
@@ -31,7 +31,7 @@ Partial Class frmTrialHelp
         Me.Label1 = New System.Windows.Forms.Label()
         Me.GuideLink = New System.Windows.Forms.LinkLabel()
         Me.ManualLink = New System.Windows.Forms.LinkLabel()
-        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
+        Me.HelpLink = New System.Windows.Forms.LinkLabel()
         Me.DoNotShowAgain = New System.Windows.Forms.CheckBox()
         Me.btnClose = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -80,21 +80,21 @@ Partial Class frmTrialHelp
         Me.ManualLink.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.ManualLink.UseCompatibleTextRendering = True
         '
-        'LinkLabel1
+        'HelpLink
         '
-        Me.LinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel1.Image = Global.VisLog.My.Resources.Resources.cvognym
-        Me.LinkLabel1.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.LinkLabel1.LinkArea = New System.Windows.Forms.LinkArea(6, 66)
-        Me.LinkLabel1.LinkColor = System.Drawing.Color.Green
-        Me.LinkLabel1.Location = New System.Drawing.Point(12, 114)
-        Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(339, 15)
-        Me.LinkLabel1.TabIndex = 3
-        Me.LinkLabel1.TabStop = True
-        Me.LinkLabel1.Text = "Kliknite sem pre zobrazenie návodu programu"
-        Me.LinkLabel1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.LinkLabel1.UseCompatibleTextRendering = True
+        Me.HelpLink.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.HelpLink.Image = Global.VisLog.My.Resources.Resources.cvognym
+        Me.HelpLink.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.HelpLink.LinkArea = New System.Windows.Forms.LinkArea(6, 66)
+        Me.HelpLink.LinkColor = System.Drawing.Color.Green
+        Me.HelpLink.Location = New System.Drawing.Point(12, 114)
+        Me.HelpLink.Name = "HelpLink"
+        Me.HelpLink.Size = New System.Drawing.Size(339, 15)
+        Me.HelpLink.TabIndex = 3
+        Me.HelpLink.TabStop = True
+        Me.HelpLink.Text = "Kliknite sem pre zobrazenie návodu programu"
+        Me.HelpLink.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.HelpLink.UseCompatibleTextRendering = True
         '
         'DoNotShowAgain
         '
@@ -132,7 +132,7 @@ Partial Class frmTrialHelp
         Me.ClientSize = New System.Drawing.Size(394, 166)
         Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.DoNotShowAgain)
-        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.HelpLink)
         Me.Controls.Add(Me.ManualLink)
         Me.Controls.Add(Me.GuideLink)
         Me.Controls.Add(Me.Label1)

@@ -16,7 +16,7 @@ Public Class frmTrialHelp
         Shell("explorer.exe """ + Application.StartupPath + "\Other\VisLogBeta.pdf""", AppWinStyle.NormalFocus, False, -1)
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+    Private Sub HelpLink_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HelpLink.LinkClicked
         On Error Resume Next
         Shell("explorer.exe """ + Application.StartupPath + "\Other\VisLogHelp.chm""", AppWinStyle.NormalFocus, False, -1)
     End Sub
