@@ -116,7 +116,7 @@ Module mdlVisLog
         Try
             Dim strSimLabDir As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\SimLab Soft\SimLab Composer", "", "")
             If strSimLabDir <> "" Then
-                ' The folder name is appended to the install path, so "C:\SimLab" becomes
+                ' The composer's program file is appended to the install path, so "C:\SimLab" becomes
                 ' "C:\SimLab\body_buildertable".
                 strSimLabDir = strSimLabDir & "\body_buildertable"
                 Return strSimLabDir
