@@ -716,11 +716,11 @@ Partial Public Class frmAddObjects
 
     End Sub
 
-    Private Sub lstAddObject_Leave(sender As Object, e As EventArgs) Handles lstObjects.Leave
+    Private Sub lstObjects_Leave(sender As Object, e As EventArgs) Handles lstObjects.Leave
         Me.btnAddObject.enabled = True
     End Sub
 
-    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
+    Private Sub lstObjects_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
         Me.btnDelObject.enabled = True
         btnAddObject.Enabled = False
     End Sub

@@ -9,7 +9,7 @@ Public Class frmGrouping
 
 #Region "Subs and Functions"
 
-    Private Sub frmSurroundingGrouping_Load(ByVal sender As System.Object, _
+    Private Sub frmGrouping_Load(ByVal sender As System.Object, _
                                             ByVal e As System.EventArgs) Handles Me.Load
         ' Soil rows must exist before a library loads, since LoadLibrary writes each group onto
         ' rows it finds by class title.

@@ -235,11 +235,11 @@ Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Handles lstType, not cmbLanguage. It reloads lvImages from the folder for the chosen layer,
+    ''' Reloads lvImages from the folder for the chosen layer,
     ''' then selects the item whose key is the stored texture name, which is the file name without
     ''' ".bmp".
     ''' </summary>
-    Private Sub cmbLanguage_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstType.SelectedIndexChanged
+    Private Sub lstType_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstType.SelectedIndexChanged
         ' A stored texture name with no item in the folder (none chosen yet) leaves no item selected.
         On Error Resume Next
         Select Case lstType.SelectedIndex
