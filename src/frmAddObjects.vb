@@ -173,13 +173,13 @@ Partial Public Class frmAddObjects
         ' The value cell of a colour row ("Cor", "Cor da face") carries Tag "cor" only after a
         ' colour was confirmed in the colour dialog; the last such row gives the colour.
         ' Otherwise the object gets the inverse of the scene background colour.
-        Dim cor As DataGridViewRow = dgProps.Rows(dgProps.Rows.Count - 1)
+        Dim colorRow As DataGridViewRow = dgProps.Rows(dgProps.Rows.Count - 1)
         For Each r As DataGridViewRow In dgProps.Rows
-            If r.Cells(1).Tag = "cor" Then cor = r
+            If r.Cells(1).Tag = "cor" Then colorRow = r
         Next
-        If cor.Cells(1).Tag = "cor" Then
+        If colorRow.Cells(1).Tag = "cor" Then
             'Setar cor
-            colorTemp = cor.Cells(1).Style.BackColor
+            colorTemp = colorRow.Cells(1).Style.BackColor
         Else
             'Inverter cor
             Dim c As Color = color.FromName(mySceneProps.BackgroundColor)
@@ -427,7 +427,7 @@ Partial Public Class frmAddObjects
 
                 'Linhas
                 Dim sr As New StreamReader(dgProps.Rows(1).Cells(1).Value.ToString)
-                Dim linha As New Entities.Lines
+                Dim lineSet As New Entities.Lines
 
                 Dim L1 As String
                 While Not sr.EndOfStream
@@ -435,18 +435,18 @@ Partial Public Class frmAddObjects
                     ' Unlike the polygon case, every blank line closes a line, including
                     ' consecutive blank lines.
                     If L1 = "" Then
-                        linha.MarkLine()
+                        lineSet.MarkLine()
                     Else
-                        linha.AddVertex(ParseVector(L1))
+                        lineSet.AddVertex(ParseVector(L1))
                     End If
                 End While
                 sr.Close()
-                linha.MarkLine()
-                linha.Color = colorTemp
-                linha.Width = Val(dgProps.Rows(2).Cells(1).Value)
+                lineSet.MarkLine()
+                lineSet.Color = colorTemp
+                lineSet.Width = Val(dgProps.Rows(2).Cells(1).Value)
 
-                l.Add(linha)
-                Me.sampleV.Add(linha)
+                l.Add(lineSet)
+                Me.sampleV.Add(lineSet)
                 mySceneProps.AddObject(type, dgProps.Rows(0).Cells(1).Value, "", l)
 
         End Select
@@ -495,10 +495,10 @@ Partial Public Class frmAddObjects
                     defaultText = "Posicao" & "~" & "Arquivo (X,Y,Z)" & "~" & "Grossura da linha" & "~" & "Cor"
             End Select
         End With
-        preencherdgProps(defaultText)
+        FillPropsGrid(defaultText)
     End Sub
 
-    Private Sub preencherdgProps(ByVal defaultText As String)
+    Private Sub FillPropsGrid(ByVal defaultText As String)
         Dim rows() As String = defaultText.Split(CChar("~"))
         With dgProps
             .Rows.Clear()
