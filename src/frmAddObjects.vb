@@ -315,22 +315,22 @@ Partial Public Class frmAddObjects
                     m = Val(s.Split(" ")(0))
                     n = Val(s.Split(" ")(1))
                     s = dr.ReadLine.Trim
-                    Dim x0, y0 As Single
+                    Dim xMin, xMax As Single
 
-                    x0 = Val(s.Split(" ")(0))
-                    y0 = Val(s.Split(" ")(1))
+                    xMin = Val(s.Split(" ")(0))
+                    xMax = Val(s.Split(" ")(1))
 
                     s = dr.ReadLine.Trim
-                    Dim d1, d2 As Single
-                    d1 = Val(s.Split(" ")(0))
-                    d2 = Val(s.Split(" ")(1))
+                    Dim yMin, yMax As Single
+                    yMin = Val(s.Split(" ")(0))
+                    yMax = Val(s.Split(" ")(1))
 
                     s = dr.ReadLine.Trim
                     ' The arrays hold m + 1 columns (indices 0 to m), so a row may carry at most m
                     ' + 1 values.
-                    Dim c(CInt(m)), zarray(CInt(m)) As Single
+                    Dim xarray(CInt(m)), zarray(CInt(m)) As Single
                     Dim y As Single
-                    y = d1
+                    y = yMin
                     Dim i As Single = -1
                     Dim j As Single = -1
                     Dim k As Single
@@ -341,20 +341,20 @@ Partial Public Class frmAddObjects
                                 i += 1
                                 ' Worked example: with m = 4 and x limits 0 and 100, the columns
                                 ' fall at x = 0, 25, 50, 75, 100.
-                                c(i) = x0 + i / m * (y0 - x0)
+                                xarray(i) = xMin + i / m * (xMax - xMin)
                                 zarray(i) = Val(s.Split(" ")(k))
                             Next
                         End If
                         If s = "" Or dr.EndOfStream Then
                             ' A row's points are added when a blank line or the end of the file
-                            ' follows it. Every add writes all m + 1 entries of c and zarray.
+                            ' follows it. Every add writes all m + 1 entries of xarray and zarray.
                             j += 1
                             ' Worked example: with n = 2 and y limits 0 and 10, successive blank
                             ' lines place rows at y = 0, 5, 10.
-                            y = d1 + j / n * (d2 - d1)
+                            y = yMin + j / n * (yMax - yMin)
                             i = -1
-                            For k = 0 To UBound(c)
-                                vectors.Add(New Geometry.Vector(c(k), y, zarray(k)))
+                            For k = 0 To UBound(xarray)
+                                vectors.Add(New Geometry.Vector(xarray(k), y, zarray(k)))
                             Next
 
                         End If
