@@ -30,7 +30,7 @@ Partial Public Class frmAddObjects
             End If
         Next
 
-        Dim dx As New Collection
+        Dim faces As New Collection
 
         If faceColor Is Nothing Then
             faceColor = Color.Khaki
@@ -142,7 +142,7 @@ Partial Public Class frmAddObjects
 
             v3 = Nothing
 
-            With dx
+            With faces
                 .Add(z)
                 .Add(y)
                 .Add(x)
@@ -153,7 +153,7 @@ Partial Public Class frmAddObjects
 
             ' The faces are returned in the order left, right, front, back, bottom, top. After an
             ' exception the function returns Nothing, once the message box has been shown.
-            CreateBox = dx
+            CreateBox = faces
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "CreateBox Error")
             Exit Function
@@ -268,17 +268,17 @@ Partial Public Class frmAddObjects
                     MsgBox("Arquivo não selecionado", MsgBoxStyle.Exclamation)
                     Exit Sub
                 End If
-                Dim dr As New VTPackage.Entities.VertexSet
+                Dim points As New VTPackage.Entities.VertexSet
                 Dim sr As New StreamReader(dgProps.Rows(1).Cells(1).Value.ToString)
 
                 ' One vertex per line. ParseVector returns Nothing for a blank line.
                 While Not sr.EndOfStream
-                    dr.AddVertex(ParseVector(sr.ReadLine))
+                    points.AddVertex(ParseVector(sr.ReadLine))
                 End While
                 sr.Close()
-                dr.Size = Val(dgProps.Rows(2).Cells(1).Value)
-                dr.Color = colorTemp
-                l.Add(dr)
+                points.Size = Val(dgProps.Rows(2).Cells(1).Value)
+                points.Color = colorTemp
+                l.Add(points)
 
                 mySceneProps.AddObject(type, dgProps.Rows(0).Cells(1).Value, "", l)
 
