@@ -129,18 +129,15 @@ Partial Public Class frmAddObjects
 
             ' The faces are also drawn in the preview, and the preview is switched to an isometric
             ' view.
-            Dim v3 As VTPackage.ViewerControl = Me.sampleV
-            v3.Add(z)
-            v3.Add(y)
-            v3.Add(x)
-            v3.Add(w)
-            v3.Add(v1)
-            v3.Add(v2)
-            v3.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
-            v3.View = VTPackage.ViewerControl.viewMode.view3d
-            v3.ZoomExtents()
-
-            v3 = Nothing
+            Me.sampleV.Add(z)
+            Me.sampleV.Add(y)
+            Me.sampleV.Add(x)
+            Me.sampleV.Add(w)
+            Me.sampleV.Add(v1)
+            Me.sampleV.Add(v2)
+            Me.sampleV.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
+            Me.sampleV.View = VTPackage.ViewerControl.viewMode.view3d
+            Me.sampleV.ZoomExtents()
 
             With faces
                 .Add(z)
@@ -169,7 +166,6 @@ Partial Public Class frmAddObjects
         Dim colorTemp As New Color
         colorTemp = Nothing
 
-        Dim aux As String = ""
         ' The value cell of a colour row ("Cor", "Cor da face") carries Tag "cor" only after a
         ' colour was confirmed in the colour dialog; the last such row gives the colour.
         ' Otherwise the object gets the inverse of the scene background colour.
@@ -625,10 +621,9 @@ Partial Public Class frmAddObjects
     ''' </summary>
     Private Sub ShowAxis()
         'hide all
-        Dim v As ViewerControl = Me.sampleV
 
 
-        v.Clear()
+        Me.sampleV.Clear()
 
 
         Dim axis As New VTPackage.Widgets.Axis
@@ -637,13 +632,11 @@ Partial Public Class frmAddObjects
             .Type = VTPackage.Widgets.Axis.axisType.NorthArrow
         End With
 
-        v.Add(axis)
-        v.BackgroudMode = ViewerControl.backgroundType.SolidColor
-        v.BackgroundSolidColor = Color.FromName(mySceneProps.BackgroundColor)
+        Me.sampleV.Add(axis)
+        Me.sampleV.BackgroudMode = ViewerControl.backgroundType.SolidColor
+        Me.sampleV.BackgroundSolidColor = Color.FromName(mySceneProps.BackgroundColor)
 
-        v.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
-
-        v = Nothing
+        Me.sampleV.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
 
     End Sub
 
