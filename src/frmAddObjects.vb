@@ -2,7 +2,7 @@ Imports VTPackage
 Imports VTPackage.Geometry
 Imports VTPackage.Entities
 Imports DelaunayTriangulator
-Imports System.io
+Imports System.IO
 Imports Microsoft.VisualBasic.FileIO
 
 ''' <summary>
@@ -63,7 +63,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(0).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -90,7 +90,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -111,7 +111,7 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(0, 0, 0))
                 If textured Then
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                     .MarkPolygon()
                     .Rotate = False
@@ -178,10 +178,10 @@ Partial Public Class frmAddObjects
             colorTemp = colorRow.Cells(1).Style.BackColor
         Else
             'Inverter cor
-            Dim c As Color = color.FromName(mySceneProps.BackgroundColor)
+            Dim c As Color = Color.FromName(mySceneProps.BackgroundColor)
             ' Worked example: a White background (255, 255, 255) gives opaque black (0, 0, 0), and
             ' Navy (0, 0, 128) gives (255, 255, 127).
-            colorTemp = color.FromArgb(255, 255 - c.R, 255 - c.G, 255 - c.B)
+            colorTemp = Color.FromArgb(255, 255 - c.R, 255 - c.G, 255 - c.B)
         End If
 
 
@@ -603,7 +603,7 @@ Partial Public Class frmAddObjects
 
     Private Sub lstObjects_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstObjects.SelectedIndexChanged
         Me.lblType.Text = "Type: " & mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).Type
-        btnDelObject.enabled = True
+        btnDelObject.Enabled = True
         ShowAxis()
         If Not mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject Is Nothing Then
             For Each p As VTPackage.Entities.Entity In mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject
@@ -658,7 +658,7 @@ Partial Public Class frmAddObjects
         End If
     End Sub
 
-    Private Sub dgProps_Cellclick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProps.CellClick
+    Private Sub dgProps_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProps.CellClick
         Try
             'Browse files 
             If e.ColumnIndex = 1 And dgProps.Rows(e.RowIndex).Cells(0).Value.ToString.ToLower.Contains("arquivo") Then
@@ -710,11 +710,11 @@ Partial Public Class frmAddObjects
     End Sub
 
     Private Sub lstObjects_Leave(sender As Object, e As EventArgs) Handles lstObjects.Leave
-        Me.btnAddObject.enabled = True
+        Me.btnAddObject.Enabled = True
     End Sub
 
     Private Sub lstObjects_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
-        Me.btnDelObject.enabled = True
+        Me.btnDelObject.Enabled = True
         btnAddObject.Enabled = False
     End Sub
 

@@ -69,17 +69,17 @@ Public Class SceneObjectTests
         Dim d As New frmAddObjects
         d.Show()
         d.lstAddObject.SelectedIndex = 4
-        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 4)), Reply(DialogResult.OK))
+        Answering(Sub() Run(d, "dgProps_CellClick", d.dgProps, New DataGridViewCellEventArgs(1, 4)), Reply(DialogResult.OK))
         Add(d, 4, "Ball", "0 0 0", "1")
         Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(1).GeometricalObject(1), Entity).Color.ToArgb())
-        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 2)), Reply(DialogResult.OK))
+        Answering(Sub() Run(d, "dgProps_CellClick", d.dgProps, New DataGridViewCellEventArgs(1, 2)), Reply(DialogResult.OK))
         Add(d, 0, "0 0 0", "Hi")
         Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(2).GeometricalObject(1), Entity).Color.ToArgb())
         d.lstAddObject.SelectedIndex = 9
         d.dgProps.CurrentCell = d.dgProps.Rows(1).Cells(1)
         d.dgProps.BeginEdit(True)
         Dim file = Points("chosen.txt", "0 0 0", "1 1 1")
-        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 1)), ChooseFile(file))
+        Answering(Sub() Run(d, "dgProps_CellClick", d.dgProps, New DataGridViewCellEventArgs(1, 1)), ChooseFile(file))
         d.dgProps.EndEdit()
         Assert.Equal(file, d.dgProps.Rows(1).Cells(1).Value)
         d.btnAddObject.Select()
@@ -89,11 +89,11 @@ Public Class SceneObjectTests
         Assert.Contains("Delete the selected object:  Ball?", String.Join(";", asked))
         Assert.Equal(1, mdlVisLog.mySceneProps.Objects.Count)
         d.lstAddObject.SelectedIndex = 3
-        Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 5)), Reply(DialogResult.OK))
+        Answering(Sub() Run(d, "dgProps_CellClick", d.dgProps, New DataGridViewCellEventArgs(1, 5)), Reply(DialogResult.OK))
         Add(d, 3, "Pipe", "0 0 0", "0 0 5", "1", "1")
         Assert.Equal(Color.Green.ToArgb(), CType(mdlVisLog.mySceneProps.Objects(2).GeometricalObject(1), Entity).Color.ToArgb())
         d.lstAddObject.SelectedIndex = 1
-        Assert.Empty(Answering(Sub() Run(d, "dgProps_Cellclick", d.dgProps, New DataGridViewCellEventArgs(1, 1))))
+        Assert.Empty(Answering(Sub() Run(d, "dgProps_CellClick", d.dgProps, New DataGridViewCellEventArgs(1, 1))))
         Dim blank = Answering(Sub() Add(d, 5, "Blank"), Reply(DialogResult.OK))
         Assert.Equal(1, blank.Count)
         Assert.Equal(2, mdlVisLog.mySceneProps.Objects.Count)
