@@ -2,28 +2,28 @@ Public Class SceneProps
 
 
     Public GroundSurface As Boolean = True
-    Public GroundSurfaceTrans As Byte = (255)
+    Public GroundSurfaceTrans As Byte = 255
     Public WaterSurface As Boolean = True
-    Public WaterSurfaceTrans As Byte = (255)
+    Public WaterSurfaceTrans As Byte = 255
     Public BottomSurface As Boolean = True
-    Public BottomSurfaceTrans As Byte = (255)
+    Public BottomSurfaceTrans As Byte = 255
 
     Public Testholes As Boolean = True
-    Public TestholesTrans As Byte = (255)
+    Public TestholesTrans As Byte = 255
     Public TestholeDiameter As Single = 0.5
     Public FieldTests As Boolean = True
-    Public FieldTestsTrans As Byte = (255)
+    Public FieldTestsTrans As Byte = 255
     Public FieldTestsScale As Single = 0.2
     Public Profiles As Boolean = True
-    Public ProfilesTrans As Byte = (255)
+    Public ProfilesTrans As Byte = 255
 
     Public Legend As Boolean = False
-    Public LegendTrans As Byte = (255)
+    Public LegendTrans As Byte = 255
 
     Public Gridlines As Boolean = False
-    Public GridlinesTrans As Byte = (255)
+    Public GridlinesTrans As Byte = 255
     Public GIindex As Boolean = False
-    Public GIindexTrans As Byte = (255)
+    Public GIindexTrans As Byte = 255
 
     Public VerticalScale As Single = 1#
     Public ActiveTextures As Textures
