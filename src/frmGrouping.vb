@@ -2,7 +2,7 @@ Public Class frmGrouping
 
 #Region "Class Variables"
 
-    Private strSepLit As String = ""
+    Private strGroupList As String = ""
     Private ProgTitle As String = SoftwareName
 
 #End Region
@@ -326,16 +326,16 @@ Public Class frmGrouping
     Private Sub FillTypesComboList()
 
         Try
-            strSepLit = ""
+            strGroupList = ""
 
             For i As Integer = 1 To Me.dgGroups.Rows.Count - 1
                 If Not Me.dgGroups.Rows(i)("Group") Is Nothing Then
-                    strSepLit &= Me.dgGroups.Rows(i)("Group").ToString & "|"
+                    strGroupList &= Me.dgGroups.Rows(i)("Group").ToString & "|"
                 End If
             Next
 
-            If strSepLit.EndsWith("|") Then strSepLit = strSepLit.Substring(0, strSepLit.Length - 1)
-            Me.dgSoilTypes.Cols("Group").ComboList = strSepLit
+            If strGroupList.EndsWith("|") Then strGroupList = strGroupList.Substring(0, strGroupList.Length - 1)
+            Me.dgSoilTypes.Cols("Group").ComboList = strGroupList
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
