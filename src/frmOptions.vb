@@ -13,17 +13,17 @@ Public Class frmOptions
     Private Sub Load_Texture_Images(ByVal Folder As String)
         Dim arr() As String
         Dim f, i As Short
-        Dim c As ImageList
+        Dim imgList As ImageList
         Dim nm As String
 
         'Get images in the folder
         imgFolder = (Application.StartupPath & "\images\" & Folder & "\").Replace("\", IO.Path.DirectorySeparatorChar)
         arr = System.IO.Directory.GetFiles(imgFolder, "*.*")
 
-        c = New ImageList()
+        imgList = New ImageList()
         prgBar.Visible = True
 
-        With c
+        With imgList
             .Images.Clear()
             .ImageSize = New Size(60, 60)
             For f = 0 To UBound(arr)
@@ -42,8 +42,8 @@ Public Class frmOptions
         End With
 
         Dim old As ImageList = lvImages.LargeImageList
-        lvImages.LargeImageList = c
-        lvImages.SmallImageList = c
+        lvImages.LargeImageList = imgList
+        lvImages.SmallImageList = imgList
         If old IsNot Nothing Then old.Dispose()
 
         With lvImages
