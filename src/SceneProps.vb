@@ -37,8 +37,8 @@ Public Class SceneProps
     Public TestholeNameColor As Color = Color.Yellow
     Public ShowTestholeNamesWhenHiding As Boolean = True
     Public ZoomExtentWhenRotating As Boolean = False
-    Public ShowGridlinesBottomAllways As Boolean = True
-    Public ShowGridlinesBindingBox As Boolean = True
+    Public ShowGridlinesBottomAlways As Boolean = True
+    Public ShowGridlinesBoundingBox As Boolean = True
     Public ShowBHname As Boolean = True
     Public Gridlines_FaceColor As Color = Color.WhiteSmoke
     Public Gridlines_LinesColor As Color = Color.DarkGray

@@ -103,8 +103,8 @@ Partial Public Class frmMain
         mySceneProps.ShowTestholeNamesWhenHiding = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21076), StringTable.StringTable.GetString(21120), CStr(True)))
         mySceneProps.ZoomExtentWhenRotating = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21150), StringTable.StringTable.GetString(21174), CStr(False)))
 
-        mySceneProps.ShowGridlinesBindingBox = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21224), CStr(True)))
-        mySceneProps.ShowGridlinesBottomAllways = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21248), CStr(True)))
+        mySceneProps.ShowGridlinesBoundingBox = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21224), CStr(True)))
+        mySceneProps.ShowGridlinesBottomAlways = CBool(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21248), CStr(True)))
         ' A stored colour must be in ParseColor's "R-G-B" form.
         mySceneProps.Gridlines_FaceColor = ParseColor(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21278), StringTable.StringTable.GetString(21300)))
         mySceneProps.Gridlines_LinesColor = ParseColor(GetSetting(StringTable.StringTable.GetString(750), StringTable.StringTable.GetString(21202), StringTable.StringTable.GetString(21326), StringTable.StringTable.GetString(21350)))

@@ -253,7 +253,7 @@ Partial Public Class frmMain
             myLs.Color = Color.Green
             Viewer.Add(myLs)
             ' The frame is kept in _gridlineEntities so DrawScene can show or hide it through
-            ' ShowGridlinesBindingBox, apart from the grid faces.
+            ' ShowGridlinesBoundingBox, apart from the grid faces.
             _gridlineEntities.Add(myLs)
 
 
@@ -329,8 +329,8 @@ Partial Public Class frmMain
         ' When LoadingObjects is True, every layer is built whatever the scene settings say, and
         ' the grid faces are filled.
         DrawGridLines(mySceneProps.Gridlines Or LoadingObjects)
-        ApplyVisibility(_gridlineEntities, mySceneProps.ShowGridlinesBindingBox)
-        ApplyVisibility(_bottomGridEntities, mySceneProps.ShowGridlinesBottomAllways Or mySceneProps.Gridlines)
+        ApplyVisibility(_gridlineEntities, mySceneProps.ShowGridlinesBoundingBox)
+        ApplyVisibility(_bottomGridEntities, mySceneProps.ShowGridlinesBottomAlways Or mySceneProps.Gridlines)
         ApplyVisibility(_dataLock, mySceneProps.GroundSurfaceTrans)
 
         If mySceneProps.BottomSurface Or LoadingObjects Then TriangulateBottoms()

@@ -74,8 +74,8 @@ Public Class frmOptions
         mySceneProps.TestholeNameColor = lblBHtitleColor.BackColor
         mySceneProps.ShowTestholeNamesWhenHiding = chkBHnames.Checked
         mySceneProps.ZoomExtentWhenRotating = chkZoomExtentDuringAutorotate.Checked
-        mySceneProps.ShowGridlinesBindingBox = chkGRDbox.Checked
-        mySceneProps.ShowGridlinesBottomAllways = chkGRDbottom.Checked
+        mySceneProps.ShowGridlinesBoundingBox = chkGRDbox.Checked
+        mySceneProps.ShowGridlinesBottomAlways = chkGRDbottom.Checked
         mySceneProps.Gridlines_FaceColor = lblGRDfaces.BackColor
         mySceneProps.Gridlines_LinesColor = lblGRDlines.BackColor
         mySceneProps.ShowBHname = chkSHowBHname.Checked
@@ -146,8 +146,8 @@ Public Class frmOptions
         myTextures = mySceneProps.ActiveTextures
         chkBHnames.Checked = mySceneProps.ShowTestholeNamesWhenHiding
         chkZoomExtentDuringAutorotate.Checked = mySceneProps.ZoomExtentWhenRotating
-        chkGRDbottom.Checked = mySceneProps.ShowGridlinesBottomAllways
-        chkGRDbox.Checked = mySceneProps.ShowGridlinesBindingBox
+        chkGRDbottom.Checked = mySceneProps.ShowGridlinesBottomAlways
+        chkGRDbox.Checked = mySceneProps.ShowGridlinesBoundingBox
         lblGRDfaces.BackColor = mySceneProps.Gridlines_FaceColor
         lblGRDlines.BackColor = mySceneProps.Gridlines_LinesColor
         chkSHowBHname.Checked = mySceneProps.ShowBHname
