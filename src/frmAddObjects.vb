@@ -2,7 +2,7 @@ Imports VTPackage
 Imports VTPackage.Geometry
 Imports VTPackage.Entities
 Imports DelaunayTriangulator
-Imports System.io
+Imports System.IO
 Imports Microsoft.VisualBasic.FileIO
 
 ''' <summary>
@@ -30,7 +30,7 @@ Partial Public Class frmAddObjects
             End If
         Next
 
-        Dim dx As New Collection
+        Dim faces As New Collection
 
         If faceColor Is Nothing Then
             faceColor = Color.Khaki
@@ -63,7 +63,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(0).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -90,7 +90,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -111,7 +111,7 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(0, 0, 0))
                 If textured Then
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, 0.1)
                     .ShowTexture = True
                     .MarkPolygon()
                     .Rotate = False
@@ -129,20 +129,17 @@ Partial Public Class frmAddObjects
 
             ' The faces are also drawn in the preview, and the preview is switched to an isometric
             ' view.
-            Dim v3 As VTPackage.ViewerControl = Me.sampleV
-            v3.Add(z)
-            v3.Add(y)
-            v3.Add(x)
-            v3.Add(w)
-            v3.Add(v1)
-            v3.Add(v2)
-            v3.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
-            v3.View = VTPackage.ViewerControl.viewMode.view3d
-            v3.ZoomExtents()
+            Me.sampleV.Add(z)
+            Me.sampleV.Add(y)
+            Me.sampleV.Add(x)
+            Me.sampleV.Add(w)
+            Me.sampleV.Add(v1)
+            Me.sampleV.Add(v2)
+            Me.sampleV.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
+            Me.sampleV.View = VTPackage.ViewerControl.viewMode.view3d
+            Me.sampleV.ZoomExtents()
 
-            v3 = Nothing
-
-            With dx
+            With faces
                 .Add(z)
                 .Add(y)
                 .Add(x)
@@ -153,7 +150,7 @@ Partial Public Class frmAddObjects
 
             ' The faces are returned in the order left, right, front, back, bottom, top. After an
             ' exception the function returns Nothing, once the message box has been shown.
-            CreateBox = dx
+            CreateBox = faces
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "CreateBox Error")
             Exit Function
@@ -169,23 +166,22 @@ Partial Public Class frmAddObjects
         Dim colorTemp As New Color
         colorTemp = Nothing
 
-        Dim aux As String = ""
         ' The value cell of a colour row ("Cor", "Cor da face") carries Tag "cor" only after a
         ' colour was confirmed in the colour dialog; the last such row gives the colour.
         ' Otherwise the object gets the inverse of the scene background colour.
-        Dim cor As DataGridViewRow = dgProps.Rows(dgProps.Rows.Count - 1)
+        Dim colorRow As DataGridViewRow = dgProps.Rows(dgProps.Rows.Count - 1)
         For Each r As DataGridViewRow In dgProps.Rows
-            If r.Cells(1).Tag = "cor" Then cor = r
+            If r.Cells(1).Tag = "cor" Then colorRow = r
         Next
-        If cor.Cells(1).Tag = "cor" Then
+        If colorRow.Cells(1).Tag = "cor" Then
             'Setar cor
-            colorTemp = cor.Cells(1).Style.BackColor
+            colorTemp = colorRow.Cells(1).Style.BackColor
         Else
             'Inverter cor
-            Dim c As Color = color.FromName(mySceneProps.BackgroundColor)
+            Dim c As Color = Color.FromName(mySceneProps.BackgroundColor)
             ' Worked example: a White background (255, 255, 255) gives opaque black (0, 0, 0), and
             ' Navy (0, 0, 128) gives (255, 255, 127).
-            colorTemp = color.FromArgb(255, 255 - c.R, 255 - c.G, 255 - c.B)
+            colorTemp = Color.FromArgb(255, 255 - c.R, 255 - c.G, 255 - c.B)
         End If
 
 
@@ -268,17 +264,17 @@ Partial Public Class frmAddObjects
                     MsgBox("Arquivo não selecionado", MsgBoxStyle.Exclamation)
                     Exit Sub
                 End If
-                Dim dr As New VTPackage.Entities.VertexSet
+                Dim points As New VTPackage.Entities.VertexSet
                 Dim sr As New StreamReader(dgProps.Rows(1).Cells(1).Value.ToString)
 
                 ' One vertex per line. ParseVector returns Nothing for a blank line.
                 While Not sr.EndOfStream
-                    dr.AddVertex(ParseVector(sr.ReadLine))
+                    points.AddVertex(ParseVector(sr.ReadLine))
                 End While
                 sr.Close()
-                dr.Size = Val(dgProps.Rows(2).Cells(1).Value)
-                dr.Color = colorTemp
-                l.Add(dr)
+                points.Size = Val(dgProps.Rows(2).Cells(1).Value)
+                points.Color = colorTemp
+                l.Add(points)
 
                 mySceneProps.AddObject(type, dgProps.Rows(0).Cells(1).Value, "", l)
 
@@ -315,22 +311,22 @@ Partial Public Class frmAddObjects
                     m = Val(s.Split(" ")(0))
                     n = Val(s.Split(" ")(1))
                     s = dr.ReadLine.Trim
-                    Dim x0, y0 As Single
+                    Dim xMin, xMax As Single
 
-                    x0 = Val(s.Split(" ")(0))
-                    y0 = Val(s.Split(" ")(1))
+                    xMin = Val(s.Split(" ")(0))
+                    xMax = Val(s.Split(" ")(1))
 
                     s = dr.ReadLine.Trim
-                    Dim d1, d2 As Single
-                    d1 = Val(s.Split(" ")(0))
-                    d2 = Val(s.Split(" ")(1))
+                    Dim yMin, yMax As Single
+                    yMin = Val(s.Split(" ")(0))
+                    yMax = Val(s.Split(" ")(1))
 
                     s = dr.ReadLine.Trim
                     ' The arrays hold m + 1 columns (indices 0 to m), so a row may carry at most m
                     ' + 1 values.
-                    Dim c(CInt(m)), zarray(CInt(m)) As Single
+                    Dim xarray(CInt(m)), zarray(CInt(m)) As Single
                     Dim y As Single
-                    y = d1
+                    y = yMin
                     Dim i As Single = -1
                     Dim j As Single = -1
                     Dim k As Single
@@ -341,20 +337,20 @@ Partial Public Class frmAddObjects
                                 i += 1
                                 ' Worked example: with m = 4 and x limits 0 and 100, the columns
                                 ' fall at x = 0, 25, 50, 75, 100.
-                                c(i) = x0 + i / m * (y0 - x0)
+                                xarray(i) = xMin + i / m * (xMax - xMin)
                                 zarray(i) = Val(s.Split(" ")(k))
                             Next
                         End If
                         If s = "" Or dr.EndOfStream Then
                             ' A row's points are added when a blank line or the end of the file
-                            ' follows it. Every add writes all m + 1 entries of c and zarray.
+                            ' follows it. Every add writes all m + 1 entries of xarray and zarray.
                             j += 1
                             ' Worked example: with n = 2 and y limits 0 and 10, successive blank
                             ' lines place rows at y = 0, 5, 10.
-                            y = d1 + j / n * (d2 - d1)
+                            y = yMin + j / n * (yMax - yMin)
                             i = -1
-                            For k = 0 To UBound(c)
-                                vectors.Add(New Geometry.Vector(c(k), y, zarray(k)))
+                            For k = 0 To UBound(xarray)
+                                vectors.Add(New Geometry.Vector(xarray(k), y, zarray(k)))
                             Next
 
                         End If
@@ -427,7 +423,7 @@ Partial Public Class frmAddObjects
 
                 'Linhas
                 Dim sr As New StreamReader(dgProps.Rows(1).Cells(1).Value.ToString)
-                Dim linha As New Entities.Lines
+                Dim lineSet As New Entities.Lines
 
                 Dim L1 As String
                 While Not sr.EndOfStream
@@ -435,18 +431,18 @@ Partial Public Class frmAddObjects
                     ' Unlike the polygon case, every blank line closes a line, including
                     ' consecutive blank lines.
                     If L1 = "" Then
-                        linha.MarkLine()
+                        lineSet.MarkLine()
                     Else
-                        linha.AddVertex(ParseVector(L1))
+                        lineSet.AddVertex(ParseVector(L1))
                     End If
                 End While
                 sr.Close()
-                linha.MarkLine()
-                linha.Color = colorTemp
-                linha.Width = Val(dgProps.Rows(2).Cells(1).Value)
+                lineSet.MarkLine()
+                lineSet.Color = colorTemp
+                lineSet.Width = Val(dgProps.Rows(2).Cells(1).Value)
 
-                l.Add(linha)
-                Me.sampleV.Add(linha)
+                l.Add(lineSet)
+                Me.sampleV.Add(lineSet)
                 mySceneProps.AddObject(type, dgProps.Rows(0).Cells(1).Value, "", l)
 
         End Select
@@ -495,10 +491,10 @@ Partial Public Class frmAddObjects
                     defaultText = "Posicao" & "~" & "Arquivo (X,Y,Z)" & "~" & "Grossura da linha" & "~" & "Cor"
             End Select
         End With
-        preencherdgProps(defaultText)
+        FillPropsGrid(defaultText)
     End Sub
 
-    Private Sub preencherdgProps(ByVal defaultText As String)
+    Private Sub FillPropsGrid(ByVal defaultText As String)
         Dim rows() As String = defaultText.Split(CChar("~"))
         With dgProps
             .Rows.Clear()
@@ -607,7 +603,7 @@ Partial Public Class frmAddObjects
 
     Private Sub lstObjects_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstObjects.SelectedIndexChanged
         Me.lblType.Text = "Type: " & mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).Type
-        btnDelObject.enabled = True
+        btnDelObject.Enabled = True
         ShowAxis()
         If Not mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject Is Nothing Then
             For Each p As VTPackage.Entities.Entity In mySceneProps.Objects(Me.lstObjects.SelectedIndex + 1).GeometricalObject
@@ -625,10 +621,9 @@ Partial Public Class frmAddObjects
     ''' </summary>
     Private Sub ShowAxis()
         'hide all
-        Dim v As ViewerControl = Me.sampleV
 
 
-        v.Clear()
+        Me.sampleV.Clear()
 
 
         Dim axis As New VTPackage.Widgets.Axis
@@ -637,13 +632,11 @@ Partial Public Class frmAddObjects
             .Type = VTPackage.Widgets.Axis.axisType.NorthArrow
         End With
 
-        v.Add(axis)
-        v.BackgroudMode = ViewerControl.backgroundType.SolidColor
-        v.BackgroundSolidColor = Color.FromName(mySceneProps.BackgroundColor)
+        Me.sampleV.Add(axis)
+        Me.sampleV.BackgroudMode = ViewerControl.backgroundType.SolidColor
+        Me.sampleV.BackgroundSolidColor = Color.FromName(mySceneProps.BackgroundColor)
 
-        v.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
-
-        v = Nothing
+        Me.sampleV.SetRenderingMode(VTPackage.ViewerControl.renderingMode.view3d)
 
     End Sub
 
@@ -665,7 +658,7 @@ Partial Public Class frmAddObjects
         End If
     End Sub
 
-    Private Sub dgProps_Cellclick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProps.CellClick
+    Private Sub dgProps_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProps.CellClick
         Try
             'Browse files 
             If e.ColumnIndex = 1 And dgProps.Rows(e.RowIndex).Cells(0).Value.ToString.ToLower.Contains("arquivo") Then
@@ -716,12 +709,12 @@ Partial Public Class frmAddObjects
 
     End Sub
 
-    Private Sub lstAddObject_Leave(sender As Object, e As EventArgs) Handles lstObjects.Leave
-        Me.btnAddObject.enabled = True
+    Private Sub lstObjects_Leave(sender As Object, e As EventArgs) Handles lstObjects.Leave
+        Me.btnAddObject.Enabled = True
     End Sub
 
-    Private Sub btnAddObject_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
-        Me.btnDelObject.enabled = True
+    Private Sub lstObjects_Enter(sender As Object, e As EventArgs) Handles lstObjects.Enter
+        Me.btnDelObject.Enabled = True
         btnAddObject.Enabled = False
     End Sub
 

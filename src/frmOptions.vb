@@ -13,17 +13,17 @@ Public Class frmOptions
     Private Sub Load_Texture_Images(ByVal Folder As String)
         Dim arr() As String
         Dim f, i As Short
-        Dim c As ImageList
+        Dim imgList As ImageList
         Dim nm As String
 
         'Get images in the folder
         imgFolder = (Application.StartupPath & "\images\" & Folder & "\").Replace("\", IO.Path.DirectorySeparatorChar)
         arr = System.IO.Directory.GetFiles(imgFolder, "*.*")
 
-        c = New ImageList()
+        imgList = New ImageList()
         prgBar.Visible = True
 
-        With c
+        With imgList
             .Images.Clear()
             .ImageSize = New Size(60, 60)
             For f = 0 To UBound(arr)
@@ -42,8 +42,8 @@ Public Class frmOptions
         End With
 
         Dim old As ImageList = lvImages.LargeImageList
-        lvImages.LargeImageList = c
-        lvImages.SmallImageList = c
+        lvImages.LargeImageList = imgList
+        lvImages.SmallImageList = imgList
         If old IsNot Nothing Then old.Dispose()
 
         With lvImages
@@ -74,8 +74,8 @@ Public Class frmOptions
         mySceneProps.TestholeNameColor = lblBHtitleColor.BackColor
         mySceneProps.ShowTestholeNamesWhenHiding = chkBHnames.Checked
         mySceneProps.ZoomExtentWhenRotating = chkZoomExtentDuringAutorotate.Checked
-        mySceneProps.ShowGridlinesBindingBox = chkGRDbox.Checked
-        mySceneProps.ShowGridlinesBottomAllways = chkGRDbottom.Checked
+        mySceneProps.ShowGridlinesBoundingBox = chkGRDbox.Checked
+        mySceneProps.ShowGridlinesBottomAlways = chkGRDbottom.Checked
         mySceneProps.Gridlines_FaceColor = lblGRDfaces.BackColor
         mySceneProps.Gridlines_LinesColor = lblGRDlines.BackColor
         mySceneProps.ShowBHname = chkSHowBHname.Checked
@@ -146,8 +146,8 @@ Public Class frmOptions
         myTextures = mySceneProps.ActiveTextures
         chkBHnames.Checked = mySceneProps.ShowTestholeNamesWhenHiding
         chkZoomExtentDuringAutorotate.Checked = mySceneProps.ZoomExtentWhenRotating
-        chkGRDbottom.Checked = mySceneProps.ShowGridlinesBottomAllways
-        chkGRDbox.Checked = mySceneProps.ShowGridlinesBindingBox
+        chkGRDbottom.Checked = mySceneProps.ShowGridlinesBottomAlways
+        chkGRDbox.Checked = mySceneProps.ShowGridlinesBoundingBox
         lblGRDfaces.BackColor = mySceneProps.Gridlines_FaceColor
         lblGRDlines.BackColor = mySceneProps.Gridlines_LinesColor
         chkSHowBHname.Checked = mySceneProps.ShowBHname
@@ -235,11 +235,11 @@ Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Handles lstType, not cmbLanguage. It reloads lvImages from the folder for the chosen layer,
+    ''' Reloads lvImages from the folder for the chosen layer,
     ''' then selects the item whose key is the stored texture name, which is the file name without
     ''' ".bmp".
     ''' </summary>
-    Private Sub cmbLanguage_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstType.SelectedIndexChanged
+    Private Sub lstType_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstType.SelectedIndexChanged
         ' A stored texture name with no item in the folder (none chosen yet) leaves no item selected.
         On Error Resume Next
         Select Case lstType.SelectedIndex
