@@ -648,7 +648,7 @@ Partial Class frmMain
         AddHandler Me.lvProps.SelectedIndexChanged, AddressOf Me.SyncTrackbarFromSelection
         AddHandler Me.tmrRotate.Tick, AddressOf Me.OnRotateTimerTick
         AddHandler Me.PrintDocument.PrintPage, AddressOf Me.OnPrintPageDrawRotatedImages
-        AddHandler Me.mnuImportVislog.Click, AddressOf Me.OnShowViewClick
+        AddHandler Me.mnuImportVislog.Click, AddressOf Me.OnImportVislogClick
         AddHandler Me.mnuImportNovoLAB.Click, AddressOf Me.OnImportNovoLabClick
         AddHandler Me.mnuExit.Click, AddressOf Me.OnExitClicked
         AddHandler Me.mnuAbout.Click, AddressOf Me.OnAboutClicked

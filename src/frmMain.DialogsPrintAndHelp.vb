@@ -112,7 +112,7 @@ Partial Public Class frmMain
         OpenBoreholesDialog()
     End Sub
 
-    Private Sub OnOpenModelFileClicked(sender As System.Object, e As EventArgs) Handles btngINT.Click
+    Private Sub OnImportGintClicked(sender As System.Object, e As EventArgs) Handles btngINT.Click
         Dim dlg As OpenFileDialog = Me.dlgOpen
         dlg.FileName = ""
         dlg.Filter = "GINT Files | *.gpj"

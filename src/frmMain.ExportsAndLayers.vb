@@ -375,7 +375,7 @@ Partial Public Class frmMain
         ApplyVisibility(_gridPolygons, mySceneProps.Gridlines)
         ApplyVisibility(_cachedWaterSurface, mySceneProps.GIindex)
     End Sub
-    Private Sub OnShowViewClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnImportVislogClick(ByVal d As Object, ByVal e As System.EventArgs)
         Call Me.ShowView()
     End Sub
     Private Sub OnImportNovoLabClick(ByVal d As Object, ByVal e As System.EventArgs)
@@ -390,7 +390,7 @@ Partial Public Class frmMain
         ' The current source is reloaded so that changed options take effect.
         ImportVislogFile(strSourceFile, False)
     End Sub
-    Private Sub OnResetClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnNewModel.Click
+    Private Sub OnNewModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnNewModel.Click
         blnIsComingFromgINT = False
         Dim r As MsgBoxResult
         r = MsgBox("This operation will clear current project." & vbCrLf & _
@@ -424,7 +424,7 @@ Partial Public Class frmMain
         Array.Clear(myTestholes, 0, myTestholes.Length)
         OpenBoreholesDialog()
     End Sub
-    Private Sub OnLoadModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnSaveModel.Click
+    Private Sub OnSaveModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnSaveModel.Click
         Try
             Cursor = Cursors.WaitCursor
             btnSaveModel.Enabled = False

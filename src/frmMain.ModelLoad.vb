@@ -256,7 +256,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This handles Save As. The cursor is restored whether or not the save throws.
     ''' </summary>
-    Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
+    Private Sub OnSaveAsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
         Try
             Me.Cursor = Cursors.WaitCursor
             SaveModelFile(False)
@@ -267,7 +267,7 @@ Partial Public Class frmMain
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub OnViewerMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Viewer.MouseDown
+    Private Sub OnViewerMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Viewer.MouseDown
         ' If the cursor file is missing or unreadable, the error is ignored and the current cursor
         ' stays.
         On Error Resume Next
@@ -277,7 +277,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This restores the default cursor set aside on mouse down.
     ''' </summary>
-    Private Sub OnViewerMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Viewer.MouseUp
+    Private Sub OnViewerMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Viewer.MouseUp
         Viewer.Cursor = Cursors.Default
     End Sub
 
@@ -289,7 +289,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnDefaultAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportGraphics.Click, btnSaveGraphic.Click
+    Private Sub OnSaveImageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportGraphics.Click, btnSaveGraphic.Click
         SaveScreenshot()
     End Sub
 End Class

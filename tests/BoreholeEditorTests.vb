@@ -104,7 +104,7 @@ Public Class BoreholeEditorTests
         Dim f = NewMainWindow()
         Run(f, "LoadVislogFile", WriteModel("before new.VLG"))
         File.Copy(Path.Combine(Application.StartupPath, "Models", "Empty.VLG"), Path.Combine(AppData, "tmp", "Empty.VLG"), True)
-        Dim shown = Answering(Sub() Run(f, "OnResetClick", Nothing, EventArgs.Empty), Reply(DialogResult.No),
+        Dim shown = Answering(Sub() Run(f, "OnNewModelClick", Nothing, EventArgs.Empty), Reply(DialogResult.No),
                               Sub(d)
                                   Dim b = CType(d, frmBoreholes)
                                   Assert.Equal(0, f.tvBoreholes.Nodes(0).Nodes.Count + f.tvSections.Nodes(0).Nodes.Count + f.Viewer.GetEntityArray().OfType(Of VTPackage.Entities.Polygon).Count())

@@ -31,7 +31,7 @@ Public Class ExportTests
         Dim f = OpenModel()
         Dim file = Path.Combine(AppData, "view.png")
         IO.File.Delete(file)
-        Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(file, 2))
+        Answering(Sub() Run(f, "OnSaveImageClick", Nothing, EventArgs.Empty), ChooseFile(file, 2))
         Using saved As New Bitmap(file), screen = f.Viewer.CopyScreen()
             Assert.Equal(ImageFormat.Png, saved.RawFormat)
             Assert.Equal(screen.Size, saved.Size)
@@ -45,7 +45,7 @@ Public Class ExportTests
         For Each kind In {(5, ImageFormat.Wmf, 68), (6, ImageFormat.Emf, 168)}
             Dim meta = Path.ChangeExtension(file, kind.Item2.ToString())
             IO.File.Delete(meta)
-            Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(meta, kind.Item1))
+            Answering(Sub() Run(f, "OnSaveImageClick", Nothing, EventArgs.Empty), ChooseFile(meta, kind.Item1))
             Using saved = Image.FromFile(meta), screen = f.Viewer.CopyScreen()
                 Assert.Equal(kind.Item2, saved.RawFormat)
                 Dim bytes = IO.File.ReadAllBytes(meta), stride = (screen.Width * 3 + 3) And Not 3

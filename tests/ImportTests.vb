@@ -12,7 +12,7 @@ Public Class ImportTests
         Dim gpj = Path.Combine(AppData, "Site.gpj")
         File.WriteAllLines(gpj, {"PROJECT|Riverside Site", "HOLE|BH-1|8|2.5|445000|5028000|61.2", "LAYER|0|1.5|CL", "LAYER|1.5|5|SM",
             "LAYER|5|8|ROCK", "SPT|1|12", "SPT|3|25", "HOLE|BH-2|6|3.1|445030|5028020|62", "LAYER|0|6|SP", "HOLE|BH-3|5||||", "LAYER|0|5|CL"})
-        Dim shown = Answering(Sub() Run(f, "OnOpenModelFileClicked", f.btngINT, EventArgs.Empty), ChooseFile(gpj))
+        Dim shown = Answering(Sub() Run(f, "OnImportGintClicked", f.btngINT, EventArgs.Empty), ChooseFile(gpj))
         Assert.Equal(1, shown.Count)
         Assert.Equal(AppData & "\Riverside Site.vislog", f.lblFilePath.Text)
         Assert.Equal({"BH-1", "BH-2", "BH-3"}, f.tvBoreholes.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
@@ -27,7 +27,7 @@ Public Class ImportTests
         Dim empty = Path.Combine(AppData, "Empty.gpj")
         File.WriteAllLines(empty, {"PROJECT|Empty Site"})
         File.Delete(Path.Combine(AppData, ".vislog"))
-        shown = Answering(Sub() Run(f, "OnOpenModelFileClicked", f.btngINT, EventArgs.Empty), ChooseFile(empty))
+        shown = Answering(Sub() Run(f, "OnImportGintClicked", f.btngINT, EventArgs.Empty), ChooseFile(empty))
         Assert.Equal(1, shown.Count)
         Assert.Equal(AppData & "\Riverside Site.vislog", mdlVisLog.strSourceFile)
         Assert.Equal({"BH-1", "BH-2", "BH-3"}, mdlVisLog.userBH.Select(Function(b) b.Title))

@@ -76,7 +76,7 @@ Public Class ModelTests
         mdlVisLog.myProject.Remarks = "first line" & vbCrLf & "second line"
         Dim saved = Path.Combine(AppData, "saved.VLG")
         f.strModelFilename = saved
-        Assert.Empty(Answering(Sub() Run(f, "OnLoadModelClick", f.btnSaveModel, EventArgs.Empty)))
+        Assert.Empty(Answering(Sub() Run(f, "OnSaveModelClick", f.btnSaveModel, EventArgs.Empty)))
         Assert.True(f.btnSaveModel.Enabled)
         Assert.True(CBool(Run(f, "SaveModelFile", True)))
         Dim g = NewMainWindow()

@@ -109,7 +109,7 @@ Public Class SceneObjectTests
         Add(d, 0, "110 210 60", "Note")
         d.Dispose()
         f.strModelFilename = Path.Combine(AppData, "withobjects.VLG")
-        Assert.Empty(Answering(Sub() Run(f, "OnLoadModelClick", f.btnSaveModel, EventArgs.Empty)))
+        Assert.Empty(Answering(Sub() Run(f, "OnSaveModelClick", f.btnSaveModel, EventArgs.Empty)))
         Assert.Contains("VIEW:\withobjects_data.bin", IO.File.ReadAllLines(f.strModelFilename))
         Using r As New BinaryReader(IO.File.OpenRead(Path.Combine(AppData, "withobjects_data.bin")), System.Text.Encoding.Unicode)
             Assert.Equal(6, CType(Entity.Load(r), Sphere).Radius)
