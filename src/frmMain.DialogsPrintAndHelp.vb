@@ -225,7 +225,7 @@ Partial Public Class frmMain
     End Sub
 
     'toggle lighting 
-    Private Sub OnLightsCheckedChanged(sender As Object, e As EventArgs) Handles btnLights.Click, TurnLightToolStripMenuItem.Click
+    Private Sub OnLightsClicked(sender As Object, e As EventArgs) Handles btnLights.Click, TurnLightToolStripMenuItem.Click
         ' Checked is read late-bound, so both the button and the menu item must expose a Checked
         ' property.
         SetLightsEnabled(sender.Checked)

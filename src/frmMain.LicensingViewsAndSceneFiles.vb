@@ -11,7 +11,7 @@ Imports Licensing
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private _textBuffer As String
+    Private _movieFileName As String
     Private _flagThree As Boolean
 
     Private Sub InitializeLicensing()
@@ -100,7 +100,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub NewPointToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLicenseManager.Click
+    Private Sub OnLicenseManagerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLicenseManager.Click
 
         ShowLicenseManager()
 
@@ -113,24 +113,24 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click, btnBottomUp.Click
+    Private Sub OnBottomUpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click, btnBottomUp.Click
         ' Each view change is followed by a fit so the whole model stays visible.
         Viewer.ViewBottomUp : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click, btnBackFront.Click
+    Private Sub OnBackFrontClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click, btnBackFront.Click
         Viewer.ViewBackFront : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub ToolStripMenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click, btnFrontBack.Click
+    Private Sub OnFrontBackClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click, btnFrontBack.Click
         Viewer.ViewFrontBack : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click, btnLeftRight.Click
+    Private Sub OnLeftRightClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click, btnLeftRight.Click
         Viewer.ViewLeftRight : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click, btnRightLeft.Click
+    Private Sub OnRightLeftClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click, btnRightLeft.Click
         Viewer.ViewRightLeft : Viewer.ZoomExtents()
     End Sub
 
@@ -139,7 +139,7 @@ Partial Public Class frmMain
     ''' mnuZoomIn is also handled by ZoomInToolStripMenuItem_Click, so one click both fits the
     ''' extents and narrows the view angle.
     ''' </summary>
-    Private Sub ToolStripMenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem11.Click, mnuZoomIn.Click
+    Private Sub OnZoomToFitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem11.Click, mnuZoomIn.Click
         Viewer.ZoomExtents()
     End Sub
 
@@ -147,11 +147,11 @@ Partial Public Class frmMain
     ''' mnuZoomOut is also handled by ZoomOutToolStripMenuItem_Click, so one click both fits the
     ''' extents and widens the view angle.
     ''' </summary>
-    Private Sub ToolStripMenuItem27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZoomOut.Click
+    Private Sub OnZoomOutMenuFitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZoomOut.Click
         Viewer.ZoomExtents()
     End Sub
 
-    Private Sub ToolStripMenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecord.Click, mnuExportMovie.Click
+    Private Sub OnRecordMovieClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecord.Click, mnuExportMovie.Click
         ' After an error its message is shown and execution continues at the next statement.
         ' Button changes already made therefore stay in place.
         On Error GoTo ErrorHandler
@@ -175,7 +175,7 @@ Partial Public Class frmMain
 
 
             ' Kept so the stop branch can name the file in its message, then cleared.
-            _textBuffer = dlg.FileName
+            _movieFileName = dlg.FileName
             Viewer.StartRecording(dlg.FileName, 24)
 
         Else
@@ -185,9 +185,9 @@ Partial Public Class frmMain
 
             Viewer.StopRecording()
 
-            MsgBox("Your movie has been completed and can be found in a folder to the right of your filename called timelapse." & _textBuffer, MsgBoxStyle.Information)
+            MsgBox("Your movie has been completed and can be found in a folder to the right of your filename called timelapse." & _movieFileName, MsgBoxStyle.Information)
 
-            _textBuffer = ""
+            _movieFileName = ""
         End If
         Exit Sub
 
@@ -236,7 +236,7 @@ ErrorHandler:
     ''' <summary>
     ''' Passing Nothing exports the whole scene; passing an entity exports only that entity.
     ''' </summary>
-    Private Sub ExportDAControlToolStripMenuItem_Click(Optional ByVal myEntity As Entity = Nothing)
+    Private Sub ExportBinary(Optional ByVal myEntity As Entity = Nothing)
 
         Dim w As System.IO.BinaryWriter = Nothing
         Try
@@ -278,7 +278,7 @@ ErrorHandler:
     End Sub
 
     Private Sub BinaryFormatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BinaryFormatToolStripMenuItem.Click
-        ExportDAControlToolStripMenuItem_Click(Nothing)
+        ExportBinary(Nothing)
     End Sub
 
     Private Sub ImportDXFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImportDXF.Click
@@ -324,7 +324,7 @@ ErrorHandler:
         Viewer.Invalidate()
     End Sub
 
-    Private Sub ToggleViewEnvironmentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTexture.Click, mnuToggle.Click
+    Private Sub OnToggleTexturesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTexture.Click, mnuToggle.Click
 
         Try
             mySceneProps.UseDominantColors = Not mySceneProps.UseDominantColors
@@ -350,7 +350,7 @@ ErrorHandler:
         mnuSectionDown.Enabled = e.Node.Level >= 2
     End Sub
 
-    Private Sub Btn3DPDF_Click(sender As Object, e As EventArgs)
+    Private Sub OnShowSelectedBorehole(sender As Object, e As EventArgs)
 
         ShowSelectedBorehole()
 
@@ -384,7 +384,7 @@ ErrorHandler:
     End Sub
 
 
-    Private Sub UpdateMode(ByVal d As Object, ByVal e As EventArgs) Handles mnuRedraw.Click
+    Private Sub OnRedrawClick(ByVal d As Object, ByVal e As EventArgs) Handles mnuRedraw.Click
         ReimportWithDefaults()
     End Sub
 

@@ -199,12 +199,12 @@ Public Class ExportTests
         Dim f = OpenModel()
         Dim movie = Path.Combine(AppData, "movie.avi"), frames = Path.Combine(AppData, "movie_timelapse")
         If Directory.Exists(frames) Then Directory.Delete(frames, True)
-        Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK), Helpers.ChooseFile(movie))
+        Answering(Sub() Run(f, "OnRecordMovieClick", Nothing, EventArgs.Empty), Reply(DialogResult.OK), Helpers.ChooseFile(movie))
         Dim until = Now.AddMilliseconds(500)
         While Now < until
             Application.DoEvents()
         End While
-        Dim shown = Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
+        Dim shown = Answering(Sub() Run(f, "OnRecordMovieClick", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
         Assert.Contains("completed", String.Join(";", shown))
         Assert.True(Directory.GetFiles(frames, "*.png").Length > 1)
         Assert.Equal("", CStr(f.btnRecord.Tag))
