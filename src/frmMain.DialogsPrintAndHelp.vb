@@ -314,7 +314,7 @@ Partial Public Class frmMain
 
 
     'refresh view
-    Private Sub OnLinkLabelClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkRefresh.LinkClicked
+    Private Sub OnRefreshLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkRefresh.LinkClicked
         ReimportWithDefaults()
     End Sub
 
@@ -334,7 +334,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub OnEmptyHandler(sender As System.Object, e As EventArgs) Handles mnuSkin.Click
+    Private Sub OnSkinClicked(sender As System.Object, e As EventArgs) Handles mnuSkin.Click
 
     End Sub
 

@@ -187,7 +187,7 @@ Partial Public Class frmMain
         OpenGroupingDialog()
     End Sub
 
-    Private Sub OnResetMenuClick(sender As System.Object, e As System.EventArgs) Handles btnGroupManager.Click
+    Private Sub OnGroupManagerButtonClick(sender As System.Object, e As System.EventArgs) Handles btnGroupManager.Click
         OpenGroupingDialog()
     End Sub
 
@@ -195,7 +195,7 @@ Partial Public Class frmMain
         ExportToGoogleEarth()
     End Sub
 
-    Private Sub OnExportGoogleEarthMenuClick(sender As System.Object, e As System.EventArgs) Handles btnGoogleEarth.Click
+    Private Sub OnExportGoogleEarthButtonClick(sender As System.Object, e As System.EventArgs) Handles btnGoogleEarth.Click
         ExportToGoogleEarth()
     End Sub
 

@@ -174,23 +174,23 @@ Partial Public Class frmMain
 
 #Region " Menu Events "
 
-    Private Sub OpenProjectHome(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SsToolStripMenuItem.Click
+    Private Sub OpenProgramHome(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SsToolStripMenuItem.Click
         NovoTools.Project.Navigate2("")
     End Sub
 
-    Private Sub OpenProjectDocs(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramHomePageToolStripMenuItem.Click
+    Private Sub OpenDocumentation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramHomePageToolStripMenuItem.Click
         NovoTools.Project.Navigate2("http://symmetricresearch.com/uploads/downloads/MNTEE/xxx")
     End Sub
 
-    Private Sub OpenProjectGuide(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TutorialVideosToolStripMenuItem.Click
+    Private Sub OpenTutorialVideos(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TutorialVideosToolStripMenuItem.Click
         NovoTools.Project.Navigate2("http://BrareNia.com/Videos/VisLog.html")
     End Sub
 
-    Private Sub OpenProjectResources(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SupportContactToolStripMenuItem.Click
+    Private Sub OpenSupport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SupportContactToolStripMenuItem.Click
         NovoTools.Project.Navigate2("http://symmetricresearch.com/uploads/downloads/MNTEE/xxx")
     End Sub
 
-    Private Sub ShowAbout(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GiveUsFeedbackToolStripMenuItem.Click
+    Private Sub ShowFeedback(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GiveUsFeedbackToolStripMenuItem.Click
         MsgBox("Hello, thanks for using " & mdlVisLog.SoftwareName & "!" & vbLf & vbLf & _
                "We are striving to delight our customers with the very best products we can- and your input is vital. Please provide your feedback through any of these methods:" & vbLf & vbLf & _
                "• Email us at Feedback@BrareNia.com" & vbLf & _
@@ -198,21 +198,21 @@ Partial Public Class frmMain
                "• Call us toll free: 866.SEE.EASE (866.733.3277) or our office at                       408.834.0759", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub OpenProjectSupport(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub OpenWindowsRequirements(ByVal sender As System.Object, ByVal e As System.EventArgs) _
       Handles WindowsToolStripMenuItem.Click
         On Error Resume Next
         NovoTools.Project.Navigate2("http://www.symmetricresearch.com/software/deepview/system-requirements")
     End Sub
 
 
-    Private Sub OpenProjectContact(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub OpenWebRequirements(ByVal sender As System.Object, ByVal e As System.EventArgs) _
       Handles WebToolStripMenuItem.Click
         On Error Resume Next
         NovoTools.Project.Navigate2("http://www.symmetricresearch.com/software/deepview/minimum-web-requirements")
     End Sub
 
 
-    Private Sub OpenInBrowser(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub OpenAppleRequirements(ByVal sender As System.Object, ByVal e As System.EventArgs) _
      Handles AppleToolStripMenuItem.Click
         On Error Resume Next
         Process.Start("xdg-open", "http://www.apple.com/systemrequirements")
