@@ -310,8 +310,8 @@ Partial Public Class frmMain
 
         _bottomSurface = Nothing
         _holePolygons = Nothing
-        _cachedWaterSurface = Nothing
-        _dataLock = Nothing
+        _giIndexSurface = Nothing
+        _groundSurface = Nothing
         _fieldTestEntities.Clear()
         _gridPolygons.Clear()
         _entities.Clear()
@@ -331,7 +331,7 @@ Partial Public Class frmMain
         DrawGridLines(mySceneProps.Gridlines Or LoadingObjects)
         ApplyVisibility(_gridlineEntities, mySceneProps.ShowGridlinesBindingBox)
         ApplyVisibility(_bottomGridEntities, mySceneProps.ShowGridlinesBottomAllways Or mySceneProps.Gridlines)
-        ApplyVisibility(_dataLock, mySceneProps.GroundSurfaceTrans)
+        ApplyVisibility(_groundSurface, mySceneProps.GroundSurfaceTrans)
 
         If mySceneProps.BottomSurface Or LoadingObjects Then TriangulateBottoms()
         If mySceneProps.Profiles Or LoadingObjects Then

@@ -92,7 +92,7 @@ ErrH:
                 labl.Font = New Font(StringTable.StringTable.GetString(19202), 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 labl.Color = mySceneProps.TestholeNameColor
                 Viewer.Add(labl)
-                _itemCollection2.Add(labl)
+                _testholeMarkers.Add(labl)
             End If
             extree = New SphereWithTexture
             extree.Center = myTestholes(i).TopPoint
@@ -111,7 +111,7 @@ ErrH:
             End If
             extree.SetRenderingMode(ViewerControl.renderingMode.HiddenLineBackFace)
             Viewer.Add(extree)
-            _itemCollection2.Add(extree)
+            _testholeMarkers.Add(extree)
             botpoint = New Vector
             ' Working on a clone means setting Z below leaves the testhole's own BotPoint
             ' where it was.
@@ -122,7 +122,7 @@ ErrH:
             extline = New Line(myTestholes(i).BotPoint, botpoint, Color.Gray)
             extline.Style = DashStyle.Solid
             Viewer.Add(extline)
-            _itemCollection2.Add(extline)
+            _testholeMarkers.Add(extline)
             ' Layers are drawn when the Testholes option is on, and always while objects are
             ' loading.
             If mySceneProps.Testholes Or LoadingObjects Then
@@ -155,7 +155,7 @@ ErrH:
                 GWdisk.SetTextureID(CUInt(CallByName(CallByName(SoilTypes.Item(StringTable.StringTable.GetString(19304)), StringTable.StringTable.GetString(6104), CallType.Get), StringTable.StringTable.GetString(19270), CallType.Get)))
                 GWdisk.ShowTexture = True
                 Viewer.Add(GWdisk)
-                ' Disks are kept in _cylinderItems, not in _itemCollection2 like the other
+                ' Disks are kept in _cylinderItems, not in _testholeMarkers like the other
                 ' testhole entities.
                 _cylinderItems.Add(GWdisk)
             End If

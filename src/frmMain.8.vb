@@ -312,15 +312,15 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
         Try
             ' A terrain surface needs at least three points.
             If TopTestholes.Count < 3 Then Exit Sub
-            _cachedWaterSurface = GenerateTerrain(TopTestholes, True, True, "GroundSurface")
-            With _cachedWaterSurface
+            _giIndexSurface = GenerateTerrain(TopTestholes, True, True, "GroundSurface")
+            With _giIndexSurface
                 ' When .Vertices is Nothing, the surface is not added to the viewer.
                 If .Vertices Is Nothing Then Exit Sub
                 .Transparency = mySceneProps.GIindexTrans
                 .SetColorRampID(_colorRamp2.ID)
                 .SetRenderingMode(CType(1, ViewerControl.renderingMode))
             End With
-            Viewer.Add(_cachedWaterSurface)
+            Viewer.Add(_giIndexSurface)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

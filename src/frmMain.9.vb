@@ -29,29 +29,29 @@ Partial Public Class frmMain
             ' the viewer.
             If TopTestholes.Count < 3 Then Exit Sub
 
-            ' _dataLock has no declared type, so Transparency, SetTextureID and the other
+            ' _groundSurface has no declared type, so Transparency, SetTextureID and the other
             ' members bind at run time.
-            _dataLock = GenerateTerrain(TopTestholes, False, True, gui.StrSceneTitle(20))
-            If _dataLock.Vertices() Is Nothing Then Exit Sub
+            _groundSurface = GenerateTerrain(TopTestholes, False, True, gui.StrSceneTitle(20))
+            If _groundSurface.Vertices() Is Nothing Then Exit Sub
 
-            _dataLock.Transparency = mdlVisLog.mySceneProps.GroundSurfaceTrans
+            _groundSurface.Transparency = mdlVisLog.mySceneProps.GroundSurfaceTrans
 
             ' With no satellite image file the default ground soil texture is used, otherwise
             ' myTexture(2).
             If strSatImageFile = "" Then
-                _dataLock.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_GRD).Grouping.ViewerTextureID)
+                _groundSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_GRD).Grouping.ViewerTextureID)
             Else
-                _dataLock.SetTextureID(mdlVisLog.myTexture(2).ID)
+                _groundSurface.SetTextureID(mdlVisLog.myTexture(2).ID)
             End If
 
 
             ' Texture coordinates come from the vertices, so they must be derived after the mesh
             ' is built.
-            _dataLock.TexCoords = getVertor2F_from3(_dataLock.Vertices(), True, 1) '--rev20073008
-            _dataLock.ShowTexture = True
-            _dataLock.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
+            _groundSurface.TexCoords = getVertor2F_from3(_groundSurface.Vertices(), True, 1) '--rev20073008
+            _groundSurface.ShowTexture = True
+            _groundSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
-            Viewer.Add(_dataLock)
+            Viewer.Add(_groundSurface)
 
         Catch ex As Exception
             MsgBox(ex.Message)

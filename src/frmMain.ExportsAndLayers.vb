@@ -202,7 +202,7 @@ Partial Public Class frmMain
             Select Case lvProps.SelectedItems.Item(0).Index
                 Case 0
                     mySceneProps.GroundSurfaceTrans = .Value
-                    ApplyVisibility(_dataLock, .Value)
+                    ApplyVisibility(_groundSurface, .Value)
                 Case 1
                     mySceneProps.WaterSurfaceTrans = .Value
                     ApplyVisibility(_holePolygons, .Value)
@@ -214,7 +214,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_cylinderItems, .Value)
                     ' The value 255 keeps test hole names at full value while the holes themselves
                     ' are faded or hidden.
-                    ApplyVisibility(_itemCollection2, IIf(mySceneProps.ShowTestholeNamesWhenHiding, 255, .Value))
+                    ApplyVisibility(_testholeMarkers, IIf(mySceneProps.ShowTestholeNamesWhenHiding, 255, .Value))
                 Case 4
                     mySceneProps.FieldTestsTrans = .Value
                     ApplyVisibility(_fieldTestEntities, .Value)
@@ -226,7 +226,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_gridPolygons, .Value)
                 Case 7
                     mySceneProps.GIindexTrans = .Value
-                    ApplyVisibility(_cachedWaterSurface, .Value)
+                    ApplyVisibility(_giIndexSurface, .Value)
             End Select
         End With
         Viewer.Invalidate()
@@ -296,7 +296,7 @@ Partial Public Class frmMain
                     ' Setting Checked raises the list view's ItemChecked event again for the other
                     ' item.
                     If e.Item.Checked Then Me.lvProps.Items(7).Checked = False
-                    ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
+                    ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
                 Case 1
                     mySceneProps.WaterSurface = e.Item.Checked
                     ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
@@ -308,7 +308,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
                     ' Names stay visible if either the holes are shown or names are kept when
                     ' hiding.
-                    ApplyVisibility(_itemCollection2, (mySceneProps.ShowTestholeNamesWhenHiding Or mySceneProps.Testholes))
+                    ApplyVisibility(_testholeMarkers, (mySceneProps.ShowTestholeNamesWhenHiding Or mySceneProps.Testholes))
                 Case 4
                     mySceneProps.FieldTests = e.Item.Checked
                     ApplyVisibility(_fieldTestEntities, mySceneProps.FieldTests)
@@ -328,7 +328,7 @@ Partial Public Class frmMain
                         Me.lvProps.Items(0).Checked = False
                     End If
                     Me.cmbParam.Enabled = e.Item.Checked
-                    ApplyVisibility(_cachedWaterSurface, Me.cmbParam.Enabled)
+                    ApplyVisibility(_giIndexSurface, Me.cmbParam.Enabled)
             End Select
             Me.Viewer.Invalidate()
             Me.Cursor = Cursors.Default
@@ -359,21 +359,21 @@ Partial Public Class frmMain
         End With
     End Sub
     Private Sub ApplyAllVisibility()
-        ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
+        ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
         ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
         ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
         ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
         ' The value 255 shows the names at the same full value that a True flag gives.
         If mySceneProps.ShowTestholeNamesWhenHiding Then
-            ApplyVisibility(_itemCollection2, 255)
+            ApplyVisibility(_testholeMarkers, 255)
         Else
-            ApplyVisibility(_itemCollection2, mySceneProps.Testholes)
+            ApplyVisibility(_testholeMarkers, mySceneProps.Testholes)
         End If
 
         ApplyVisibility(_fieldTestEntities, mySceneProps.FieldTests)
         ApplyVisibility(_entities, mySceneProps.Profiles)
         ApplyVisibility(_gridPolygons, mySceneProps.Gridlines)
-        ApplyVisibility(_cachedWaterSurface, mySceneProps.GIindex)
+        ApplyVisibility(_giIndexSurface, mySceneProps.GIindex)
     End Sub
     Private Sub OnImportVislogClick(ByVal d As Object, ByVal e As System.EventArgs)
         Call Me.ShowView()

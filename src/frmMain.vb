@@ -8,10 +8,10 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private _components As System.ComponentModel.IContainer
-    Private _cachedWaterSurface As Object = New Object()
-    Private _dataLock As Object = New Object()
+    Private _giIndexSurface As Object = New Object()
+    Private _groundSurface As Object = New Object()
     Private _cylinderItems As New Collection
-    Private _itemCollection2 As New Collection
+    Private _testholeMarkers As New Collection
     Private _fieldTestEntities As New Collection
     Private _entities As New Collection
     Private _topGridEntities As New Collection

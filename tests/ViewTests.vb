@@ -70,7 +70,7 @@ Public Class ViewTests
         f.propTrackbar.Value = 91
         Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
         Assert.Equal(91, mdlVisLog.mySceneProps.GIindexTrans)
-        Assert.Equal(91, CType(Field(f, "_cachedWaterSurface"), Entity).Transparency)
+        Assert.Equal(91, CType(Field(f, "_giIndexSurface"), Entity).Transparency)
         f.lvProps.Items(6).Checked = True
         f.propTrackbar.Value = 100
         Run(f, "ApplyPropValue", f.propTrackbar, EventArgs.Empty)
