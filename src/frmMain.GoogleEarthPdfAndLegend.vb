@@ -108,7 +108,7 @@ Partial Public Class frmMain
                         myTextureColor = myForm._Trans & "FF00"
                     End Try
 
-                    sw.WriteLine("<Placemark><name>" & CType(ent, Entity).Name & "</name><styleUrl>" & "#" & myTextureColor & "</styleUrl>")
+                    sw.WriteLine("<Placemark><name>" & ent.Name & "</name><styleUrl>" & "#" & myTextureColor & "</styleUrl>")
                     sw.WriteLine("<Polygon><tessellate>1</tessellate>")
                     sw.WriteLine("<outerBoundaryIs><LinearRing><coordinates>")
                     ' j is a Short, so a polygon may have at most 32767 vertices. Vertices(0)
@@ -203,7 +203,7 @@ Partial Public Class frmMain
     Private Sub OnPerspectiveViewClick(sender As System.Object, e As System.EventArgs) Handles mnuPerpective.Click
         ' Any error from the viewer is ignored and the remaining lines still run.
         On Error Resume Next
-        Viewer.View = 1
+        Viewer.View = VTPackage.ViewerControl.viewMode.PERSPECTIVE
         lblView.Text = "Perspective View"
         mnuPerpective.Checked = True
         mnuISO.Checked = False
@@ -213,7 +213,7 @@ Partial Public Class frmMain
 
     Private Sub OnIsoViewClick(sender As System.Object, e As System.EventArgs) Handles mnuISO.Click
         On Error Resume Next
-        Viewer.View = 0
+        Viewer.View = VTPackage.ViewerControl.viewMode.ORTHOGONAL
         lblView.Text = "Orthogonal View"
         mnuPerpective.Checked = False
         mnuISO.Checked = True

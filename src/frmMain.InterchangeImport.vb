@@ -312,7 +312,7 @@ Partial Public Class frmMain
 
             ' Offered only when every collar and bottom share one X and one Y and there is more
             ' than one testhole, since a section needs horizontal spread.
-            If MsgBox(StringTable.StringTable.GetString(18326), CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), Nothing) = MsgBoxResult.Yes Then
+            If MsgBox(StringTable.StringTable.GetString(18326), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Nothing) = MsgBoxResult.Yes Then
                 blnTriangulatePeritectics = True
             End If
 
