@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports VTPackage
 Imports System.Runtime.InteropServices
 Imports NovoTools.clsToolsLicensing
-Imports VisLog.Tables
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,6 @@
 Imports VisLog.Extra
 Imports System.Web
 Imports System.Management
-Imports GallaRa_SmartSync
-Imports VTPackage.MathFunctions
 Imports VTPackage.Entities
 Imports System.Runtime.InteropServices
 

@@ -2,10 +2,6 @@ Imports VTPackage
 Imports VTPackage.Utilities
 Imports VTPackage.Entities
 Imports VTPackage.IO
-Imports VTPackage.enumerators
-Imports VTPackage.ClipperLib
-Imports NovoTech_SmartSync
-Imports NovoTech_SmartSync.Tools
 Imports Licensing
 
 Partial Public Class frmMain

@@ -2,10 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.IO
-Imports VisLog.modOpenGL
-Imports VisLog.Drawing2D
-Imports VisLog.mdlSurveyMath
-Imports VisLog.modMain
 Imports VisLog.mdlVisLog
 Imports VisLog.frmMain
 Imports VTPackage
