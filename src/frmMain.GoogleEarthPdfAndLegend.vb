@@ -80,7 +80,7 @@ Partial Public Class frmMain
             Dim GE_point As String = FormatCoordinates(_BBCx, _BBCy, 0)
             Dim theView As String = "<LookAt><longitude>" & GE_point.Split(",")(0) & "</longitude><latitude>" & GE_point.Split(",")(1) & "</latitude><altitude>0</altitude><roll>0</roll><tilt>" & GE_Tilt & "</tilt><range>" & GeoAltitude & "</range><heading>0</heading></LookAt>"
 
-            sw.WriteLine(theView.Replace("0", 0))
+            sw.WriteLine(theView)
 
             For i = 0 To AllGroupTextures.Count - 1
                 Dim myTextureColor As String = ColorTranslator.ToHtml(ColorMath.getDominantColor(AllGroupTextures(i).GetBitmap))

@@ -6,11 +6,11 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Shows a save dialog when no model file is set yet or when DoQuestion is False, which forces
+    ''' Shows a save dialog when no model file is set yet or when UseCurrentFile is False, which forces
     ''' a choice of a new file. Returns True once the model is saved, and False if the user cancels
     ''' the dialog or the save fails.
     ''' </summary>
-    Private Function SaveModelFile(Optional ByVal DoQuestion As Boolean = True) As Boolean
+    Private Function SaveModelFile(Optional ByVal UseCurrentFile As Boolean = True) As Boolean
 
         Dim streamWriter1 As StreamWriter
         Dim strBinName As String
@@ -18,7 +18,7 @@ Partial Public Class frmMain
 
         Try
 
-            If strModelFilename = "" Or DoQuestion = False Then
+            If strModelFilename = "" Or UseCurrentFile = False Then
                 '******* User must select the output file to save first ******
                 Dim SaveFileDialog1 As SaveFileDialog = GetSaveDialog()
                 SaveFileDialog1.InitialDirectory = "."
