@@ -235,32 +235,32 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Booleans arrive here converted to Single, so True is -1 and False is 0. A value of zero or
     ''' less shows or hides the layer and keeps its transparency: -1 shows it and 0 hides it. A
-    ''' positive value shows the layer at that transparency. When d is Nothing the call returns early, so the
+    ''' positive value shows the layer at that transparency. When target is Nothing the call returns early, so the
     ''' legend layout below is not refreshed either.
     ''' </summary>
-    Private Sub ApplyVisibility(ByVal d As Object, ByVal e As Single)
-        If d Is Nothing Then
+    Private Sub ApplyVisibility(ByVal target As Object, ByVal value As Single)
+        If target Is Nothing Then
             Return
         End If
         ' From here errors are skipped, so an item without these members is passed over silently.
         On Error Resume Next
-        If TypeOf d Is Collection Then
+        If TypeOf target Is Collection Then
             Dim v As Entity
-            For Each v In CType(d, Collection)
-                If e <= 0 Then
-                    v.Visible = (e <> 0)
+            For Each v In CType(target, Collection)
+                If value <= 0 Then
+                    v.Visible = (value <> 0)
                 Else
                     v.Visible = True
-                    v.Transparency = e
+                    v.Transparency = value
                 End If
             Next
         Else
-            If e <= 0 Then
+            If value <= 0 Then
                 ' This is late bound, so -1 converts to True and 0 to False.
-                d.Visible = e
+                target.Visible = value
             Else
-                d.Visible = True
-                d.Transparency = e
+                target.Visible = True
+                target.Transparency = value
             End If
         End If
         If mySceneProps.FieldTests Then
