@@ -69,8 +69,8 @@ Partial Class frmMain
         Me.mnuUserManual = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuTrial = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ProgramHomePageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProgramHome = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuDocumentation = New System.Windows.Forms.ToolStripMenuItem()
         Me.TutorialVideosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SupportContactToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem()
@@ -211,7 +211,7 @@ Partial Class frmMain
         '
         'ToolStripMenuItem5
         '
-        Me.ToolStripMenuItem5.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuNovotechWebsite, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.SsToolStripMenuItem, Me.ProgramHomePageToolStripMenuItem, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.ToolStripMenuItem12, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
+        Me.ToolStripMenuItem5.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuNovotechWebsite, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.mnuProgramHome, Me.mnuDocumentation, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.ToolStripMenuItem12, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
         Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
         Me.ToolStripMenuItem5.Text = "&Help"
         '
@@ -310,10 +310,10 @@ Partial Class frmMain
         Me.mnuUserManual.Text = "&User manual"
         Me.mnuTrial.Name = "mnuTrial"
         Me.mnuTrial.Text = "Borehole map &website"
-        Me.SsToolStripMenuItem.Name = "SsToolStripMenuItem"
-        Me.SsToolStripMenuItem.Text = "Program &home"
-        Me.ProgramHomePageToolStripMenuItem.Name = "ProgramHomePageToolStripMenuItem"
-        Me.ProgramHomePageToolStripMenuItem.Text = "&Documentation"
+        Me.mnuProgramHome.Name = "mnuProgramHome"
+        Me.mnuProgramHome.Text = "Program &home"
+        Me.mnuDocumentation.Name = "mnuDocumentation"
+        Me.mnuDocumentation.Text = "&Documentation"
         Me.TutorialVideosToolStripMenuItem.Name = "TutorialVideosToolStripMenuItem"
         Me.TutorialVideosToolStripMenuItem.Text = "&Tutorial videos"
         Me.SupportContactToolStripMenuItem.Name = "SupportContactToolStripMenuItem"

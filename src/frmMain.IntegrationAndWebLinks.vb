@@ -174,11 +174,11 @@ Partial Public Class frmMain
 
 #Region " Menu Events "
 
-    Private Sub OpenProgramHome(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SsToolStripMenuItem.Click
+    Private Sub OpenProgramHome(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProgramHome.Click
         NovoTools.Project.Navigate2("")
     End Sub
 
-    Private Sub OpenDocumentation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramHomePageToolStripMenuItem.Click
+    Private Sub OpenDocumentation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDocumentation.Click
         NovoTools.Project.Navigate2("http://symmetricresearch.com/uploads/downloads/MNTEE/xxx")
     End Sub
 

@@ -27,8 +27,8 @@ Partial Public Class frmMain
 
     Friend WithEvents btn3DPDF As ToolStripButton
     Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
-    Friend WithEvents SsToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ProgramHomePageToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuProgramHome As ToolStripMenuItem
+    Friend WithEvents mnuDocumentation As ToolStripMenuItem
     Friend WithEvents TutorialVideosToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem12 As ToolStripMenuItem
     Friend WithEvents WindowsToolStripMenuItem As ToolStripMenuItem
