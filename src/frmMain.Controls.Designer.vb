@@ -26,13 +26,13 @@ Partial Class frmMain
 	Friend WithEvents lnkNewVersion As System.Windows.Forms.ToolStripLabel
 	Friend WithEvents mnuGoogleEarth As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents btnGoogleEarth As System.Windows.Forms.ToolStripButton
-	Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuZoomToFit As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents mnuPlanView As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuBottomUp As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuBackFront As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuFrontBack As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuLeftRight As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents mnuRightLeft As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents mnuPerpective As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents mnuISO As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator

@@ -40,7 +40,7 @@ Partial Class frmMain
         Me.mnuZoomAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuZoomIn = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuZoomOut = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuZoomToFit = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuRotateX = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRotateZ = New System.Windows.Forms.ToolStripMenuItem()
@@ -53,11 +53,11 @@ Partial Class frmMain
         Me.ToolStripSeparator16 = New System.Windows.Forms.ToolStripSeparator()
         Me.TurnLightToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToggle = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBottomUp = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFrontBack = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBackFront = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLeftRight = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRightLeft = New System.Windows.Forms.ToolStripMenuItem()
         Me.SectionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionNew = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionDelete = New System.Windows.Forms.ToolStripMenuItem()
@@ -193,13 +193,13 @@ Partial Class frmMain
         '
         'mnuView
         '
-        Me.mnuView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRedraw, Me.mnuZoomAll, Me.mnuZoomIn, Me.mnuZoomOut, Me.ToolStripMenuItem11, Me.ToolStripMenuItem7, Me.mnuRotateX, Me.mnuRotateZ, Me.ToolStripSeparator8, Me.mnuPlanView, Me.ToolStripSeparator9, Me.mnuPerpective, Me.mnuISO, Me.ToolStripSeparator10, Me.TurnLightToolStripMenuItem, Me.ToolStripSeparator16, Me.mnuToggle})
+        Me.mnuView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRedraw, Me.mnuZoomAll, Me.mnuZoomIn, Me.mnuZoomOut, Me.mnuZoomToFit, Me.ToolStripMenuItem7, Me.mnuRotateX, Me.mnuRotateZ, Me.ToolStripSeparator8, Me.mnuPlanView, Me.ToolStripSeparator9, Me.mnuPerpective, Me.mnuISO, Me.ToolStripSeparator10, Me.TurnLightToolStripMenuItem, Me.ToolStripSeparator16, Me.mnuToggle})
         Me.mnuView.Name = "mnuView"
         Me.mnuView.Text = "&View"
         '
         'mnuPlanView
         '
-        Me.mnuPlanView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem8, Me.ToolStripMenuItem14, Me.ToolStripMenuItem13, Me.ToolStripMenuItem9, Me.ToolStripMenuItem10})
+        Me.mnuPlanView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBottomUp, Me.mnuFrontBack, Me.mnuBackFront, Me.mnuLeftRight, Me.mnuRightLeft})
         Me.mnuPlanView.Name = "mnuPlanView"
         Me.mnuPlanView.Text = "Standard &views"
         '
@@ -270,22 +270,22 @@ Partial Class frmMain
         Me.mnuZoomIn.Text = "Zoom &in"
         Me.mnuZoomOut.Name = "mnuZoomOut"
         Me.mnuZoomOut.Text = "Zoom &out"
-        Me.ToolStripMenuItem11.Name = "ToolStripMenuItem11"
-        Me.ToolStripMenuItem11.Text = "Zoom to &fit"
+        Me.mnuZoomToFit.Name = "mnuZoomToFit"
+        Me.mnuZoomToFit.Text = "Zoom to &fit"
         Me.mnuRotateX.Name = "mnuRotateX"
         Me.mnuRotateX.Text = "Turn about &X"
         Me.mnuRotateZ.Name = "mnuRotateZ"
         Me.mnuRotateZ.Text = "Turn about the &vertical axis"
-        Me.ToolStripMenuItem8.Name = "ToolStripMenuItem8"
-        Me.ToolStripMenuItem8.Text = "&Bottom up"
-        Me.ToolStripMenuItem14.Name = "ToolStripMenuItem14"
-        Me.ToolStripMenuItem14.Text = "&Front to back"
-        Me.ToolStripMenuItem13.Name = "ToolStripMenuItem13"
-        Me.ToolStripMenuItem13.Text = "B&ack to front"
-        Me.ToolStripMenuItem9.Name = "ToolStripMenuItem9"
-        Me.ToolStripMenuItem9.Text = "&Left to right"
-        Me.ToolStripMenuItem10.Name = "ToolStripMenuItem10"
-        Me.ToolStripMenuItem10.Text = "&Right to left"
+        Me.mnuBottomUp.Name = "mnuBottomUp"
+        Me.mnuBottomUp.Text = "&Bottom up"
+        Me.mnuFrontBack.Name = "mnuFrontBack"
+        Me.mnuFrontBack.Text = "&Front to back"
+        Me.mnuBackFront.Name = "mnuBackFront"
+        Me.mnuBackFront.Text = "B&ack to front"
+        Me.mnuLeftRight.Name = "mnuLeftRight"
+        Me.mnuLeftRight.Text = "&Left to right"
+        Me.mnuRightLeft.Name = "mnuRightLeft"
+        Me.mnuRightLeft.Text = "&Right to left"
         Me.mnuPerpective.Name = "mnuPerpective"
         Me.mnuPerpective.Text = "&Perspective"
         Me.mnuISO.Name = "mnuISO"

@@ -109,24 +109,24 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub OnBottomUpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click, btnBottomUp.Click
+    Private Sub OnBottomUpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBottomUp.Click, btnBottomUp.Click
         ' Each view change is followed by a fit so the whole model stays visible.
         Viewer.ViewBottomUp : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub OnBackFrontClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click, btnBackFront.Click
+    Private Sub OnBackFrontClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBackFront.Click, btnBackFront.Click
         Viewer.ViewBackFront : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub OnFrontBackClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click, btnFrontBack.Click
+    Private Sub OnFrontBackClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrontBack.Click, btnFrontBack.Click
         Viewer.ViewFrontBack : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub OnLeftRightClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click, btnLeftRight.Click
+    Private Sub OnLeftRightClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLeftRight.Click, btnLeftRight.Click
         Viewer.ViewLeftRight : Viewer.ZoomExtents()
     End Sub
 
-    Private Sub OnRightLeftClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click, btnRightLeft.Click
+    Private Sub OnRightLeftClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRightLeft.Click, btnRightLeft.Click
         Viewer.ViewRightLeft : Viewer.ZoomExtents()
     End Sub
 
@@ -135,7 +135,7 @@ Partial Public Class frmMain
     ''' mnuZoomIn is also handled by ZoomInToolStripMenuItem_Click, so one click both fits the
     ''' extents and narrows the view angle.
     ''' </summary>
-    Private Sub OnZoomToFitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem11.Click, mnuZoomIn.Click
+    Private Sub OnZoomToFitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZoomToFit.Click, mnuZoomIn.Click
         Viewer.ZoomExtents()
     End Sub
 
