@@ -63,9 +63,9 @@ Partial Class frmMain
         Me.mnuSectionDelete = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionUp = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionDown = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
         Me.BriefTipsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.mnuNovotechWebsite = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHelpContents = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuUserManual = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuTrial = New System.Windows.Forms.ToolStripMenuItem()
@@ -73,7 +73,7 @@ Partial Class frmMain
         Me.mnuDocumentation = New System.Windows.Forms.ToolStripMenuItem()
         Me.TutorialVideosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SupportContactToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSystemRequirements = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator15 = New System.Windows.Forms.ToolStripSeparator()
         Me.CheckForUpdatesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLicenseManager = New System.Windows.Forms.ToolStripMenuItem()
@@ -164,7 +164,7 @@ Partial Class frmMain
         '
         'menuMain
         '
-        Me.menuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuEdit, Me.mnuView, Me.SectionsToolStripMenuItem, Me.ToolStripMenuItem5})
+        Me.menuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuEdit, Me.mnuView, Me.SectionsToolStripMenuItem, Me.mnuHelp})
         Me.menuMain.Name = "menuMain"
         '
         'mnuFile
@@ -209,17 +209,17 @@ Partial Class frmMain
         Me.SectionsToolStripMenuItem.Name = "SectionsToolStripMenuItem"
         Me.SectionsToolStripMenuItem.Text = "&Sections"
         '
-        'ToolStripMenuItem5
+        'mnuHelp
         '
-        Me.ToolStripMenuItem5.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuNovotechWebsite, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.mnuProgramHome, Me.mnuDocumentation, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.ToolStripMenuItem12, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Text = "&Help"
+        Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuHelpContents, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.mnuProgramHome, Me.mnuDocumentation, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.mnuSystemRequirements, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
+        Me.mnuHelp.Name = "mnuHelp"
+        Me.mnuHelp.Text = "&Help"
         '
-        'ToolStripMenuItem12
+        'mnuSystemRequirements
         '
-        Me.ToolStripMenuItem12.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WindowsToolStripMenuItem, Me.WebToolStripMenuItem, Me.AppleToolStripMenuItem})
-        Me.ToolStripMenuItem12.Name = "ToolStripMenuItem12"
-        Me.ToolStripMenuItem12.Text = "System &requirements"
+        Me.mnuSystemRequirements.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WindowsToolStripMenuItem, Me.WebToolStripMenuItem, Me.AppleToolStripMenuItem})
+        Me.mnuSystemRequirements.Name = "mnuSystemRequirements"
+        Me.mnuSystemRequirements.Text = "System &requirements"
         Me.mnuJobInformation.Name = "mnuJobInformation"
         Me.mnuJobInformation.Text = "Project &information..."
         Me.mnuSaveAs.Name = "mnuSaveAs"
@@ -304,8 +304,8 @@ Partial Class frmMain
         Me.mnuSectionDown.Text = "Move d&own"
         Me.BriefTipsToolStripMenuItem.Name = "BriefTipsToolStripMenuItem"
         Me.BriefTipsToolStripMenuItem.Text = "&Brief tips..."
-        Me.mnuNovotechWebsite.Name = "mnuNovotechWebsite"
-        Me.mnuNovotechWebsite.Text = "&Help contents"
+        Me.mnuHelpContents.Name = "mnuHelpContents"
+        Me.mnuHelpContents.Text = "&Help contents"
         Me.mnuUserManual.Name = "mnuUserManual"
         Me.mnuUserManual.Text = "&User manual"
         Me.mnuTrial.Name = "mnuTrial"
@@ -705,7 +705,7 @@ Partial Class frmMain
     Friend WithEvents lnkRefresh As System.Windows.Forms.LinkLabel
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents BriefTipsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuNovotechWebsite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpContents As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuUserManual As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SoilGroupsManagerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator

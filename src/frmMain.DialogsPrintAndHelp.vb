@@ -269,7 +269,7 @@ Partial Public Class frmMain
     End Sub
 
     'Help files
-    Private Sub OnHelpClicked(sender As Object, e As EventArgs) Handles mnuNovotechWebsite.Click
+    Private Sub OnHelpClicked(sender As Object, e As EventArgs) Handles mnuHelpContents.Click
         On Error Resume Next
         Extra.Show_NovoHelp(Me, "")
     End Sub

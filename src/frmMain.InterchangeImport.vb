@@ -26,11 +26,11 @@ Partial Public Class frmMain
 #Region " Menu and toolbar items "
 
     Friend WithEvents btn3DPDF As ToolStripButton
-    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents mnuHelp As ToolStripMenuItem
     Friend WithEvents mnuProgramHome As ToolStripMenuItem
     Friend WithEvents mnuDocumentation As ToolStripMenuItem
     Friend WithEvents TutorialVideosToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem12 As ToolStripMenuItem
+    Friend WithEvents mnuSystemRequirements As ToolStripMenuItem
     Friend WithEvents WindowsToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents WebToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AppleToolStripMenuItem As ToolStripMenuItem
