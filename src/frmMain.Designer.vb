@@ -635,7 +635,7 @@ Partial Class frmMain
         AddHandler Me.FormClosing, AddressOf Me.frmMain_FormClosing
         AddHandler Me.KeyDown, AddressOf Me.OnSnapshotKeyDown
         AddHandler Me.KeyUp, AddressOf Me.OnSnapshotKeyUp
-        AddHandler Me.HelpButtonClicked, AddressOf Me.OnHelpButtonClicked
+        AddHandler Me.HelpButtonClicked, AddressOf Me.OnFormHelpButtonClicked
         AddHandler Me.tvSections.AfterCheck, AddressOf Me.PropagateSectionCheck
         AddHandler Me.tvSections.DragDrop, AddressOf Me.OnSectionDragDrop
         AddHandler Me.tvSections.DragEnter, AddressOf Me.OnSectionDragEnter

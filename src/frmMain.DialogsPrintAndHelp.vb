@@ -274,7 +274,7 @@ Partial Public Class frmMain
         Extra.Show_NovoHelp(Me, "")
     End Sub
 
-    Private Sub OnHelpButtonClicked(sender As Object, e As CancelEventArgs)
+    Private Sub OnFormHelpButtonClicked(sender As Object, e As CancelEventArgs)
         Extra.Show_NovoHelp(Me, "")
     End Sub
 
