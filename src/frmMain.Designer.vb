@@ -40,7 +40,7 @@ Partial Class frmMain
         Me.mnuZoomAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuZoomIn = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuZoomOut = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuZoomToFit = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuRotateX = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRotateZ = New System.Windows.Forms.ToolStripMenuItem()
@@ -53,27 +53,27 @@ Partial Class frmMain
         Me.ToolStripSeparator16 = New System.Windows.Forms.ToolStripSeparator()
         Me.TurnLightToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToggle = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBottomUp = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFrontBack = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBackFront = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLeftRight = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRightLeft = New System.Windows.Forms.ToolStripMenuItem()
         Me.SectionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionNew = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionDelete = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionUp = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSectionDown = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
         Me.BriefTipsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.mnuNovotechWebsite = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHelpContents = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuUserManual = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuTrial = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ProgramHomePageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProgramHome = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuDocumentation = New System.Windows.Forms.ToolStripMenuItem()
         Me.TutorialVideosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SupportContactToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSystemRequirements = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator15 = New System.Windows.Forms.ToolStripSeparator()
         Me.CheckForUpdatesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLicenseManager = New System.Windows.Forms.ToolStripMenuItem()
@@ -164,7 +164,7 @@ Partial Class frmMain
         '
         'menuMain
         '
-        Me.menuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuEdit, Me.mnuView, Me.SectionsToolStripMenuItem, Me.ToolStripMenuItem5})
+        Me.menuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuEdit, Me.mnuView, Me.SectionsToolStripMenuItem, Me.mnuHelp})
         Me.menuMain.Name = "menuMain"
         '
         'mnuFile
@@ -193,13 +193,13 @@ Partial Class frmMain
         '
         'mnuView
         '
-        Me.mnuView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRedraw, Me.mnuZoomAll, Me.mnuZoomIn, Me.mnuZoomOut, Me.ToolStripMenuItem11, Me.ToolStripMenuItem7, Me.mnuRotateX, Me.mnuRotateZ, Me.ToolStripSeparator8, Me.mnuPlanView, Me.ToolStripSeparator9, Me.mnuPerpective, Me.mnuISO, Me.ToolStripSeparator10, Me.TurnLightToolStripMenuItem, Me.ToolStripSeparator16, Me.mnuToggle})
+        Me.mnuView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRedraw, Me.mnuZoomAll, Me.mnuZoomIn, Me.mnuZoomOut, Me.mnuZoomToFit, Me.ToolStripMenuItem7, Me.mnuRotateX, Me.mnuRotateZ, Me.ToolStripSeparator8, Me.mnuPlanView, Me.ToolStripSeparator9, Me.mnuPerpective, Me.mnuISO, Me.ToolStripSeparator10, Me.TurnLightToolStripMenuItem, Me.ToolStripSeparator16, Me.mnuToggle})
         Me.mnuView.Name = "mnuView"
         Me.mnuView.Text = "&View"
         '
         'mnuPlanView
         '
-        Me.mnuPlanView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem8, Me.ToolStripMenuItem14, Me.ToolStripMenuItem13, Me.ToolStripMenuItem9, Me.ToolStripMenuItem10})
+        Me.mnuPlanView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBottomUp, Me.mnuFrontBack, Me.mnuBackFront, Me.mnuLeftRight, Me.mnuRightLeft})
         Me.mnuPlanView.Name = "mnuPlanView"
         Me.mnuPlanView.Text = "Standard &views"
         '
@@ -209,17 +209,17 @@ Partial Class frmMain
         Me.SectionsToolStripMenuItem.Name = "SectionsToolStripMenuItem"
         Me.SectionsToolStripMenuItem.Text = "&Sections"
         '
-        'ToolStripMenuItem5
+        'mnuHelp
         '
-        Me.ToolStripMenuItem5.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuNovotechWebsite, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.SsToolStripMenuItem, Me.ProgramHomePageToolStripMenuItem, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.ToolStripMenuItem12, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Text = "&Help"
+        Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BriefTipsToolStripMenuItem, Me.mnuHelpContents, Me.mnuUserManual, Me.ToolStripSeparator5, Me.mnuTrial, Me.mnuProgramHome, Me.mnuDocumentation, Me.TutorialVideosToolStripMenuItem, Me.SupportContactToolStripMenuItem, Me.mnuSystemRequirements, Me.ToolStripSeparator15, Me.CheckForUpdatesToolStripMenuItem, Me.mnuLicenseManager, Me.GiveUsFeedbackToolStripMenuItem, Me.ToolStripSeparator17, Me.mnuAbout})
+        Me.mnuHelp.Name = "mnuHelp"
+        Me.mnuHelp.Text = "&Help"
         '
-        'ToolStripMenuItem12
+        'mnuSystemRequirements
         '
-        Me.ToolStripMenuItem12.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WindowsToolStripMenuItem, Me.WebToolStripMenuItem, Me.AppleToolStripMenuItem})
-        Me.ToolStripMenuItem12.Name = "ToolStripMenuItem12"
-        Me.ToolStripMenuItem12.Text = "System &requirements"
+        Me.mnuSystemRequirements.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WindowsToolStripMenuItem, Me.WebToolStripMenuItem, Me.AppleToolStripMenuItem})
+        Me.mnuSystemRequirements.Name = "mnuSystemRequirements"
+        Me.mnuSystemRequirements.Text = "System &requirements"
         Me.mnuJobInformation.Name = "mnuJobInformation"
         Me.mnuJobInformation.Text = "Project &information..."
         Me.mnuSaveAs.Name = "mnuSaveAs"
@@ -270,22 +270,22 @@ Partial Class frmMain
         Me.mnuZoomIn.Text = "Zoom &in"
         Me.mnuZoomOut.Name = "mnuZoomOut"
         Me.mnuZoomOut.Text = "Zoom &out"
-        Me.ToolStripMenuItem11.Name = "ToolStripMenuItem11"
-        Me.ToolStripMenuItem11.Text = "Zoom to &fit"
+        Me.mnuZoomToFit.Name = "mnuZoomToFit"
+        Me.mnuZoomToFit.Text = "Zoom to &fit"
         Me.mnuRotateX.Name = "mnuRotateX"
         Me.mnuRotateX.Text = "Turn about &X"
         Me.mnuRotateZ.Name = "mnuRotateZ"
         Me.mnuRotateZ.Text = "Turn about the &vertical axis"
-        Me.ToolStripMenuItem8.Name = "ToolStripMenuItem8"
-        Me.ToolStripMenuItem8.Text = "&Bottom up"
-        Me.ToolStripMenuItem14.Name = "ToolStripMenuItem14"
-        Me.ToolStripMenuItem14.Text = "&Front to back"
-        Me.ToolStripMenuItem13.Name = "ToolStripMenuItem13"
-        Me.ToolStripMenuItem13.Text = "B&ack to front"
-        Me.ToolStripMenuItem9.Name = "ToolStripMenuItem9"
-        Me.ToolStripMenuItem9.Text = "&Left to right"
-        Me.ToolStripMenuItem10.Name = "ToolStripMenuItem10"
-        Me.ToolStripMenuItem10.Text = "&Right to left"
+        Me.mnuBottomUp.Name = "mnuBottomUp"
+        Me.mnuBottomUp.Text = "&Bottom up"
+        Me.mnuFrontBack.Name = "mnuFrontBack"
+        Me.mnuFrontBack.Text = "&Front to back"
+        Me.mnuBackFront.Name = "mnuBackFront"
+        Me.mnuBackFront.Text = "B&ack to front"
+        Me.mnuLeftRight.Name = "mnuLeftRight"
+        Me.mnuLeftRight.Text = "&Left to right"
+        Me.mnuRightLeft.Name = "mnuRightLeft"
+        Me.mnuRightLeft.Text = "&Right to left"
         Me.mnuPerpective.Name = "mnuPerpective"
         Me.mnuPerpective.Text = "&Perspective"
         Me.mnuISO.Name = "mnuISO"
@@ -304,16 +304,16 @@ Partial Class frmMain
         Me.mnuSectionDown.Text = "Move d&own"
         Me.BriefTipsToolStripMenuItem.Name = "BriefTipsToolStripMenuItem"
         Me.BriefTipsToolStripMenuItem.Text = "&Brief tips..."
-        Me.mnuNovotechWebsite.Name = "mnuNovotechWebsite"
-        Me.mnuNovotechWebsite.Text = "&Help contents"
+        Me.mnuHelpContents.Name = "mnuHelpContents"
+        Me.mnuHelpContents.Text = "&Help contents"
         Me.mnuUserManual.Name = "mnuUserManual"
         Me.mnuUserManual.Text = "&User manual"
         Me.mnuTrial.Name = "mnuTrial"
         Me.mnuTrial.Text = "Borehole map &website"
-        Me.SsToolStripMenuItem.Name = "SsToolStripMenuItem"
-        Me.SsToolStripMenuItem.Text = "Program &home"
-        Me.ProgramHomePageToolStripMenuItem.Name = "ProgramHomePageToolStripMenuItem"
-        Me.ProgramHomePageToolStripMenuItem.Text = "&Documentation"
+        Me.mnuProgramHome.Name = "mnuProgramHome"
+        Me.mnuProgramHome.Text = "Program &home"
+        Me.mnuDocumentation.Name = "mnuDocumentation"
+        Me.mnuDocumentation.Text = "&Documentation"
         Me.TutorialVideosToolStripMenuItem.Name = "TutorialVideosToolStripMenuItem"
         Me.TutorialVideosToolStripMenuItem.Text = "&Tutorial videos"
         Me.SupportContactToolStripMenuItem.Name = "SupportContactToolStripMenuItem"
@@ -635,7 +635,7 @@ Partial Class frmMain
         AddHandler Me.FormClosing, AddressOf Me.frmMain_FormClosing
         AddHandler Me.KeyDown, AddressOf Me.OnSnapshotKeyDown
         AddHandler Me.KeyUp, AddressOf Me.OnSnapshotKeyUp
-        AddHandler Me.HelpButtonClicked, AddressOf Me.OnHelpButtonClicked
+        AddHandler Me.HelpButtonClicked, AddressOf Me.OnFormHelpButtonClicked
         AddHandler Me.tvSections.AfterCheck, AddressOf Me.PropagateSectionCheck
         AddHandler Me.tvSections.DragDrop, AddressOf Me.OnSectionDragDrop
         AddHandler Me.tvSections.DragEnter, AddressOf Me.OnSectionDragEnter
@@ -648,7 +648,7 @@ Partial Class frmMain
         AddHandler Me.lvProps.SelectedIndexChanged, AddressOf Me.SyncTrackbarFromSelection
         AddHandler Me.tmrRotate.Tick, AddressOf Me.OnRotateTimerTick
         AddHandler Me.PrintDocument.PrintPage, AddressOf Me.OnPrintPageDrawRotatedImages
-        AddHandler Me.mnuImportVislog.Click, AddressOf Me.OnShowViewClick
+        AddHandler Me.mnuImportVislog.Click, AddressOf Me.OnImportVislogClick
         AddHandler Me.mnuImportNovoLAB.Click, AddressOf Me.OnImportNovoLabClick
         AddHandler Me.mnuExit.Click, AddressOf Me.OnExitClicked
         AddHandler Me.mnuAbout.Click, AddressOf Me.OnAboutClicked
@@ -705,7 +705,7 @@ Partial Class frmMain
     Friend WithEvents lnkRefresh As System.Windows.Forms.LinkLabel
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents BriefTipsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuNovotechWebsite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpContents As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuUserManual As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SoilGroupsManagerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator

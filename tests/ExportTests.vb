@@ -31,7 +31,7 @@ Public Class ExportTests
         Dim f = OpenModel()
         Dim file = Path.Combine(AppData, "view.png")
         IO.File.Delete(file)
-        Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(file, 2))
+        Answering(Sub() Run(f, "OnSaveImageClick", Nothing, EventArgs.Empty), ChooseFile(file, 2))
         Using saved As New Bitmap(file), screen = f.Viewer.CopyScreen()
             Assert.Equal(ImageFormat.Png, saved.RawFormat)
             Assert.Equal(screen.Size, saved.Size)
@@ -45,7 +45,7 @@ Public Class ExportTests
         For Each kind In {(5, ImageFormat.Wmf, 68), (6, ImageFormat.Emf, 168)}
             Dim meta = Path.ChangeExtension(file, kind.Item2.ToString())
             IO.File.Delete(meta)
-            Answering(Sub() Run(f, "OnDefaultAction", Nothing, EventArgs.Empty), ChooseFile(meta, kind.Item1))
+            Answering(Sub() Run(f, "OnSaveImageClick", Nothing, EventArgs.Empty), ChooseFile(meta, kind.Item1))
             Using saved = Image.FromFile(meta), screen = f.Viewer.CopyScreen()
                 Assert.Equal(kind.Item2, saved.RawFormat)
                 Dim bytes = IO.File.ReadAllBytes(meta), stride = (screen.Width * 3 + 3) And Not 3
@@ -199,12 +199,12 @@ Public Class ExportTests
         Dim f = OpenModel()
         Dim movie = Path.Combine(AppData, "movie.avi"), frames = Path.Combine(AppData, "movie_timelapse")
         If Directory.Exists(frames) Then Directory.Delete(frames, True)
-        Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK), Helpers.ChooseFile(movie))
+        Answering(Sub() Run(f, "OnRecordMovieClick", Nothing, EventArgs.Empty), Reply(DialogResult.OK), Helpers.ChooseFile(movie))
         Dim until = Now.AddMilliseconds(500)
         While Now < until
             Application.DoEvents()
         End While
-        Dim shown = Answering(Sub() Run(f, "ToolStripMenuItem26_Click", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
+        Dim shown = Answering(Sub() Run(f, "OnRecordMovieClick", Nothing, EventArgs.Empty), Reply(DialogResult.OK))
         Assert.Contains("completed", String.Join(";", shown))
         Assert.True(Directory.GetFiles(frames, "*.png").Length > 1)
         Assert.Equal("", CStr(f.btnRecord.Tag))

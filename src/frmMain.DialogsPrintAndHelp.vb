@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports VTPackage
 Imports System.Runtime.InteropServices
 Imports NovoTools.clsToolsLicensing
-Imports VisLog.Tables
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -112,7 +111,7 @@ Partial Public Class frmMain
         OpenBoreholesDialog()
     End Sub
 
-    Private Sub OnOpenModelFileClicked(sender As System.Object, e As EventArgs) Handles btngINT.Click
+    Private Sub OnImportGintClicked(sender As System.Object, e As EventArgs) Handles btngINT.Click
         Dim dlg As OpenFileDialog = Me.dlgOpen
         dlg.FileName = ""
         dlg.Filter = "GINT Files | *.gpj"
@@ -225,7 +224,7 @@ Partial Public Class frmMain
     End Sub
 
     'toggle lighting 
-    Private Sub OnLightsCheckedChanged(sender As Object, e As EventArgs) Handles btnLights.Click, TurnLightToolStripMenuItem.Click
+    Private Sub OnLightsClicked(sender As Object, e As EventArgs) Handles btnLights.Click, TurnLightToolStripMenuItem.Click
         ' Checked is read late-bound, so both the button and the menu item must expose a Checked
         ' property.
         SetLightsEnabled(sender.Checked)
@@ -270,12 +269,12 @@ Partial Public Class frmMain
     End Sub
 
     'Help files
-    Private Sub OnHelpClicked(sender As Object, e As EventArgs) Handles mnuNovotechWebsite.Click
+    Private Sub OnHelpClicked(sender As Object, e As EventArgs) Handles mnuHelpContents.Click
         On Error Resume Next
         Extra.Show_NovoHelp(Me, "")
     End Sub
 
-    Private Sub OnHelpButtonClicked(sender As Object, e As CancelEventArgs)
+    Private Sub OnFormHelpButtonClicked(sender As Object, e As CancelEventArgs)
         Extra.Show_NovoHelp(Me, "")
     End Sub
 
@@ -314,7 +313,7 @@ Partial Public Class frmMain
 
 
     'refresh view
-    Private Sub OnLinkLabelClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkRefresh.LinkClicked
+    Private Sub OnRefreshLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkRefresh.LinkClicked
         ReimportWithDefaults()
     End Sub
 
@@ -334,7 +333,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub OnEmptyHandler(sender As System.Object, e As EventArgs) Handles mnuSkin.Click
+    Private Sub OnSkinClicked(sender As System.Object, e As EventArgs) Handles mnuSkin.Click
 
     End Sub
 

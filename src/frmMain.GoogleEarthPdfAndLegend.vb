@@ -1,8 +1,6 @@
 Imports VisLog.Extra
 Imports System.Web
 Imports System.Management
-Imports GallaRa_SmartSync
-Imports VTPackage.MathFunctions
 Imports VTPackage.Entities
 Imports System.Runtime.InteropServices
 
@@ -82,7 +80,7 @@ Partial Public Class frmMain
             Dim GE_point As String = FormatCoordinates(_BBCx, _BBCy, 0)
             Dim theView As String = "<LookAt><longitude>" & GE_point.Split(",")(0) & "</longitude><latitude>" & GE_point.Split(",")(1) & "</latitude><altitude>0</altitude><roll>0</roll><tilt>" & GE_Tilt & "</tilt><range>" & GeoAltitude & "</range><heading>0</heading></LookAt>"
 
-            sw.WriteLine(theView.Replace("0", 0))
+            sw.WriteLine(theView)
 
             For i = 0 To AllGroupTextures.Count - 1
                 Dim myTextureColor As String = ColorTranslator.ToHtml(ColorMath.getDominantColor(AllGroupTextures(i).GetBitmap))
@@ -108,7 +106,7 @@ Partial Public Class frmMain
                         myTextureColor = myForm._Trans & "FF00"
                     End Try
 
-                    sw.WriteLine("<Placemark><name>" & CType(ent, Entity).Name & "</name><styleUrl>" & "#" & myTextureColor & "</styleUrl>")
+                    sw.WriteLine("<Placemark><name>" & ent.Name & "</name><styleUrl>" & "#" & myTextureColor & "</styleUrl>")
                     sw.WriteLine("<Polygon><tessellate>1</tessellate>")
                     sw.WriteLine("<outerBoundaryIs><LinearRing><coordinates>")
                     ' j is a Short, so a polygon may have at most 32767 vertices. Vertices(0)
@@ -187,7 +185,7 @@ Partial Public Class frmMain
         OpenGroupingDialog()
     End Sub
 
-    Private Sub OnResetMenuClick(sender As System.Object, e As System.EventArgs) Handles btnGroupManager.Click
+    Private Sub OnGroupManagerButtonClick(sender As System.Object, e As System.EventArgs) Handles btnGroupManager.Click
         OpenGroupingDialog()
     End Sub
 
@@ -195,7 +193,7 @@ Partial Public Class frmMain
         ExportToGoogleEarth()
     End Sub
 
-    Private Sub OnExportGoogleEarthMenuClick(sender As System.Object, e As System.EventArgs) Handles btnGoogleEarth.Click
+    Private Sub OnExportGoogleEarthButtonClick(sender As System.Object, e As System.EventArgs) Handles btnGoogleEarth.Click
         ExportToGoogleEarth()
     End Sub
 
@@ -203,7 +201,7 @@ Partial Public Class frmMain
     Private Sub OnPerspectiveViewClick(sender As System.Object, e As System.EventArgs) Handles mnuPerpective.Click
         ' Any error from the viewer is ignored and the remaining lines still run.
         On Error Resume Next
-        Viewer.View = 1
+        Viewer.View = VTPackage.ViewerControl.viewMode.PERSPECTIVE
         lblView.Text = "Perspective View"
         mnuPerpective.Checked = True
         mnuISO.Checked = False
@@ -213,7 +211,7 @@ Partial Public Class frmMain
 
     Private Sub OnIsoViewClick(sender As System.Object, e As System.EventArgs) Handles mnuISO.Click
         On Error Resume Next
-        Viewer.View = 0
+        Viewer.View = VTPackage.ViewerControl.viewMode.ORTHOGONAL
         lblView.Text = "Orthogonal View"
         mnuPerpective.Checked = False
         mnuISO.Checked = True

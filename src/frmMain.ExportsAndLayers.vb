@@ -202,7 +202,7 @@ Partial Public Class frmMain
             Select Case lvProps.SelectedItems.Item(0).Index
                 Case 0
                     mySceneProps.GroundSurfaceTrans = .Value
-                    ApplyVisibility(_dataLock, .Value)
+                    ApplyVisibility(_groundSurface, .Value)
                 Case 1
                     mySceneProps.WaterSurfaceTrans = .Value
                     ApplyVisibility(_holePolygons, .Value)
@@ -214,7 +214,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_cylinderItems, .Value)
                     ' The value 255 keeps test hole names at full value while the holes themselves
                     ' are faded or hidden.
-                    ApplyVisibility(_itemCollection2, IIf(mySceneProps.ShowTestholeNamesWhenHiding, 255, .Value))
+                    ApplyVisibility(_testholeMarkers, IIf(mySceneProps.ShowTestholeNamesWhenHiding, 255, .Value))
                 Case 4
                     mySceneProps.FieldTestsTrans = .Value
                     ApplyVisibility(_fieldTestEntities, .Value)
@@ -226,7 +226,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_gridPolygons, .Value)
                 Case 7
                     mySceneProps.GIindexTrans = .Value
-                    ApplyVisibility(_cachedWaterSurface, .Value)
+                    ApplyVisibility(_giIndexSurface, .Value)
             End Select
         End With
         Viewer.Invalidate()
@@ -235,32 +235,32 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Booleans arrive here converted to Single, so True is -1 and False is 0. A value of zero or
     ''' less shows or hides the layer and keeps its transparency: -1 shows it and 0 hides it. A
-    ''' positive value shows the layer at that transparency. When d is Nothing the call returns early, so the
+    ''' positive value shows the layer at that transparency. When target is Nothing the call returns early, so the
     ''' legend layout below is not refreshed either.
     ''' </summary>
-    Private Sub ApplyVisibility(ByVal d As Object, ByVal e As Single)
-        If d Is Nothing Then
+    Private Sub ApplyVisibility(ByVal target As Object, ByVal value As Single)
+        If target Is Nothing Then
             Return
         End If
         ' From here errors are skipped, so an item without these members is passed over silently.
         On Error Resume Next
-        If TypeOf d Is Collection Then
+        If TypeOf target Is Collection Then
             Dim v As Entity
-            For Each v In CType(d, Collection)
-                If e <= 0 Then
-                    v.Visible = (e <> 0)
+            For Each v In CType(target, Collection)
+                If value <= 0 Then
+                    v.Visible = (value <> 0)
                 Else
                     v.Visible = True
-                    v.Transparency = e
+                    v.Transparency = value
                 End If
             Next
         Else
-            If e <= 0 Then
+            If value <= 0 Then
                 ' This is late bound, so -1 converts to True and 0 to False.
-                d.Visible = e
+                target.Visible = value
             Else
-                d.Visible = True
-                d.Transparency = e
+                target.Visible = True
+                target.Transparency = value
             End If
         End If
         If mySceneProps.FieldTests Then
@@ -296,7 +296,7 @@ Partial Public Class frmMain
                     ' Setting Checked raises the list view's ItemChecked event again for the other
                     ' item.
                     If e.Item.Checked Then Me.lvProps.Items(7).Checked = False
-                    ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
+                    ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
                 Case 1
                     mySceneProps.WaterSurface = e.Item.Checked
                     ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
@@ -308,7 +308,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
                     ' Names stay visible if either the holes are shown or names are kept when
                     ' hiding.
-                    ApplyVisibility(_itemCollection2, (mySceneProps.ShowTestholeNamesWhenHiding Or mySceneProps.Testholes))
+                    ApplyVisibility(_testholeMarkers, (mySceneProps.ShowTestholeNamesWhenHiding Or mySceneProps.Testholes))
                 Case 4
                     mySceneProps.FieldTests = e.Item.Checked
                     ApplyVisibility(_fieldTestEntities, mySceneProps.FieldTests)
@@ -328,7 +328,7 @@ Partial Public Class frmMain
                         Me.lvProps.Items(0).Checked = False
                     End If
                     Me.cmbParam.Enabled = e.Item.Checked
-                    ApplyVisibility(_cachedWaterSurface, Me.cmbParam.Enabled)
+                    ApplyVisibility(_giIndexSurface, Me.cmbParam.Enabled)
             End Select
             Me.Viewer.Invalidate()
             Me.Cursor = Cursors.Default
@@ -359,23 +359,23 @@ Partial Public Class frmMain
         End With
     End Sub
     Private Sub ApplyAllVisibility()
-        ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
+        ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
         ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
         ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
         ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
         ' The value 255 shows the names at the same full value that a True flag gives.
         If mySceneProps.ShowTestholeNamesWhenHiding Then
-            ApplyVisibility(_itemCollection2, 255)
+            ApplyVisibility(_testholeMarkers, 255)
         Else
-            ApplyVisibility(_itemCollection2, mySceneProps.Testholes)
+            ApplyVisibility(_testholeMarkers, mySceneProps.Testholes)
         End If
 
         ApplyVisibility(_fieldTestEntities, mySceneProps.FieldTests)
         ApplyVisibility(_entities, mySceneProps.Profiles)
         ApplyVisibility(_gridPolygons, mySceneProps.Gridlines)
-        ApplyVisibility(_cachedWaterSurface, mySceneProps.GIindex)
+        ApplyVisibility(_giIndexSurface, mySceneProps.GIindex)
     End Sub
-    Private Sub OnShowViewClick(ByVal d As Object, ByVal e As System.EventArgs)
+    Private Sub OnImportVislogClick(ByVal d As Object, ByVal e As System.EventArgs)
         Call Me.ShowView()
     End Sub
     Private Sub OnImportNovoLabClick(ByVal d As Object, ByVal e As System.EventArgs)
@@ -390,7 +390,7 @@ Partial Public Class frmMain
         ' The current source is reloaded so that changed options take effect.
         ImportVislogFile(strSourceFile, False)
     End Sub
-    Private Sub OnResetClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnNewModel.Click
+    Private Sub OnNewModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnNewModel.Click
         blnIsComingFromgINT = False
         Dim r As MsgBoxResult
         r = MsgBox("This operation will clear current project." & vbCrLf & _
@@ -424,7 +424,7 @@ Partial Public Class frmMain
         Array.Clear(myTestholes, 0, myTestholes.Length)
         OpenBoreholesDialog()
     End Sub
-    Private Sub OnLoadModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnSaveModel.Click
+    Private Sub OnSaveModelClick(ByVal d As Object, ByVal e As System.EventArgs) Handles btnSaveModel.Click
         Try
             Cursor = Cursors.WaitCursor
             btnSaveModel.Enabled = False

@@ -26,11 +26,11 @@ Partial Public Class frmMain
 #Region " Menu and toolbar items "
 
     Friend WithEvents btn3DPDF As ToolStripButton
-    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
-    Friend WithEvents SsToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ProgramHomePageToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuHelp As ToolStripMenuItem
+    Friend WithEvents mnuProgramHome As ToolStripMenuItem
+    Friend WithEvents mnuDocumentation As ToolStripMenuItem
     Friend WithEvents TutorialVideosToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem12 As ToolStripMenuItem
+    Friend WithEvents mnuSystemRequirements As ToolStripMenuItem
     Friend WithEvents WindowsToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents WebToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AppleToolStripMenuItem As ToolStripMenuItem
@@ -312,7 +312,7 @@ Partial Public Class frmMain
 
             ' Offered only when every collar and bottom share one X and one Y and there is more
             ' than one testhole, since a section needs horizontal spread.
-            If MsgBox(StringTable.StringTable.GetString(18326), CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), Nothing) = MsgBoxResult.Yes Then
+            If MsgBox(StringTable.StringTable.GetString(18326), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Nothing) = MsgBoxResult.Yes Then
                 blnTriangulatePeritectics = True
             End If
 
