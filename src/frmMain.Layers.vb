@@ -116,7 +116,7 @@ Partial Public Class frmMain
         Try
             Dim HasBotLayerNext, HasBotLayerPrevious As Boolean                         'true if the neighbouring layer is matched
             Dim ProfileAlpha As Single = 0.3                                            'lengh of profile between two testholes
-            Dim DoPoly003 As Boolean = True
+            Dim addSideTriangles As Boolean = True
             Dim Poly As New PolygonWithTexture
             Dim TestholeRadiusC As Single = mySceneProps.TestholeDiameter * 0.9         'set TestholeRadiusC as (mySceneProps.TestholeDiameter * 0.9)
 
@@ -139,11 +139,11 @@ Partial Public Class frmMain
 
                         'Check if last layer of next testhole is not matched
                         If Not MitLayerAhead.Layers(MitLayerAhead.Layers.Length - 1).IsMatched Then
-                            ' DoPoly003 is set False in every branch that adds two or more
+                            ' addSideTriangles is set False in every branch that adds two or more
                             ' vertices here, so the side triangles are skipped for these shapes.
                             .AddVertex(MitLayer.Layers(i - 1).Middle_Bottom_Point)              'add middle bottom point of previous layer as .Vertices(2) of polygon
                             .AddVertex((MitLayer.BotPoint + MitLayerAhead.BotPoint) / 2)        'add average of botpoint of testholes as .Vertices(3)
-                            DoPoly003 = False
+                            addSideTriangles = False
                         Else
                             ' Adds one vertex only, giving three in total, so the side triangles
                             ' are still built.
@@ -157,7 +157,7 @@ Partial Public Class frmMain
                                 If MitLayer.Layers(Last).IsMatched Then
                                     .AddVertex(MitLayer.Layers(Last).Bottom)                                    'add bottom of lowest matched layer as .Vertices(2) of polygon
                                     .AddVertex(MitLayerAhead.BotPoint)                                          'add botpoint of MitLayerAhead as .Vertices(3) of polygons
-                                    DoPoly003 = False
+                                    addSideTriangles = False
                                     Exit For
                                 End If
                             Next
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                                     .AddVertex(MitLayer.Layers(Last).Bottom)
                                     .AddVertex(MitLayer.Layers(Last).Middle_Bottom_Point)
                                     .AddVertex((MitLayer.BotPoint + MitLayerAhead.BotPoint) / 2)
-                                    DoPoly003 = False
+                                    addSideTriangles = False
                                     Exit For
                                 End If
                             Next
@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
                 'create cylinderdoors
                 ' A face left with two points (no matched layer to end it on) gets no side triangles.
-                If DoPoly003 AndAlso .Vertices.Length > 2 Then
+                If addSideTriangles AndAlso .Vertices.Length > 2 Then
                     Dim V1, V2 As New Vector
 
                     V1 = .GetCenter() + New Vector(.Normal.X * TestholeRadiusC, .Normal.Y * TestholeRadiusC, .Normal.Z * TestholeRadiusC)
@@ -278,14 +278,14 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub AddTrianglePolygon(ByVal P003clone As PolygonWithTexture, ByVal CE As PolygonWithTexture)
-        With P003clone
-            .Name = CE.Name
-            .Color = CE.Color
+    Private Sub AddTrianglePolygon(ByVal triangle As PolygonWithTexture, ByVal source As PolygonWithTexture)
+        With triangle
+            .Name = source.Name
+            .Color = source.Color
             ' Texture coordinates come from this triangle's own vertices; name, colour and texture
             ' are copied from the source polygon.
             .TexCoords = getVertor2F_from3(.Vertices, False, 1.0F)
-            .SetTextureID(CE.GetTextureID)
+            .SetTextureID(source.GetTextureID)
             .ShowTexture = Not mySceneProps.UseDominantColors
             ' Culling is off so the triangle is visible from both sides.
             .BackFaceCulling = False
@@ -296,22 +296,22 @@ Partial Public Class frmMain
             ' the profile transparency setting.
             .Transparency = 200
         End With
-        Viewer.Add(P003clone)
-        _entities.Add(P003clone)
+        Viewer.Add(triangle)
+        _entities.Add(triangle)
     End Sub
 
     'raise Z to the line between the bottom points of both testholes
-    Private Function ClampToBottomSurface(ByVal Vertices As Vector, ByVal MittestholeTempP_i As Testhole, ByVal MittestholeTempP_i_add1 As Testhole) As Vector
-        Dim VertZ, MittestholeTempP_i_add1_Vert_Z As Single
-        VertZ = Vertices.Z
+    Private Function ClampToBottomSurface(ByVal vertex As Vector, ByVal holeA As Testhole, ByVal holeB As Testhole) As Vector
+        Dim VertZ, lineZ As Single
+        VertZ = vertex.Z
         ' Z of the straight line between the two bottom points, at this vertex's horizontal share
         ' of their distance. Example: bottom Z -10 and -6, 10 apart, vertex 2.5 from the first
         ' gives -10 + 4 * 0.25 = -9.
-        MittestholeTempP_i_add1_Vert_Z = MittestholeTempP_i.BotPoint.Z + (MittestholeTempP_i_add1.BotPoint.Z - MittestholeTempP_i.BotPoint.Z) * HorizontalDistance(Vertices, MittestholeTempP_i.BotPoint) / HorizontalDistance(MittestholeTempP_i_add1.BotPoint, MittestholeTempP_i.BotPoint)
+        lineZ = holeA.BotPoint.Z + (holeB.BotPoint.Z - holeA.BotPoint.Z) * HorizontalDistance(vertex, holeA.BotPoint) / HorizontalDistance(holeB.BotPoint, holeA.BotPoint)
 
         ' The vertex is only ever raised to that line, never lowered.
-        If VertZ < MittestholeTempP_i_add1_Vert_Z Then Vertices.Z = MittestholeTempP_i_add1_Vert_Z
-        Return Vertices
+        If VertZ < lineZ Then vertex.Z = lineZ
+        Return vertex
     End Function
 
     'calculation of horizontal distance between two vectors
@@ -325,7 +325,7 @@ Partial Public Class frmMain
 
 #Region " -----------------------------------------------     Delaunay     ----------------------------------------------- "
 
-    Private Sub RemoveMatchingLayers(ByVal MittestholeP_i As Testhole)
+    Private Sub RemoveMatchingLayers(ByVal hole As Testhole)
         Dim ErrorCancel As Boolean
         Dim errorstringNoTexture As String
 
@@ -336,28 +336,28 @@ Partial Public Class frmMain
             errorstringNoTexture = ""
             Try
                 ' With fewer than two layers this loop does not run.
-                For k As Integer = 0 To MittestholeP_i.Layers.Length - 2
+                For k As Integer = 0 To hole.Layers.Length - 2
                     ' The upper bound of the For is fixed when the loop starts, but DeleteLayer
                     ' shortens Layers, so this guard stops k from running past the new end.
-                    If k > MittestholeP_i.Layers.Length - 2 Then Exit For
+                    If k > hole.Layers.Length - 2 Then Exit For
 
-                    If SoilTypes.Contains(MittestholeP_i.Layers(k).SoilClass) And SoilTypes.Contains(MittestholeP_i.Layers(k + 1).SoilClass) Then
-                        If SoilTypes.Item(MittestholeP_i.Layers(k).SoilClass).Grouping.DominantColor = SoilTypes.Item(MittestholeP_i.Layers(k + 1).SoilClass).Grouping.DominantColor Then
+                    If SoilTypes.Contains(hole.Layers(k).SoilClass) And SoilTypes.Contains(hole.Layers(k + 1).SoilClass) Then
+                        If SoilTypes.Item(hole.Layers(k).SoilClass).Grouping.DominantColor = SoilTypes.Item(hole.Layers(k + 1).SoilClass).Grouping.DominantColor Then
                             ' Deletes the upper layer of a pair whose soil textures have the same
                             ' colour, then recurses so the shortened list is scanned again from
                             ' the top.
-                            MittestholeP_i.DeleteLayer(k)
-                            RemoveMatchingLayers(MittestholeP_i)
+                            hole.DeleteLayer(k)
+                            RemoveMatchingLayers(hole)
                         End If
                     Else
                         ErrorCancel = True
                         ' Empty soil classes are not listed as unknown, and a class that sits in
                         ' two pairs can be listed twice.
-                        If Not SoilTypes.Contains(MittestholeP_i.Layers(k).SoilClass) And Not MittestholeP_i.Layers(k).SoilClass = "" Then
-                            errorstringNoTexture += MittestholeP_i.Layers(k).SoilClass & ","
+                        If Not SoilTypes.Contains(hole.Layers(k).SoilClass) And Not hole.Layers(k).SoilClass = "" Then
+                            errorstringNoTexture += hole.Layers(k).SoilClass & ","
                         End If
-                        If Not SoilTypes.Contains(MittestholeP_i.Layers(k + 1).SoilClass) And Not MittestholeP_i.Layers(k + 1).SoilClass = "" Then
-                            errorstringNoTexture += MittestholeP_i.Layers(k + 1).SoilClass & ","
+                        If Not SoilTypes.Contains(hole.Layers(k + 1).SoilClass) And Not hole.Layers(k + 1).SoilClass = "" Then
+                            errorstringNoTexture += hole.Layers(k + 1).SoilClass & ","
                         End If
                     End If
                 Next
