@@ -63,7 +63,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(0).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.GetTextureCoordinates(.Vertices, False, (0.1))
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -90,7 +90,7 @@ Partial Public Class frmAddObjects
                     .MarkPolygon()
                     .Rotate = False
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.GetTextureCoordinates(.Vertices, False, (0.1))
                     .ShowTexture = True
                 Else
                     .Color = faceColor
@@ -111,7 +111,7 @@ Partial Public Class frmAddObjects
                 .AddVertex(New VTPackage.Geometry.Vector(0, 0, 0))
                 If textured Then
                     .SetTextureID(mdlVisLog.myTexture(1).ID)
-                    .TexCoords = My.Forms.frmMain.getVertor2F_from3(.Vertices, False, (0.1))
+                    .TexCoords = My.Forms.frmMain.GetTextureCoordinates(.Vertices, False, (0.1))
                     .ShowTexture = True
                     .MarkPolygon()
                     .Rotate = False

@@ -218,7 +218,7 @@ Partial Public Class frmMain
                         .SetTextureID(SoilTypes.Item("Unknown").Grouping.ViewerTextureID)
                     End If
 
-                    .TexCoords = getVertor2F_from3(.Vertices, False, 1.0F)
+                    .TexCoords = GetTextureCoordinates(.Vertices, False, 1.0F)
 
                 End If
 
@@ -284,7 +284,7 @@ Partial Public Class frmMain
             .Color = source.Color
             ' Texture coordinates come from this triangle's own vertices; name, colour and texture
             ' are copied from the source polygon.
-            .TexCoords = getVertor2F_from3(.Vertices, False, 1.0F)
+            .TexCoords = GetTextureCoordinates(.Vertices, False, 1.0F)
             .SetTextureID(source.GetTextureID)
             .ShowTexture = Not mySceneProps.UseDominantColors
             ' Culling is off so the triangle is visible from both sides.

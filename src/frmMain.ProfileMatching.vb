@@ -190,7 +190,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation)
                                     Else
                                         .SetTextureID(CType(SoilTypes("*").Grouping.ViewerTextureID, UInteger))
                                     End If
-                                    .TexCoords = getVertor2F_from3(.Vertices, False, 1)
+                                    .TexCoords = GetTextureCoordinates(.Vertices, False, 1)
                                 End If
 
                                 .EdgeOn = True

@@ -47,7 +47,7 @@ Partial Public Class frmMain
 
             ' Texture coordinates come from the vertices, so they must be derived after the mesh
             ' is built.
-            _dataLock.TexCoords = getVertor2F_from3(_dataLock.Vertices(), True, 1) '--rev20073008
+            _dataLock.TexCoords = GetTextureCoordinates(_dataLock.Vertices(), True, 1) '--rev20073008
             _dataLock.ShowTexture = True
             _dataLock.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
@@ -69,7 +69,7 @@ Partial Public Class frmMain
 
             _bottomSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_BOTTOM).Grouping.ViewerTextureID)
 
-            _bottomSurface.TexCoords = getVertor2F_from3(_bottomSurface.Vertices, True, 1) '--rev20073008
+            _bottomSurface.TexCoords = GetTextureCoordinates(_bottomSurface.Vertices, True, 1) '--rev20073008
             _bottomSurface.ShowTexture = True
             _bottomSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
@@ -184,7 +184,7 @@ Partial Public Class frmMain
 
             _holePolygons.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
 
-            _holePolygons.TexCoords = getVertor2F_from3(_holePolygons.Vertices, True, 1) '--rev20073008
+            _holePolygons.TexCoords = GetTextureCoordinates(_holePolygons.Vertices, True, 1) '--rev20073008
             _holePolygons.ShowTexture = True
             _holePolygons.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 

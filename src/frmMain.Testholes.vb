@@ -242,7 +242,7 @@ CheckTestholes:
         End Try
     End Sub
 
-    Public Function getVertor2F_from3(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
+    Public Function GetTextureCoordinates(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
         Dim p As Single
         Dim i As Integer
         Try
@@ -274,7 +274,7 @@ CheckTestholes:
         End Try
     End Function
 
-    Public Function getVertor2F_from3_OLD(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
+    Public Function GetTextureCoordinates_OLD(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
         Dim p As Single
         Dim i As Integer
         Try
