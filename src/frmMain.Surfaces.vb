@@ -17,8 +17,8 @@ Partial Public Class frmMain
 
 #Region "Declared Variables"
 
-    Private _hasChanges As Boolean
-    Private _isSuspended As Boolean
+    Private _rotatingX As Boolean
+    Private _rotatingY As Boolean
 
 #End Region
 
@@ -218,35 +218,35 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnRotateXToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRotateX.Click, RotateXButton.Click
-        ' _hasChanges holds the X rotation state and flips on each click; _isSuspended does the
+        ' _rotatingX holds the X rotation state and flips on each click; _rotatingY does the
         ' same for Y.
-        _hasChanges = Not (_hasChanges)
+        _rotatingX = Not (_rotatingX)
 
         Viewer.SetViewRotateAxis(New Vector(1, 0, 0))
 
         ' Both toggles drive the one tmrRotate, so switching either off stops the timer.
-        tmrRotate.Enabled = _hasChanges
-        If _hasChanges Then
+        tmrRotate.Enabled = _rotatingX
+        If _rotatingX Then
             RotateZButton.Checked = False
         Else
             RotateXButton.Checked = False
         End If
         ' These strings must equal the cases tested in OnRotateTimerTick or no rotation happens.
-        strActionMode = IIf(_hasChanges, gui.StrMenuItem(616), "")
+        strActionMode = IIf(_rotatingX, gui.StrMenuItem(616), "")
     End Sub
 
     Private Sub OnRotateYToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRotateZ.Click, RotateZButton.Click
-        _isSuspended = Not (_isSuspended)
+        _rotatingY = Not (_rotatingY)
 
         Viewer.SetViewRotateAxis(New Vector(0, 1, 0))
 
-        tmrRotate.Enabled = _isSuspended
-        If _isSuspended Then
+        tmrRotate.Enabled = _rotatingY
+        If _rotatingY Then
             RotateXButton.Checked = False
         Else
             RotateZButton.Checked = False
         End If
-        strActionMode = IIf(_isSuspended, gui.StrMenuItem(618), "")
+        strActionMode = IIf(_rotatingY, gui.StrMenuItem(618), "")
     End Sub
 #End Region
 
