@@ -205,7 +205,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_dataLock, .Value)
                 Case 1
                     mySceneProps.WaterSurfaceTrans = .Value
-                    ApplyVisibility(_holePolygons, .Value)
+                    ApplyVisibility(_waterSurface, .Value)
                 Case 2
                     mySceneProps.BottomSurfaceTrans = .Value
                     ApplyVisibility(_bottomSurface, .Value)
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
                 Case 1
                     mySceneProps.WaterSurface = e.Item.Checked
-                    ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
+                    ApplyVisibility(_waterSurface, mySceneProps.WaterSurface)
                 Case 2
                     mySceneProps.BottomSurface = e.Item.Checked
                     ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
@@ -360,7 +360,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ApplyAllVisibility()
         ApplyVisibility(_dataLock, mySceneProps.GroundSurface)
-        ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
+        ApplyVisibility(_waterSurface, mySceneProps.WaterSurface)
         ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
         ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
         ' The value 255 shows the names at the same full value that a True flag gives.

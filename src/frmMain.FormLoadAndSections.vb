@@ -61,7 +61,7 @@ Partial Public Class frmMain
         SetDefaultGrouping(Viewer)
 
         _bottomSurface = New PolygonsWithTexture()
-        _holePolygons = New PolygonsWithTexture()
+        _waterSurface = New PolygonsWithTexture()
 
         '--- Deal with command line arguments
         Dim Arg As String

@@ -21,7 +21,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "VTPview declarations"
-    Dim _holePolygons As PolygonsWithTexture
+    Dim _waterSurface As PolygonsWithTexture
     Dim _bottomSurface As PolygonsWithTexture
     Dim _gridPolygons As New Collection
     Dim _colorRamp As ColorRamp
@@ -309,7 +309,7 @@ Partial Public Class frmMain
 
 
         _bottomSurface = Nothing
-        _holePolygons = Nothing
+        _waterSurface = Nothing
         _cachedWaterSurface = Nothing
         _dataLock = Nothing
         _fieldTestEntities.Clear()

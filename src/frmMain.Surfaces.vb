@@ -177,18 +177,18 @@ Partial Public Class frmMain
         Try
             If GWLTestholes.Count < 3 Then Exit Sub
 
-            _holePolygons = GenerateTerrain(GWLTestholes, False, True, gui.StrSceneTitle(22))
-            If _holePolygons.Vertices() Is Nothing Then Exit Sub
+            _waterSurface = GenerateTerrain(GWLTestholes, False, True, gui.StrSceneTitle(22))
+            If _waterSurface.Vertices() Is Nothing Then Exit Sub
 
-            _holePolygons.Transparency = mdlVisLog.mySceneProps.WaterSurfaceTrans
+            _waterSurface.Transparency = mdlVisLog.mySceneProps.WaterSurfaceTrans
 
-            _holePolygons.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
+            _waterSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
 
-            _holePolygons.TexCoords = GetTextureCoordinates(_holePolygons.Vertices, True, 1) '--rev20073008
-            _holePolygons.ShowTexture = True
-            _holePolygons.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
+            _waterSurface.TexCoords = GetTextureCoordinates(_waterSurface.Vertices, True, 1) '--rev20073008
+            _waterSurface.ShowTexture = True
+            _waterSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
-            Viewer.Add(_holePolygons)
+            Viewer.Add(_waterSurface)
 
         Catch ex As Exception
             MsgBox(ex.Message)
