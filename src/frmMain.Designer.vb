@@ -641,7 +641,7 @@ Partial Class frmMain
         AddHandler Me.tvSections.DragEnter, AddressOf Me.OnSectionDragEnter
         AddHandler Me.tvSections.NodeMouseClick, AddressOf Me.TvSections_NodeMouseClick
         AddHandler Me.tvSections.BeforeLabelEdit, AddressOf Me.OnTreeLabelEdit
-        AddHandler Me.tvBoreholes.AfterSelect, AddressOf Me.OnSectionSelect
+        AddHandler Me.tvBoreholes.AfterSelect, AddressOf Me.OnBoreholeSelect
         AddHandler Me.tvBoreholes.ItemDrag, AddressOf Me.OnBoreholeItemDrag
         AddHandler Me.propTrackbar.Scroll, AddressOf Me.ApplyPropValue
         AddHandler Me.lvProps.ItemChecked, AddressOf Me.OnPropItemChecked

@@ -423,7 +423,7 @@ Partial Public Class frmMain
         e.Effect = DragDropEffects.Move
     End Sub
 
-    Private Sub OnSectionSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnBoreholeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
         ' selecting a borehole (updates properties)
         ' suspect that below can cause the problem with the propertieslistview select and not setting
 
