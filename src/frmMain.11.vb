@@ -376,7 +376,7 @@ Partial Public Class frmMain
         ApplyVisibility(_cachedWaterSurface, mySceneProps.GIindex)
     End Sub
     Private Sub OnShowViewClick(ByVal d As Object, ByVal e As System.EventArgs)
-        Call Me.ShowView()
+        Call Me.ImportVislogFileFromDialog()
     End Sub
     Private Sub OnImportNovoLabClick(ByVal d As Object, ByVal e As System.EventArgs)
         frmNovoLAB.ShowDialog()

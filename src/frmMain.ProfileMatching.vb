@@ -281,7 +281,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
     End Sub
 
 
-    Public Sub ShowView()
+    Public Sub ImportVislogFileFromDialog()
         If _flagOne Then Exit Sub
         Try
             With dlgOpen
