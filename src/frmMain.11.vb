@@ -283,8 +283,8 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub OnPropItemChecked(ByVal d As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs)
-        ' While _flagOne is True, check changes leave the scene properties untouched.
-        If Me._flagOne Then
+        ' While _ignoreControlEvents is True, check changes leave the scene properties untouched.
+        If Me._ignoreControlEvents Then
         Else
             Me.lvProps.SelectedItems.Clear()
             e.Item.Selected = True

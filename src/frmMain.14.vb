@@ -200,16 +200,16 @@ Partial Public Class frmMain
 
         ' Setting SelectedIndex raises SelectedIndexChanged. The flag makes that handler return,
         ' so refilling the list does not redraw the scene.
-        _flagOne = True
+        _ignoreControlEvents = True
         ' Clamps the old choice to the rebuilt list. An old index of 9 with only the seven
         ' built-in items left selects 6.
         cmbParam.SelectedIndex = Math.Min(i, cmbParam.Items.Count - 1)
-        _flagOne = False
+        _ignoreControlEvents = False
     End Sub
 
 
     Private Sub OnParameterSelectionChanged(sender As Object, e As EventArgs) Handles cmbParam.SelectedIndexChanged
-        If _flagOne Then Return
+        If _ignoreControlEvents Then Return
         DrawScene(False)
     End Sub
 

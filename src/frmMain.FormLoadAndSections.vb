@@ -83,7 +83,7 @@ Partial Public Class frmMain
         ' Needs at least two items in cmbView.
         cmbView.SelectedIndex = 1
 
-        _flagOne = False
+        _ignoreControlEvents = False
         ' The label contrast uses BackgroundColor as it stands here, before the saved value is
         ' read further down.
         CreateColorRamps()
@@ -281,18 +281,18 @@ Partial Public Class frmMain
                     trvSubNode2.ImageIndex = 0
                     trvSubNode2.SelectedImageIndex = 0
                     ' add borehole to current section list
-                    _flagOne = True
+                    _ignoreControlEvents = True
                     trvSubNode2.Checked = True
-                    _flagOne = False
+                    _ignoreControlEvents = False
                 Next
                 trvSubNode1.ImageIndex = 1
                 trvSubNode1.SelectedImageIndex = 1
 
                 ' -- select by default only the first section
                 If NewSection Then
-                    _flagOne = True
+                    _ignoreControlEvents = True
                     trvSubNode1.Checked = True
-                    _flagOne = False
+                    _ignoreControlEvents = False
                 End If
             Next
 
@@ -336,15 +336,15 @@ Partial Public Class frmMain
         Dim trvSubNode1 As TreeNode
         Dim trvSubNode2 As TreeNode
 
-        ' _flagOne is raised around programmatic Checked changes so this handler returns early
+        ' _ignoreControlEvents is raised around programmatic Checked changes so this handler returns early
         ' instead of reimporting once per node.
-        If _flagOne Then Exit Sub
+        If _ignoreControlEvents Then Exit Sub
 
         If e.Node.Level = 0 Then
 
             ' The root check cascades to every section and borehole. The flag stops those nested
             ' changes from re-entering this handler, so only the single reimport below runs.
-            _flagOne = True
+            _ignoreControlEvents = True
 
             For Each trvSubNode1 In tvSections.Nodes.Item(0).Nodes
                 For Each trvSubNode2 In trvSubNode1.Nodes
@@ -353,12 +353,12 @@ Partial Public Class frmMain
                 trvSubNode1.Checked = tvSections.Nodes.Item(0).Checked
             Next trvSubNode1
 
-            _flagOne = False
+            _ignoreControlEvents = False
 
         End If
 
         ' For a section or borehole node there is no cascade; only the scene is reimported.
-        If Not _flagOne Then ReimportWithDefaults()
+        If Not _ignoreControlEvents Then ReimportWithDefaults()
 
     End Sub
 

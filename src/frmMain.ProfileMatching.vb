@@ -282,7 +282,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
 
 
     Public Sub ImportVislogFileFromDialog()
-        If _flagOne Then Exit Sub
+        If _ignoreControlEvents Then Exit Sub
         Try
             With dlgOpen
                 .Title = "Select ""vislog"" File..."

@@ -26,7 +26,7 @@ Partial Public Class frmMain
     Dim _gridPolygons As New Collection
     Dim _colorRamp As ColorRamp
     Dim _colorRamp2 As ColorRamp
-    Dim _flagOne As Boolean
+    Dim _ignoreControlEvents As Boolean
 #End Region
 
 #Region "Grid Lines"

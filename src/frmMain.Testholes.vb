@@ -22,11 +22,11 @@ Partial Public Class frmMain
 #Region "Private methods"
 
     ''' <summary>
-    ''' _flagOne is True only while the list items are being set from mySceneProps, and False
+    ''' _ignoreControlEvents is True only while the list items are being set from mySceneProps, and False
     ''' again once they are done.
     ''' </summary>
     Private Sub LoadSceneProperties()
-        _flagOne = True
+        _ignoreControlEvents = True
         On Error GoTo ErrH
         ' Item positions 0 to 7 must keep this order of scene options.
         With lvProps
@@ -39,7 +39,7 @@ Partial Public Class frmMain
             .Items(6).Checked = mySceneProps.Gridlines
             .Items(7).Checked = mySceneProps.GIindex
         End With
-        _flagOne = False
+        _ignoreControlEvents = False
         ' When _flagTwo is set, the text boxes keep the text already typed in them instead of
         ' being reloaded from mySceneProps.
         If Not _flagTwo Then
