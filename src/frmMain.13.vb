@@ -233,9 +233,9 @@ Partial Public Class frmMain
         ' The wait cursor is cleared before the import starts, which draws with the model's
         ' grouping library.
         Me.Cursor = Cursors.Default
-        _flagTwo = True
+        _reloadingModel = True
         ImportVislogFile(strSourceFile, True)
-        _flagTwo = False
+        _reloadingModel = False
 		
 	End Function
 

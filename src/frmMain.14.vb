@@ -295,9 +295,9 @@ Partial Public Class frmMain
         On Error Resume Next
         Dim frmGroupForm As New frmGrouping
         frmGroupForm.ShowDialog()
-        _flagTwo = True
+        _reloadingModel = True
         ImportVislogFile(strSourceFile, False)
-        _flagTwo = False
+        _reloadingModel = False
 
     End Sub
 
@@ -325,9 +325,9 @@ Partial Public Class frmMain
         If Val(txtVerScale.Text) <= 0 Then txtVerScale.Text = 1
 
         ' The flag is True only while this import runs and is cleared right after.
-        _flagTwo = True
+        _reloadingModel = True
         ImportVislogFile(strSourceFile, False)
-        _flagTwo = False
+        _reloadingModel = False
 
         'zoom to extents
         Viewer.ZoomExtents()

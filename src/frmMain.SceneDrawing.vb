@@ -323,7 +323,7 @@ Partial Public Class frmMain
         Viewer.Clear()
         LoadTextures()
 
-        If _flagTwo = True Then SetDefaultGrouping(Viewer)
+        If _reloadingModel = True Then SetDefaultGrouping(Viewer)
         ' The colour ramps must exist before the surfaces and DrawLegends use them.
         CreateColorRamps()
         ' When LoadingObjects is True, every layer is built whatever the scene settings say, and

@@ -15,7 +15,7 @@ Partial Public Class frmMain
     Inherits Form
 
 #Region "Private objects"
-    Private _flagTwo As Boolean
+    Private _reloadingModel As Boolean
 #End Region
 
 
@@ -40,9 +40,9 @@ Partial Public Class frmMain
             .Items(7).Checked = mySceneProps.GIindex
         End With
         _ignoreControlEvents = False
-        ' When _flagTwo is set, the text boxes keep the text already typed in them instead of
+        ' When _reloadingModel is set, the text boxes keep the text already typed in them instead of
         ' being reloaded from mySceneProps.
-        If Not _flagTwo Then
+        If Not _reloadingModel Then
             txtVerScale.Text = CStr(mySceneProps.VerticalScale)
             txtFieldTestsScale.Text = CStr(mySceneProps.FieldTestsScale)
             txtTestholeDia.Text = CStr(mySceneProps.TestholeDiameter)
