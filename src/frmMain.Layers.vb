@@ -2,10 +2,7 @@
 
 
 Imports VisLog.mdlVisLog
-Imports VisLog.mdlVTP
 Imports VisLog.frmMain
-Imports VisLog.modUtility
-Imports VisLog.UndoRedoArrays
 
 Imports NovoTools
 Imports NovoTools.mdlIniFile
@@ -16,7 +13,7 @@ Imports VTPackage
 Imports VTPackage.Entities
 Imports VTPackage.Geometry
 
-Imports DelaunayTriangle
+Imports DelaunayTriangulator
 
 #End Region
 

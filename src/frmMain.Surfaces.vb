@@ -4,13 +4,11 @@ Imports DelaunayTriangulator
 Imports VTPackage.Utilities
 Imports VTPackage.Entities
 
-Imports BelbeVan
 
 Imports System.Data.SqlClient
 Imports VTPackage.Entities.Entity
 Imports System.Math
 Imports VTPackage.VTPObject
-Imports VisLog.g_Rmtree_Prg
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
