@@ -318,7 +318,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
                 If .Vertices Is Nothing Then Exit Sub
                 .Transparency = mySceneProps.GIindexTrans
                 .SetColorRampID(_colorRamp2.ID)
-                .SetRenderingMode(CType(1, ViewerControl.renderingMode))
+                .SetRenderingMode(ViewerControl.renderingMode.Solid)
             End With
             Viewer.Add(_cachedWaterSurface)
         Catch ex As Exception
