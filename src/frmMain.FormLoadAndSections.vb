@@ -183,9 +183,9 @@ Partial Public Class frmMain
             myFont2 = New Font(StringTable.StringTable.GetString(19202), 10, FontStyle.Bold, GraphicsUnit.Millimeter)
 
             ' --- set definitions of ground dependent ColorRamp
-            _colorRamp = New ColorRamp
+            _fieldTestRamp = New ColorRamp
 
-            With _colorRamp
+            With _fieldTestRamp
 
                 myColor = Color.FromName(mySceneProps.BackgroundColor)
 
@@ -209,16 +209,16 @@ Partial Public Class frmMain
 
             End With
 
-            Viewer.AddColorRamp(_colorRamp)
+            Viewer.AddColorRamp(_fieldTestRamp)
 
             ' --- ColorRamp for groundlogs
 
             DataMaxValue = Single.MinValue
             DataMinValue = Single.MaxValue
 
-            _colorRamp2 = New ColorRamp
+            _parameterRamp = New ColorRamp
 
-            With _colorRamp2
+            With _parameterRamp
                 .AboveColor = Color.Red
                 .BelowColor = Color.Blue
 
@@ -231,12 +231,12 @@ Partial Public Class frmMain
 
                 ' Copies label and caption styling from the first ramp, so it must already be set
                 ' up above.
-                .Label.Color = _colorRamp.Label.Color
+                .Label.Color = _fieldTestRamp.Label.Color
                 .Label.Font = myFont
 
                 .Caption.Text = cmbParam.Text
 
-                .Caption.Color = _colorRamp.Caption.Color
+                .Caption.Color = _fieldTestRamp.Caption.Color
                 .Caption.Font = myFont2
 
                 .Intervals = 10
@@ -249,7 +249,7 @@ Partial Public Class frmMain
                 .Update(Viewer)
             End With
 
-            Viewer.AddColorRamp(_colorRamp2)
+            Viewer.AddColorRamp(_parameterRamp)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(21624))

@@ -317,7 +317,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
                 ' When .Vertices is Nothing, the surface is not added to the viewer.
                 If .Vertices Is Nothing Then Exit Sub
                 .Transparency = mySceneProps.GIindexTrans
-                .SetColorRampID(_colorRamp2.ID)
+                .SetColorRampID(_parameterRamp.ID)
                 .SetRenderingMode(ViewerControl.renderingMode.Solid)
             End With
             Viewer.Add(_cachedWaterSurface)

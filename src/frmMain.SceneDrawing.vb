@@ -24,8 +24,8 @@ Partial Public Class frmMain
     Dim _waterSurface As PolygonsWithTexture
     Dim _bottomSurface As PolygonsWithTexture
     Dim _gridPolygons As New Collection
-    Dim _colorRamp As ColorRamp
-    Dim _colorRamp2 As ColorRamp
+    Dim _fieldTestRamp As ColorRamp
+    Dim _parameterRamp As ColorRamp
     Dim _ignoreControlEvents As Boolean
 #End Region
 
@@ -275,10 +275,10 @@ Partial Public Class frmMain
             LegendYpos = 0.05
             'creates a floating legend
             'first delete previous legend
-            If _colorRamp2 IsNot Nothing Then
+            If _parameterRamp IsNot Nothing Then
                 ' Clearing first stops repeated draws from stacking ramps in the same legend.
                 _primaryLegend.Clear()
-                _primaryLegend.Add(_colorRamp2)
+                _primaryLegend.Add(_parameterRamp)
                 _primaryLegend.ExtentRatio = New RectangleF(0, 0.05, 0.23, 0.3)
                 _primaryLegend.Name = "Legend_Ground_Surface"
                 Viewer.Add(_primaryLegend)
@@ -286,9 +286,9 @@ Partial Public Class frmMain
                 LegendYpos = LegendYpos + 0.3F
             End If
             ' Either ramp may be Nothing, and only the legends whose ramp exists are added.
-            If _colorRamp IsNot Nothing Then
+            If _fieldTestRamp IsNot Nothing Then
                 _secondaryLegend.Clear()
-                _secondaryLegend.Add(_colorRamp)
+                _secondaryLegend.Add(_fieldTestRamp)
                 _secondaryLegend.ExtentRatio = New RectangleF(0, LegendYpos, 0.23, 0.3)
                 Viewer.Add(_secondaryLegend)
             End If

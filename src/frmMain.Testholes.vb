@@ -324,9 +324,9 @@ CheckTestholes:
         ' one test, or all-equal values are skipped here.
         If vsMax <> vsMin Then
             CreateColorRamps()
-            _colorRamp.SetMaxMinValue(vsMax, vsMin)
-            _colorRamp.AutoUpdated = True
-            _colorRamp.Update(Viewer)
+            _fieldTestRamp.SetMaxMinValue(vsMax, vsMin)
+            _fieldTestRamp.AutoUpdated = True
+            _fieldTestRamp.Update(Viewer)
             _fieldTestEntities.Add(FT_Values)
             Viewer.Add(FT_Values)
         End If
@@ -340,7 +340,7 @@ CheckTestholes:
             wall.AddVertex(datumpoint + New Vector(myTestholes(index).FieldTests(i + 1).TestValue * mySceneProps.FieldTestsScale, 0, -myTestholes(index).FieldTests(i + 1).Z), myTestholes(index).FieldTests(i + 1).TestValue)
             wall.AddVertex(datumpoint + New Vector(0, 0, -myTestholes(index).FieldTests(i + 1).Z), myTestholes(index).FieldTests(i + 1).TestValue)
             wall.AddPolygon(wall.Vertices)
-            wall.SetColorRampID(_colorRamp.ID)
+            wall.SetColorRampID(_fieldTestRamp.ID)
             wall.ShowContour = True
             ' Fix truncates the transparency toward zero before it is stored as an integer.
             wall.Transparency = CInt(Fix(mySceneProps.FieldTestsTrans))
