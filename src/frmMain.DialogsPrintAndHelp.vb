@@ -199,16 +199,16 @@ Partial Public Class frmMain
 
         ' Setting SelectedIndex raises SelectedIndexChanged. The flag makes that handler return,
         ' so refilling the list does not redraw the scene.
-        _flagOne = True
+        _ignoreControlEvents = True
         ' Clamps the old choice to the rebuilt list. An old index of 9 with only the seven
         ' built-in items left selects 6.
         cmbParam.SelectedIndex = Math.Min(i, cmbParam.Items.Count - 1)
-        _flagOne = False
+        _ignoreControlEvents = False
     End Sub
 
 
     Private Sub OnParameterSelectionChanged(sender As Object, e As EventArgs) Handles cmbParam.SelectedIndexChanged
-        If _flagOne Then Return
+        If _ignoreControlEvents Then Return
         DrawScene(False)
     End Sub
 
@@ -294,9 +294,9 @@ Partial Public Class frmMain
         On Error Resume Next
         Dim frmGroupForm As New frmGrouping
         frmGroupForm.ShowDialog()
-        _flagTwo = True
+        _reloadingModel = True
         ImportVislogFile(strSourceFile, False)
-        _flagTwo = False
+        _reloadingModel = False
 
     End Sub
 
@@ -324,9 +324,9 @@ Partial Public Class frmMain
         If Val(txtVerScale.Text) <= 0 Then txtVerScale.Text = 1
 
         ' The flag is True only while this import runs and is cleared right after.
-        _flagTwo = True
+        _reloadingModel = True
         ImportVislogFile(strSourceFile, False)
-        _flagTwo = False
+        _reloadingModel = False
 
         'zoom to extents
         Viewer.ZoomExtents()

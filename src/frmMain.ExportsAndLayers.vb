@@ -205,7 +205,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_groundSurface, .Value)
                 Case 1
                     mySceneProps.WaterSurfaceTrans = .Value
-                    ApplyVisibility(_holePolygons, .Value)
+                    ApplyVisibility(_waterSurface, .Value)
                 Case 2
                     mySceneProps.BottomSurfaceTrans = .Value
                     ApplyVisibility(_bottomSurface, .Value)
@@ -283,8 +283,8 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub OnPropItemChecked(ByVal d As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs)
-        ' While _flagOne is True, check changes leave the scene properties untouched.
-        If Me._flagOne Then
+        ' While _ignoreControlEvents is True, check changes leave the scene properties untouched.
+        If Me._ignoreControlEvents Then
         Else
             Me.lvProps.SelectedItems.Clear()
             e.Item.Selected = True
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                     ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
                 Case 1
                     mySceneProps.WaterSurface = e.Item.Checked
-                    ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
+                    ApplyVisibility(_waterSurface, mySceneProps.WaterSurface)
                 Case 2
                     mySceneProps.BottomSurface = e.Item.Checked
                     ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
@@ -360,7 +360,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ApplyAllVisibility()
         ApplyVisibility(_groundSurface, mySceneProps.GroundSurface)
-        ApplyVisibility(_holePolygons, mySceneProps.WaterSurface)
+        ApplyVisibility(_waterSurface, mySceneProps.WaterSurface)
         ApplyVisibility(_bottomSurface, mySceneProps.BottomSurface)
         ApplyVisibility(_cylinderItems, mySceneProps.Testholes)
         ' The value 255 shows the names at the same full value that a True flag gives.
@@ -376,7 +376,7 @@ Partial Public Class frmMain
         ApplyVisibility(_giIndexSurface, mySceneProps.GIindex)
     End Sub
     Private Sub OnImportVislogClick(ByVal d As Object, ByVal e As System.EventArgs)
-        Call Me.ShowView()
+        Call Me.ImportVislogFileFromDialog()
     End Sub
     Private Sub OnImportNovoLabClick(ByVal d As Object, ByVal e As System.EventArgs)
         frmNovoLAB.ShowDialog()

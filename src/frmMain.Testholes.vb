@@ -15,18 +15,18 @@ Partial Public Class frmMain
     Inherits Form
 
 #Region "Private objects"
-    Private _flagTwo As Boolean
+    Private _reloadingModel As Boolean
 #End Region
 
 
 #Region "Private methods"
 
     ''' <summary>
-    ''' _flagOne is True only while the list items are being set from mySceneProps, and False
+    ''' _ignoreControlEvents is True only while the list items are being set from mySceneProps, and False
     ''' again once they are done.
     ''' </summary>
     Private Sub LoadSceneProperties()
-        _flagOne = True
+        _ignoreControlEvents = True
         On Error GoTo ErrH
         ' Item positions 0 to 7 must keep this order of scene options.
         With lvProps
@@ -39,10 +39,10 @@ Partial Public Class frmMain
             .Items(6).Checked = mySceneProps.Gridlines
             .Items(7).Checked = mySceneProps.GIindex
         End With
-        _flagOne = False
-        ' When _flagTwo is set, the text boxes keep the text already typed in them instead of
+        _ignoreControlEvents = False
+        ' When _reloadingModel is set, the text boxes keep the text already typed in them instead of
         ' being reloaded from mySceneProps.
-        If Not _flagTwo Then
+        If Not _reloadingModel Then
             txtVerScale.Text = CStr(mySceneProps.VerticalScale)
             txtFieldTestsScale.Text = CStr(mySceneProps.FieldTestsScale)
             txtTestholeDia.Text = CStr(mySceneProps.TestholeDiameter)
@@ -242,7 +242,7 @@ CheckTestholes:
         End Try
     End Sub
 
-    Public Function getVertor2F_from3(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
+    Public Function GetTextureCoordinates(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
         Dim p As Single
         Dim i As Integer
         Try
@@ -274,7 +274,7 @@ CheckTestholes:
         End Try
     End Function
 
-    Public Function getVertor2F_from3_OLD(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
+    Public Function GetTextureCoordinates_OLD(ByVal v() As Vector, Optional ByVal AlignImage As Boolean = True, Optional ByVal Scale As Single = 1) As Vector2F()
         Dim p As Single
         Dim i As Integer
         Try
@@ -324,9 +324,9 @@ CheckTestholes:
         ' one test, or all-equal values are skipped here.
         If vsMax <> vsMin Then
             CreateColorRamps()
-            _colorRamp.SetMaxMinValue(vsMax, vsMin)
-            _colorRamp.AutoUpdated = True
-            _colorRamp.Update(Viewer)
+            _fieldTestRamp.SetMaxMinValue(vsMax, vsMin)
+            _fieldTestRamp.AutoUpdated = True
+            _fieldTestRamp.Update(Viewer)
             _fieldTestEntities.Add(FT_Values)
             Viewer.Add(FT_Values)
         End If
@@ -340,7 +340,7 @@ CheckTestholes:
             wall.AddVertex(datumpoint + New Vector(myTestholes(index).FieldTests(i + 1).TestValue * mySceneProps.FieldTestsScale, 0, -myTestholes(index).FieldTests(i + 1).Z), myTestholes(index).FieldTests(i + 1).TestValue)
             wall.AddVertex(datumpoint + New Vector(0, 0, -myTestholes(index).FieldTests(i + 1).Z), myTestholes(index).FieldTests(i + 1).TestValue)
             wall.AddPolygon(wall.Vertices)
-            wall.SetColorRampID(_colorRamp.ID)
+            wall.SetColorRampID(_fieldTestRamp.ID)
             wall.ShowContour = True
             ' Fix truncates the transparency toward zero before it is stored as an integer.
             wall.Transparency = CInt(Fix(mySceneProps.FieldTestsTrans))

@@ -190,7 +190,7 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation)
                                     Else
                                         .SetTextureID(CType(SoilTypes("*").Grouping.ViewerTextureID, UInteger))
                                     End If
-                                    .TexCoords = getVertor2F_from3(.Vertices, False, 1)
+                                    .TexCoords = GetTextureCoordinates(.Vertices, False, 1)
                                 End If
 
                                 .EdgeOn = True
@@ -281,8 +281,8 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
     End Sub
 
 
-    Public Sub ShowView()
-        If _flagOne Then Exit Sub
+    Public Sub ImportVislogFileFromDialog()
+        If _ignoreControlEvents Then Exit Sub
         Try
             With dlgOpen
                 .Title = "Select ""vislog"" File..."
@@ -317,8 +317,8 @@ ErrorHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, _
                 ' When .Vertices is Nothing, the surface is not added to the viewer.
                 If .Vertices Is Nothing Then Exit Sub
                 .Transparency = mySceneProps.GIindexTrans
-                .SetColorRampID(_colorRamp2.ID)
-                .SetRenderingMode(CType(1, ViewerControl.renderingMode))
+                .SetColorRampID(_parameterRamp.ID)
+                .SetRenderingMode(ViewerControl.renderingMode.Solid)
             End With
             Viewer.Add(_giIndexSurface)
         Catch ex As Exception

@@ -4,21 +4,19 @@ Imports DelaunayTriangulator
 Imports VTPackage.Utilities
 Imports VTPackage.Entities
 
-Imports BelbeVan
 
 Imports System.Data.SqlClient
 Imports VTPackage.Entities.Entity
 Imports System.Math
 Imports VTPackage.VTPObject
-Imports VisLog.g_Rmtree_Prg
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "Declared Variables"
 
-    Private _hasChanges As Boolean
-    Private _isSuspended As Boolean
+    Private _rotatingX As Boolean
+    Private _rotatingY As Boolean
 
 #End Region
 
@@ -47,7 +45,7 @@ Partial Public Class frmMain
 
             ' Texture coordinates come from the vertices, so they must be derived after the mesh
             ' is built.
-            _groundSurface.TexCoords = getVertor2F_from3(_groundSurface.Vertices(), True, 1) '--rev20073008
+            _groundSurface.TexCoords = GetTextureCoordinates(_groundSurface.Vertices(), True, 1) '--rev20073008
             _groundSurface.ShowTexture = True
             _groundSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
@@ -69,7 +67,7 @@ Partial Public Class frmMain
 
             _bottomSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_BOTTOM).Grouping.ViewerTextureID)
 
-            _bottomSurface.TexCoords = getVertor2F_from3(_bottomSurface.Vertices, True, 1) '--rev20073008
+            _bottomSurface.TexCoords = GetTextureCoordinates(_bottomSurface.Vertices, True, 1) '--rev20073008
             _bottomSurface.ShowTexture = True
             _bottomSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
@@ -177,18 +175,18 @@ Partial Public Class frmMain
         Try
             If GWLTestholes.Count < 3 Then Exit Sub
 
-            _holePolygons = GenerateTerrain(GWLTestholes, False, True, gui.StrSceneTitle(22))
-            If _holePolygons.Vertices() Is Nothing Then Exit Sub
+            _waterSurface = GenerateTerrain(GWLTestholes, False, True, gui.StrSceneTitle(22))
+            If _waterSurface.Vertices() Is Nothing Then Exit Sub
 
-            _holePolygons.Transparency = mdlVisLog.mySceneProps.WaterSurfaceTrans
+            _waterSurface.Transparency = mdlVisLog.mySceneProps.WaterSurfaceTrans
 
-            _holePolygons.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
+            _waterSurface.SetTextureID(mdlVisLog.SoilTypes(objName.DEFAULT_WATER).Grouping.ViewerTextureID)
 
-            _holePolygons.TexCoords = getVertor2F_from3(_holePolygons.Vertices, True, 1) '--rev20073008
-            _holePolygons.ShowTexture = True
-            _holePolygons.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
+            _waterSurface.TexCoords = GetTextureCoordinates(_waterSurface.Vertices, True, 1) '--rev20073008
+            _waterSurface.ShowTexture = True
+            _waterSurface.SetRenderingMode(ViewerControl.renderingMode.TriangleWithEdges)
 
-            Viewer.Add(_holePolygons)
+            Viewer.Add(_waterSurface)
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -218,35 +216,35 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnRotateXToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRotateX.Click, RotateXButton.Click
-        ' _hasChanges holds the X rotation state and flips on each click; _isSuspended does the
+        ' _rotatingX holds the X rotation state and flips on each click; _rotatingY does the
         ' same for Y.
-        _hasChanges = Not (_hasChanges)
+        _rotatingX = Not (_rotatingX)
 
         Viewer.SetViewRotateAxis(New Vector(1, 0, 0))
 
         ' Both toggles drive the one tmrRotate, so switching either off stops the timer.
-        tmrRotate.Enabled = _hasChanges
-        If _hasChanges Then
+        tmrRotate.Enabled = _rotatingX
+        If _rotatingX Then
             RotateZButton.Checked = False
         Else
             RotateXButton.Checked = False
         End If
         ' These strings must equal the cases tested in OnRotateTimerTick or no rotation happens.
-        strActionMode = IIf(_hasChanges, gui.StrMenuItem(616), "")
+        strActionMode = IIf(_rotatingX, gui.StrMenuItem(616), "")
     End Sub
 
     Private Sub OnRotateYToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRotateZ.Click, RotateZButton.Click
-        _isSuspended = Not (_isSuspended)
+        _rotatingY = Not (_rotatingY)
 
         Viewer.SetViewRotateAxis(New Vector(0, 1, 0))
 
-        tmrRotate.Enabled = _isSuspended
-        If _isSuspended Then
+        tmrRotate.Enabled = _rotatingY
+        If _rotatingY Then
             RotateXButton.Checked = False
         Else
             RotateZButton.Checked = False
         End If
-        strActionMode = IIf(_isSuspended, gui.StrMenuItem(618), "")
+        strActionMode = IIf(_rotatingY, gui.StrMenuItem(618), "")
     End Sub
 #End Region
 

@@ -21,12 +21,12 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "VTPview declarations"
-    Dim _holePolygons As PolygonsWithTexture
+    Dim _waterSurface As PolygonsWithTexture
     Dim _bottomSurface As PolygonsWithTexture
     Dim _gridPolygons As New Collection
-    Dim _colorRamp As ColorRamp
-    Dim _colorRamp2 As ColorRamp
-    Dim _flagOne As Boolean
+    Dim _fieldTestRamp As ColorRamp
+    Dim _parameterRamp As ColorRamp
+    Dim _ignoreControlEvents As Boolean
 #End Region
 
 #Region "Grid Lines"
@@ -275,10 +275,10 @@ Partial Public Class frmMain
             LegendYpos = 0.05
             'creates a floating legend
             'first delete previous legend
-            If _colorRamp2 IsNot Nothing Then
+            If _parameterRamp IsNot Nothing Then
                 ' Clearing first stops repeated draws from stacking ramps in the same legend.
                 _primaryLegend.Clear()
-                _primaryLegend.Add(_colorRamp2)
+                _primaryLegend.Add(_parameterRamp)
                 _primaryLegend.ExtentRatio = New RectangleF(0, 0.05, 0.23, 0.3)
                 _primaryLegend.Name = "Legend_Ground_Surface"
                 Viewer.Add(_primaryLegend)
@@ -286,9 +286,9 @@ Partial Public Class frmMain
                 LegendYpos = LegendYpos + 0.3F
             End If
             ' Either ramp may be Nothing, and only the legends whose ramp exists are added.
-            If _colorRamp IsNot Nothing Then
+            If _fieldTestRamp IsNot Nothing Then
                 _secondaryLegend.Clear()
-                _secondaryLegend.Add(_colorRamp)
+                _secondaryLegend.Add(_fieldTestRamp)
                 _secondaryLegend.ExtentRatio = New RectangleF(0, LegendYpos, 0.23, 0.3)
                 Viewer.Add(_secondaryLegend)
             End If
@@ -309,7 +309,7 @@ Partial Public Class frmMain
 
 
         _bottomSurface = Nothing
-        _holePolygons = Nothing
+        _waterSurface = Nothing
         _giIndexSurface = Nothing
         _groundSurface = Nothing
         _fieldTestEntities.Clear()
@@ -323,7 +323,7 @@ Partial Public Class frmMain
         Viewer.Clear()
         LoadTextures()
 
-        If _flagTwo = True Then SetDefaultGrouping(Viewer)
+        If _reloadingModel = True Then SetDefaultGrouping(Viewer)
         ' The colour ramps must exist before the surfaces and DrawLegends use them.
         CreateColorRamps()
         ' When LoadingObjects is True, every layer is built whatever the scene settings say, and

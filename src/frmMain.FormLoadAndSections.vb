@@ -61,7 +61,7 @@ Partial Public Class frmMain
         SetDefaultGrouping(Viewer)
 
         _bottomSurface = New PolygonsWithTexture()
-        _holePolygons = New PolygonsWithTexture()
+        _waterSurface = New PolygonsWithTexture()
 
         '--- Deal with command line arguments
         Dim Arg As String
@@ -83,7 +83,7 @@ Partial Public Class frmMain
         ' Needs at least two items in cmbView.
         cmbView.SelectedIndex = 1
 
-        _flagOne = False
+        _ignoreControlEvents = False
         ' The label contrast uses BackgroundColor as it stands here, before the saved value is
         ' read further down.
         CreateColorRamps()
@@ -183,9 +183,9 @@ Partial Public Class frmMain
             myFont2 = New Font(StringTable.StringTable.GetString(19202), 10, FontStyle.Bold, GraphicsUnit.Millimeter)
 
             ' --- set definitions of ground dependent ColorRamp
-            _colorRamp = New ColorRamp
+            _fieldTestRamp = New ColorRamp
 
-            With _colorRamp
+            With _fieldTestRamp
 
                 myColor = Color.FromName(mySceneProps.BackgroundColor)
 
@@ -209,16 +209,16 @@ Partial Public Class frmMain
 
             End With
 
-            Viewer.AddColorRamp(_colorRamp)
+            Viewer.AddColorRamp(_fieldTestRamp)
 
             ' --- ColorRamp for groundlogs
 
             DataMaxValue = Single.MinValue
             DataMinValue = Single.MaxValue
 
-            _colorRamp2 = New ColorRamp
+            _parameterRamp = New ColorRamp
 
-            With _colorRamp2
+            With _parameterRamp
                 .AboveColor = Color.Red
                 .BelowColor = Color.Blue
 
@@ -231,12 +231,12 @@ Partial Public Class frmMain
 
                 ' Copies label and caption styling from the first ramp, so it must already be set
                 ' up above.
-                .Label.Color = _colorRamp.Label.Color
+                .Label.Color = _fieldTestRamp.Label.Color
                 .Label.Font = myFont
 
                 .Caption.Text = cmbParam.Text
 
-                .Caption.Color = _colorRamp.Caption.Color
+                .Caption.Color = _fieldTestRamp.Caption.Color
                 .Caption.Font = myFont2
 
                 .Intervals = 10
@@ -249,7 +249,7 @@ Partial Public Class frmMain
                 .Update(Viewer)
             End With
 
-            Viewer.AddColorRamp(_colorRamp2)
+            Viewer.AddColorRamp(_parameterRamp)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, StringTable.StringTable.GetString(21624))
@@ -281,18 +281,18 @@ Partial Public Class frmMain
                     trvSubNode2.ImageIndex = 0
                     trvSubNode2.SelectedImageIndex = 0
                     ' add borehole to current section list
-                    _flagOne = True
+                    _ignoreControlEvents = True
                     trvSubNode2.Checked = True
-                    _flagOne = False
+                    _ignoreControlEvents = False
                 Next
                 trvSubNode1.ImageIndex = 1
                 trvSubNode1.SelectedImageIndex = 1
 
                 ' -- select by default only the first section
                 If NewSection Then
-                    _flagOne = True
+                    _ignoreControlEvents = True
                     trvSubNode1.Checked = True
-                    _flagOne = False
+                    _ignoreControlEvents = False
                 End If
             Next
 
@@ -336,15 +336,15 @@ Partial Public Class frmMain
         Dim trvSubNode1 As TreeNode
         Dim trvSubNode2 As TreeNode
 
-        ' _flagOne is raised around programmatic Checked changes so this handler returns early
+        ' _ignoreControlEvents is raised around programmatic Checked changes so this handler returns early
         ' instead of reimporting once per node.
-        If _flagOne Then Exit Sub
+        If _ignoreControlEvents Then Exit Sub
 
         If e.Node.Level = 0 Then
 
             ' The root check cascades to every section and borehole. The flag stops those nested
             ' changes from re-entering this handler, so only the single reimport below runs.
-            _flagOne = True
+            _ignoreControlEvents = True
 
             For Each trvSubNode1 In tvSections.Nodes.Item(0).Nodes
                 For Each trvSubNode2 In trvSubNode1.Nodes
@@ -353,12 +353,12 @@ Partial Public Class frmMain
                 trvSubNode1.Checked = tvSections.Nodes.Item(0).Checked
             Next trvSubNode1
 
-            _flagOne = False
+            _ignoreControlEvents = False
 
         End If
 
         ' For a section or borehole node there is no cascade; only the scene is reimported.
-        If Not _flagOne Then ReimportWithDefaults()
+        If Not _ignoreControlEvents Then ReimportWithDefaults()
 
     End Sub
 
@@ -423,7 +423,7 @@ Partial Public Class frmMain
         e.Effect = DragDropEffects.Move
     End Sub
 
-    Private Sub OnSectionSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnBoreholeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
         ' selecting a borehole (updates properties)
         ' suspect that below can cause the problem with the propertieslistview select and not setting
 
