@@ -161,8 +161,8 @@ Public Class BoreholeEditorTests
     End Sub
 
     ''' <summary>
-    ''' At scale 2, tests and layers typed and loaded in the editor and a hole left with no water
-    ''' level are saved as typed.
+    ''' At scale 2, tests and layers typed (a decimal depth too, into an inserted row) and loaded in
+    ''' the editor and a hole left with no water level are saved as typed.
     ''' </summary>
     <Fact>
     Public Sub FieldTestsLayersAndANoWaterLevelAreSavedAsTypedAtAnyScale()
@@ -173,6 +173,11 @@ Public Class BoreholeEditorTests
         Edit(f, Sub(b)
                     b.dgBoreholes.Row = 1
                     TypeRow(b, b.dgSPT, "SaveFieldTest", 3, 4, 15)
+                    Click(b, "AddSptRow")
+                    b.dgSPT.Row = 3 : b.dgSPT.Col = 0
+                    b.dgSPT.BeginEdit(True)
+                    b.dgSPT.EditingControl.Text = "3.5"
+                    b.dgSPT.EndEdit()
                     Click(b, "LoadSoilLayersFile", ChooseFile(layers))
                     b.dgBoreholes.Row = 2
                     TypeRow(b, b.dgBoreholes, "dgBoreholes_AfterEdit", 2, Nothing, Nothing, Nothing, Nothing, Nothing, "")
@@ -185,7 +190,7 @@ Public Class BoreholeEditorTests
                     Run(b, "OnSaveAndCloseClick", Nothing, EventArgs.Empty)
                 End Sub)
         Dim saved = File.ReadAllText(mdlVisLog.strSourceFile)
-        Assert.Contains("3|18" & vbCrLf & "4|15" & vbCrLf & "18258" & vbCrLf & "4|SM" & vbCrLf, saved)
+        Assert.Contains("3|18" & vbCrLf & "3.5|15" & vbCrLf & "4|15" & vbCrLf & "18258" & vbCrLf & "4|SM" & vbCrLf, saved)
         Assert.Contains("7|SP" & vbCrLf & "2|SM" & vbCrLf, saved)
         Assert.Contains("BH2" & vbCrLf & "12" & vbCrLf & "-1" & vbCrLf, saved)
         Assert.Contains("2|19" & vbCrLf & "6|25" & vbCrLf, saved)

@@ -465,7 +465,13 @@ Namespace C1.Win.C1FlexGrid
             MyBase.OnCellBeginEdit(e)
             _adding = (e.RowIndex = NewRowIndex)
             Dim c = Cols(e.ColumnIndex), ed = c.Editor
-            If ed Is Nothing AndAlso c.ComboList = "" Then Return
+            If ed Is Nothing AndAlso c.ComboList = "" Then
+                ' Mono parses what is typed to the type of the value that the cell holds, so the
+                ' cell holds its text while it is edited and takes whatever is typed.
+                Dim cell = MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex)
+                If cell.Value IsNot Nothing Then cell.Value = Convert.ToString(cell.Value)
+                Return
+            End If
             e.Cancel = True
             If ed Is Nothing Then
                 If _combo Is Nothing Then
