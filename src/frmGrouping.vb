@@ -30,7 +30,7 @@ Public Class frmGrouping
 
         Me.dgSoilTypes.Rows(0).AllowMerging = True
 
-        Me.cmbLibraries.Text = mySceneProps.DefaultGroupingLibrary
+        Me.cmbLibraries.Text = mySceneProps.DefaultGroupingLibrary.Replace("\", IO.Path.DirectorySeparatorChar)
     End Sub
 
     Private Sub frmGrouping_DragEnter(ByVal sender As Object, _
